@@ -1,0 +1,4 @@
+Partial Class frmSmartSync
+    Inherits System.Windows.Forms.Form
+
+End Class

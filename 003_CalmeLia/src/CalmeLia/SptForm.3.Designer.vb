@@ -1,0 +1,70 @@
+Namespace CalmeLia
+    Partial Class SptForm
+        Inherits System.Windows.Forms.Form
+
+        Friend WithEvents mnuFileHistory As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents mnuBearingCapacity As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents btnBearingCapacity As System.Windows.Forms.ToolStripButton
+        Friend WithEvents dgMethods As C1.Win.C1FlexGrid.C1FlexGrid
+        Friend WithEvents sptStatusBar As C1.Win.C1Ribbon.C1StatusBar
+        Friend WithEvents lblFilename As C1.Win.C1Ribbon.RibbonLabel
+        Friend WithEvents lblUnits As C1.Win.C1Ribbon.RibbonLabel
+        Friend WithEvents lblN_Corr As C1.Win.C1Ribbon.RibbonLabel
+        Friend WithEvents RibbonSeparator1 As C1.Win.C1Ribbon.RibbonSeparator
+        Friend WithEvents chkPolar As System.Windows.Forms.CheckBox
+        Friend WithEvents chkLegend As System.Windows.Forms.CheckBox
+        Friend WithEvents C1InputPanel1 As C1.Win.C1InputPanel.C1InputPanel
+        Friend WithEvents FootingWidthLabel As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents InputGroupHeader1 As C1.Win.C1InputPanel.InputGroupHeader
+        Friend WithEvents txtB As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents FootingLengthLabel As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtL As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents FootingDepthLabel As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtDf As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents LoadLabel As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtP As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents InputLabel5 As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtFS As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents lblPileD As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtPileDia As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents InputGroupHeader3 As C1.Win.C1InputPanel.InputGroupHeader
+        Friend WithEvents chkCorrections As C1.Win.C1InputPanel.InputCheckBox
+        Friend WithEvents InputLabel8 As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents txtER As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents InputLabel9 As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents BoreholeCombo As C1.Win.C1InputPanel.InputComboBox
+        Friend WithEvents InputOption2 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption3 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption4 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputLabel10 As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents SamplerCombo As C1.Win.C1InputPanel.InputComboBox
+        Friend WithEvents InputOption5 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption6 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents GroundWaterCheck As C1.Win.C1InputPanel.InputCheckBox
+        Friend WithEvents txtGWT As C1.Win.C1InputPanel.InputTextBox
+        Friend WithEvents chkWaterCorrection As C1.Win.C1InputPanel.InputCheckBox
+        Friend WithEvents InputGroupHeader5 As C1.Win.C1InputPanel.InputGroupHeader
+        Friend WithEvents InputSeparator2 As C1.Win.C1InputPanel.InputSeparator
+        Friend WithEvents chHist As C1.Win.C1Chart.C1Chart
+        Friend WithEvents tabParameters As System.Windows.Forms.TabControl
+        Friend WithEvents ch_tab_2 As System.Windows.Forms.TabPage
+        Friend WithEvents dgStatistics As C1.Win.C1FlexGrid.C1FlexGrid
+        Friend WithEvents chCN As C1.Win.C1Chart.C1Chart
+        Friend WithEvents mnuSPT_Cn As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents btnDCP As System.Windows.Forms.ToolStripButton
+        Friend WithEvents mnuDCP As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents mnuUserManual As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents InputLabel1 As C1.Win.C1InputPanel.InputLabel
+        Friend WithEvents OverburdenCombo As C1.Win.C1InputPanel.InputComboBox
+        Friend WithEvents InputOption1 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption7 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption8 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption9 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption10 As C1.Win.C1InputPanel.InputOption
+        Friend WithEvents InputOption11 As C1.Win.C1InputPanel.InputOption
+    End Class
+End Namespace

@@ -26,4 +26,9 @@ Friend Class clsInferredResult
         Equation = _eq
     End Sub
 End Class
+
+Friend Enum enumItemFlag
+    Recommended
+    Autoselected
+End Enum
 End Namespace

@@ -94,10 +94,10 @@ Partial Public Class SptForm
                 myProject = .Project
 
                 ' Input data
-                txtB.Text = IIf(.Footing.B > 0, .Footing.B, IIf(UnitsSystem = enUnitsSystem.Metric, "0.9", "3"))
-                txtL.Text = IIf(.Footing.L > 0, .Footing.L, IIf(UnitsSystem = enUnitsSystem.Metric, "0.9", "3"))
-                txtDf.Text = IIf(.Footing.D > 0, .Footing.D, IIf(UnitsSystem = enUnitsSystem.Metric, "0.5", "2"))
-                txtP.Text = IIf(.Footing.P > 0, .Footing.P, IIf(UnitsSystem = enUnitsSystem.Metric, "100", "2000"))
+                txtB.Text = IIf(.Footing.Width > 0, .Footing.Width, IIf(UnitsSystem = enUnitsSystem.Metric, "0.9", "3"))
+                txtL.Text = IIf(.Footing.Length > 0, .Footing.Length, IIf(UnitsSystem = enUnitsSystem.Metric, "0.9", "3"))
+                txtDf.Text = IIf(.Footing.FoundationDepth > 0, .Footing.FoundationDepth, IIf(UnitsSystem = enUnitsSystem.Metric, "0.5", "2"))
+                txtP.Text = IIf(.Footing.Load > 0, .Footing.Load, IIf(UnitsSystem = enUnitsSystem.Metric, "100", "2000"))
                 txtFS.Text = IIf(.SafetyFactor > 0, .SafetyFactor, "3")
                 txtPileDia.Text = IIf(.Footing.PileDiameter > 0, .Footing.PileDiameter, IIf(UnitsSystem = enUnitsSystem.Metric, "0.9", "3"))
                 ' Corrections
@@ -111,9 +111,9 @@ Partial Public Class SptForm
                 OverburdenCombo.SelectedIndex = .Defaults.CN - 1
                 chkApplySoilType.Checked = .Defaults.ShowApplicableCorrelationsOnly
 
-                GroundWaterCheck.Checked = .Soil.GWT.Exists
+                GroundWaterCheck.Checked = .Soil.GroundwaterTable.Exists
                 chkWaterCorrection.Checked = .ApplyWaterCorrection
-                txtGWT.Text = IIf(.Soil.GWT.Exists, .Soil.GWT.Level, "")
+                txtGWT.Text = IIf(.Soil.GroundwaterTable.Exists, .Soil.GroundwaterTable.Level, "")
                 ' Setting Rows.Count to 1 keeps only the header, so rows from the previous
                 ' document are cleared before refilling.
                 dgSoil.Rows.Count = 1
@@ -253,7 +253,7 @@ Partial Public Class SptForm
             End If
 
             With New frmBearing
-                .LoadData(_sptData.Soil, Selected_Depth, _sptData.Footing.Df, _sptData.SafetyFactor)
+                .LoadData(_sptData.Soil, Selected_Depth, _sptData.Footing.FoundationDepth, _sptData.SafetyFactor)
                 .ShowDialog()
             End With
         Catch ex As Exception

@@ -72,35 +72,35 @@ Friend Class frmBearing
                     ' icol starts at 0 and is raised first, so column 0 keeps the row labels.
                     icol += 1
 
-                    .Footing.B = B
-                    .Footing.L = B * Val(Me.txtL_B.Text)
+                    .Footing.Width = B
+                    .Footing.Length = B * Val(Me.txtL_B.Text)
 
-                    .Footing.D = Val(Me.txtFootingDepth.Text) * Fto2m
-                    .Footing.Df = Val(Me.txtFootingDf.Text) * Fto2m
+                    .Footing.Depth = Val(Me.txtFootingDepth.Text) * Fto2m
+                    .Footing.FoundationDepth = Val(Me.txtFootingDf.Text) * Fto2m
 
                     ' The SPT average spans one footing width below the base, from D to D + B.
-                    sngN60 = Settlement.getAverageSPT(.Footing.D, .Footing.D + .Footing.B, False)
-                    sngN1_60 = Settlement.getAverageSPT(.Footing.D, .Footing.D + .Footing.B, True)
-                    .Footing.Phi = FrictionAngle.getPhi(FrictionAngle.FrictionAngleMethod.HatanakaUchida1996, sngN60, sngN1_60, 0, 0)
+                    sngN60 = Settlement.getAverageSPT(.Footing.Depth, .Footing.Depth + .Footing.Width, False)
+                    sngN1_60 = Settlement.getAverageSPT(.Footing.Depth, .Footing.Depth + .Footing.Width, True)
+                    .Footing.FrictionAngle = FrictionAngle.getPhi(FrictionAngle.FrictionAngleMethod.HatanakaUchida1996, sngN60, sngN1_60, 0, 0)
 
-                    .Footing.P = 0
+                    .Footing.Load = 0
 
-                    .Footing.Calculate(Me.mySoil, .Footing.D, .Footing.Df, Val(Me.txtFS.Text))
+                    .Footing.Calculate(Me.mySoil, .Footing.Depth, .Footing.FoundationDepth, Val(Me.txtFS.Text))
 
 
                     Me.dgData.Rows(0)(icol) = "B=" & Math.Round(B / Fto2m, 1) & IIf(UnitsSystem = enUnitsSystem.Metric, " m", " ft")
-                    Me.dgData.Rows(0)(icol) &= vbCrLf & "L=" & Math.Round(.Footing.L / Fto2m, 1) & IIf(UnitsSystem = enUnitsSystem.Metric, " m", " ft")
-                    Me.dgData.Rows(1)(icol) = Math.Round(Val(.Footing.qa(0).Value), 2)
-                    Me.dgData.Rows(2)(icol) = Math.Round(Val(.Footing.qa(1).Value), 2)
-                    Me.dgData.Rows(3)(icol) = Math.Round(Val(.Footing.qa(2).Value), 2)
-                    Me.dgData.Rows(4)(icol) = Math.Round(Val(.Footing.qa(3).Value), 2)
-                    Me.dgData.Rows(5)(icol) = Math.Round(Val(.Footing.qa(4).Value), 2)
+                    Me.dgData.Rows(0)(icol) &= vbCrLf & "L=" & Math.Round(.Footing.Length / Fto2m, 1) & IIf(UnitsSystem = enUnitsSystem.Metric, " m", " ft")
+                    Me.dgData.Rows(1)(icol) = Math.Round(Val(.Footing.AllowableBearingResults(0).Value), 2)
+                    Me.dgData.Rows(2)(icol) = Math.Round(Val(.Footing.AllowableBearingResults(1).Value), 2)
+                    Me.dgData.Rows(3)(icol) = Math.Round(Val(.Footing.AllowableBearingResults(2).Value), 2)
+                    Me.dgData.Rows(4)(icol) = Math.Round(Val(.Footing.AllowableBearingResults(3).Value), 2)
+                    Me.dgData.Rows(5)(icol) = Math.Round(Val(.Footing.AllowableBearingResults(4).Value), 2)
 
                     Me.dgData.Rows(6)(icol) = Math.Round(sngN60, 1)
 
                     Me.dgData.Rows(7)(icol) = Math.Round(sngN1_60, 1)
                     Me.dgData.Rows.Count = 9
-                    Me.dgData.Rows(8)(icol) = Math.Round(.Footing.Phi, 1)
+                    Me.dgData.Rows(8)(icol) = Math.Round(.Footing.FrictionAngle, 1)
 
                 Next
 
@@ -121,7 +121,7 @@ Friend Class frmBearing
 
 
                 Me.dgParams.Rows(1).Item(0) = "Nq (Bowles, 1996)"
-                Me.dgParams.Rows(1).Item(1) = Math.Round(.Footing.N_q, 1)
+                Me.dgParams.Rows(1).Item(1) = Math.Round(.Footing.BearingFactorQ, 1)
 
                 Me.dgParams.Rows(2).Item(0) = "Ng (Brinch & Hansen, 1970)"
                 Me.dgParams.Rows(2).Item(1) = Math.Round(.Footing.N_gamma, 1)
@@ -130,10 +130,10 @@ Friend Class frmBearing
                 If UnitsSystem = enUnitsSystem.US_Customary Then
                     Me.dgParams.Rows(3).Item(0) = "Effective Stress at D (psf)"
                     ' Multiplying by 20.89 turns kPa into psf; for example, 100 kPa shows as 2089.
-                    Me.dgParams.Rows(3).Item(1) = Math.Round(Me.mySoil.getSigmaV(.Footing.D, True) * 20.89, 1)
+                    Me.dgParams.Rows(3).Item(1) = Math.Round(Me.mySoil.getSigmaV(.Footing.Depth, True) * 20.89, 1)
                 Else
                     Me.dgParams.Rows(3).Item(0) = "Effective Stress at D (kPa)"
-                    Me.dgParams.Rows(3).Item(1) = Math.Round(Me.mySoil.getSigmaV(.Footing.D, True), 1)
+                    Me.dgParams.Rows(3).Item(1) = Math.Round(Me.mySoil.getSigmaV(.Footing.Depth, True), 1)
                 End If
                 Call DrawChart()
             End With

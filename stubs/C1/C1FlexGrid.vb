@@ -731,7 +731,7 @@ Namespace C1.Win.C1FlexGrid
             Dim sep As String = ","
             If format = FileFormatEnum.TextTab Then sep = vbTab
             If format = FileFormatEnum.TextCustom Then sep = If(String.IsNullOrEmpty(ClipSeparators), vbTab, ClipSeparators.Substring(0, 1))
-            Using sw As New StreamWriter(fileName, False, If(encoding, System.Text.Encoding.UTF8))
+            Using sw As New StreamWriter(fileName, False, If(encoding, New System.Text.UTF8Encoding(False)))
                 For Each line As List(Of Object) In ExportRows(flags)
                     sw.WriteLine(String.Join(sep, line.Select(Function(v) TextOf(v, format))))
                 Next
@@ -890,7 +890,7 @@ Namespace C1.Win.C1FlexGrid
         ' ---- layout, painting and editing ----
 
         Friend Sub Changed()
-            If _updating Then Return
+            If _updating OrElse _rows Is Nothing OrElse _cols Is Nothing Then Return
             If _row >= _rows.Count Then _row = _rows.Count - 1
             If _col >= _cols.Count Then _col = _cols.Count - 1
             If _anchorRow >= _rows.Count Then _anchorRow = _row
@@ -898,19 +898,499 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
         End Sub
 
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-        End Sub
+        ''' <summary>A shown row or column: its index and its pixel position and size.</summary>
+        Private Structure Span
+            Public Index As Integer, Pos As Integer, Size As Integer
+            Public Sub New(i As Integer, p As Integer, s As Integer)
+                Index = i : Pos = p : Size = s
+            End Sub
+        End Structure
+
+        Private ReadOnly Property DataArea As Rectangle
+            Get
+                Dim w As Integer = ClientSize.Width - If(_vScroll.Visible, _vScroll.Width, 0)
+                Dim h As Integer = ClientSize.Height - If(_hScroll.Visible, _hScroll.Height, 0)
+                Return New Rectangle(0, 0, Math.Max(0, w), Math.Max(0, h))
+            End Get
+        End Property
+
+        ''' <summary>Rows the user can reach: the grid's rows plus the new-row line when AllowAddNew is on.</summary>
+        Private ReadOnly Property RowLimit As Integer
+            Get
+                Return _rows.Count + If(AllowAddNew, 1, 0)
+            End Get
+        End Property
+
+        Private Function RowHeight(r As Integer) As Integer
+            Return If(r < _rows.Count, _rows(r).HeightDisplay, Math.Max(_rows.DefaultSize, _rows.MinSize))
+        End Function
+
+        Private Function RowShown(r As Integer) As Boolean
+            Return r >= _rows.Count OrElse _rows(r).Visible
+        End Function
+
+        Private Function FixedHeight() As Integer
+            Dim h As Integer = 0
+            For r As Integer = 0 To Math.Min(_rows.Fixed, _rows.Count) - 1
+                If _rows(r).Visible Then h += RowHeight(r)
+            Next
+            Return h
+        End Function
+
+        Private Function FixedWidth() As Integer
+            Dim w As Integer = 0
+            For c As Integer = 0 To Math.Min(_cols.Fixed, _cols.Count) - 1
+                If _cols(c).Visible Then w += _cols(c).WidthDisplay
+            Next
+            Return w
+        End Function
+
+        Private Function RowsThatFit() As Integer
+            Return Math.Max(1, (DataArea.Height - FixedHeight()) \ Math.Max(1, Math.Max(_rows.DefaultSize, _rows.MinSize)))
+        End Function
+
+        Private Function RowSpans() As List(Of Span)
+            Dim list As New List(Of Span), y As Integer = 0, area As Rectangle = DataArea
+            For r As Integer = 0 To Math.Min(_rows.Fixed, _rows.Count) - 1
+                If _rows(r).Visible Then list.Add(New Span(r, y, RowHeight(r))) : y += RowHeight(r)
+            Next
+            Dim skip As Integer = If(_vScroll.Visible, _vScroll.Value, 0)
+            For r As Integer = _rows.Fixed To RowLimit - 1
+                If Not RowShown(r) Then Continue For
+                If skip > 0 Then skip -= 1 : Continue For
+                If y > area.Bottom Then Exit For
+                list.Add(New Span(r, y, RowHeight(r))) : y += RowHeight(r)
+            Next
+            Return list
+        End Function
+
+        Private Function ColSpans() As List(Of Span)
+            Dim list As New List(Of Span), x As Integer = 0, area As Rectangle = DataArea
+            For c As Integer = 0 To _cols.Count - 1
+                If c = _cols.Fixed Then x -= If(_hScroll.Visible, _hScroll.Value, 0)
+                If Not _cols(c).Visible Then Continue For
+                list.Add(New Span(c, x, _cols(c).WidthDisplay)) : x += _cols(c).WidthDisplay
+            Next
+            If ExtendLastCol AndAlso list.Count > 0 AndAlso x < area.Right Then
+                Dim last As Span = list(list.Count - 1)
+                list(list.Count - 1) = New Span(last.Index, last.Pos, last.Size + area.Right - x)
+            End If
+            Return list
+        End Function
 
         Private Sub UpdateScrollBars()
+            If _updating Then Return
+            _updating = True
+            Try
+                For pass As Integer = 1 To 2
+                    Dim area As Rectangle = DataArea
+                    Dim shown As Integer = 0, bodyH As Integer = 0
+                    For r As Integer = _rows.Fixed To RowLimit - 1
+                        If RowShown(r) Then shown += 1 : bodyH += RowHeight(r)
+                    Next
+                    Dim fit As Integer = RowsThatFit()
+                    Dim needV As Boolean = (ScrollBars And ScrollBars.Vertical) <> 0 AndAlso FixedHeight() + bodyH > area.Height
+                    _vScroll.Visible = needV
+                    If needV Then
+                        _vScroll.LargeChange = fit : _vScroll.Maximum = Math.Max(0, shown - 1)
+                        If _vScroll.Value > Math.Max(0, shown - fit) Then _vScroll.Value = Math.Max(0, shown - fit)
+                    Else
+                        _vScroll.Value = 0
+                    End If
+                    Dim bodyW As Integer = 0
+                    For c As Integer = _cols.Fixed To _cols.Count - 1
+                        If _cols(c).Visible Then bodyW += _cols(c).WidthDisplay
+                    Next
+                    Dim room As Integer = Math.Max(1, area.Width - FixedWidth())
+                    Dim needH As Boolean = (ScrollBars And ScrollBars.Horizontal) <> 0 AndAlso bodyW > room
+                    _hScroll.Visible = needH
+                    If needH Then
+                        _hScroll.LargeChange = room : _hScroll.Maximum = bodyW
+                        If _hScroll.Value > bodyW - room Then _hScroll.Value = Math.Max(0, bodyW - room)
+                    Else
+                        _hScroll.Value = 0
+                    End If
+                Next
+            Finally
+                _updating = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnResize(e As EventArgs)
+            MyBase.OnResize(e)
+            UpdateScrollBars() : Invalidate()
         End Sub
 
         Private Sub EnsureVisible()
+            If Not _vScroll.Visible OrElse _row < _rows.Fixed Then Return
+            Dim pos As Integer = 0
+            For r As Integer = _rows.Fixed To _row - 1
+                If RowShown(r) Then pos += 1
+            Next
+            Dim fit As Integer = RowsThatFit()
+            If pos < _vScroll.Value Then
+                _vScroll.Value = pos
+            ElseIf pos >= _vScroll.Value + fit Then
+                _vScroll.Value = Math.Min(_vScroll.Maximum, pos - fit + 1)
+            End If
         End Sub
 
+        Private Function CellRect(r As Integer, c As Integer) As Rectangle
+            Dim rs = RowSpans().Where(Function(s) s.Index = r).ToList
+            Dim cs = ColSpans().Where(Function(s) s.Index = c).ToList
+            If rs.Count = 0 OrElse cs.Count = 0 Then Return Rectangle.Empty
+            Return New Rectangle(cs(0).Pos, rs(0).Pos, cs(0).Size, rs(0).Size)
+        End Function
+
+        Private Function HitTest(p As Point, ByRef r As Integer, ByRef c As Integer) As Boolean
+            r = -1 : c = -1
+            For Each s As Span In RowSpans()
+                If p.Y >= s.Pos AndAlso p.Y < s.Pos + s.Size Then r = s.Index
+            Next
+            Dim fw As Integer = FixedWidth()
+            For Each s As Span In ColSpans()
+                If s.Index >= _cols.Fixed AndAlso p.X < fw Then Continue For
+                If p.X >= s.Pos AndAlso p.X < s.Pos + s.Size Then c = s.Index
+            Next
+            Return r >= 0 AndAlso c >= 0
+        End Function
+
+        Private Function IsCheckCell(r As Integer, c As Integer) As Boolean
+            If r < _rows.Fixed OrElse r >= _rows.Count OrElse c < 0 Then Return False
+            Return _cols(c).DataType Is GetType(Boolean) OrElse TypeOf GetData(r, c) Is Boolean OrElse _rows(r).Checks.ContainsKey(_cols(c))
+        End Function
+
+        Private Function CanEdit(r As Integer, c As Integer) As Boolean
+            If r < _rows.Fixed OrElse c < _cols.Fixed OrElse r >= RowLimit OrElse c >= _cols.Count Then Return False
+            Return AllowEditing AndAlso _cols(c).AllowEditing AndAlso (r >= _rows.Count OrElse _rows(r).AllowEditing)
+        End Function
+
+        Private Function IsHighlighted(r As Integer, c As Integer) As Boolean
+            If HighLight = HighLightEnum.Never OrElse (HighLight = HighLightEnum.WithFocus AndAlso Not ContainsFocus) Then Return False
+            If r < _rows.Count AndAlso r >= _rows.Fixed AndAlso _rows(r).Selected Then Return True
+            Dim sel As CellRange = Selection
+            If r < sel.r1 OrElse r > sel.r2 OrElse r < _rows.Fixed Then Return False
+            Return SelectionMode = SelectionModeEnum.ListBox OrElse SelectionMode = SelectionModeEnum.Row OrElse c = _col
+        End Function
+
+        Private Shared Function FirstColor(ParamArray colors As Color()) As Color
+            For Each c As Color In colors
+                If Not c.IsEmpty Then Return c
+            Next
+            Return Color.Empty
+        End Function
+
+        Private Shared Function FormatOf(align As TextAlignEnum, isNumber As Boolean) As StringFormat
+            Dim f As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter}
+            Dim n As String = align.ToString
+            If n.StartsWith("Left") Then
+                f.Alignment = StringAlignment.Near
+            ElseIf n.StartsWith("Center") Then
+                f.Alignment = StringAlignment.Center
+            ElseIf n.StartsWith("Right") Then
+                f.Alignment = StringAlignment.Far
+            Else
+                f.Alignment = If(isNumber, StringAlignment.Far, StringAlignment.Near)
+            End If
+            f.LineAlignment = If(n.EndsWith("Top"), StringAlignment.Near, If(n.EndsWith("Bottom"), StringAlignment.Far, StringAlignment.Center))
+            Return f
+        End Function
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim g As Graphics = e.Graphics
+            Dim area As Rectangle = DataArea
+            g.Clear(FirstColor(_styles.EmptyArea.BackColor, BackColor))
+            Dim cols As List(Of Span) = ColSpans()
+            Dim fh As Integer = FixedHeight(), fw As Integer = FixedWidth()
+            For Each rs As Span In RowSpans()
+                Dim isFixedRow As Boolean = rs.Index < _rows.Fixed
+                Dim texts As New Dictionary(Of Integer, String)
+                For Each cs As Span In cols
+                    texts(cs.Index) = If(rs.Index < _rows.Count, GetDataDisplay(rs.Index, cs.Index), "")
+                Next
+                ' Rows with AllowMerging show neighbouring cells of equal text as one cell.
+                Dim merge As Boolean = rs.Index < _rows.Count AndAlso _rows(rs.Index).AllowMerging AndAlso
+                    (AllowMerging <> AllowMergingEnum.None OrElse (isFixedRow AndAlso AllowMergingFixed <> AllowMergingEnum.None))
+                Dim i As Integer = 0
+                While i < cols.Count
+                    Dim cs As Span = cols(i)
+                    Dim w As Integer = cs.Size, j As Integer = i
+                    While merge AndAlso j + 1 < cols.Count AndAlso texts(cols(j + 1).Index) <> "" AndAlso texts(cols(j + 1).Index) = texts(cs.Index)
+                        j += 1 : w += cols(j).Size
+                    End While
+                    Dim rc As New Rectangle(cs.Pos, rs.Pos, w, rs.Size)
+                    Dim clip As Rectangle = Rectangle.Intersect(rc, area)
+                    If cs.Index >= _cols.Fixed Then clip = Rectangle.Intersect(clip, New Rectangle(fw, 0, area.Width, area.Height))
+                    If Not isFixedRow Then clip = Rectangle.Intersect(clip, New Rectangle(0, fh, area.Width, area.Height))
+                    If clip.Width > 0 AndAlso clip.Height > 0 Then
+                        g.SetClip(clip)
+                        DrawCell(g, rs.Index, cs.Index, rc, texts(cs.Index), isFixedRow OrElse cs.Index < _cols.Fixed)
+                        g.ResetClip()
+                    End If
+                    i = j + 1
+                End While
+            Next
+            If _borderStyle <> Util.BaseControls.BorderStyleEnum.None Then ControlPaint.DrawBorder(g, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
+        End Sub
+
+        Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rc As Rectangle, text As String, isFixed As Boolean)
+            Dim col As Column = _cols(c)
+            Dim row As Row = If(r < _rows.Count, _rows(r), Nothing)
+            Dim rowStyle As CellStyle = If(row Is Nothing, Nothing, row.Style)
+            Dim back As Color, fore As Color
+            If isFixed Then
+                back = FirstColor(_styles.Fixed.BackColor, SystemColors.Control)
+                fore = FirstColor(_styles.Fixed.ForeColor, ForeColor)
+            ElseIf IsHighlighted(r, c) Then
+                back = FirstColor(_styles.Highlight.BackColor, SystemColors.Highlight)
+                fore = FirstColor(_styles.Highlight.ForeColor, If(_styles.Highlight.BackColor.IsEmpty, SystemColors.HighlightText, ForeColor))
+            Else
+                Dim alt As Color = If((r - _rows.Fixed) Mod 2 = 1, _styles.Alternate.BackColor, Color.Empty)
+                back = FirstColor(If(rowStyle Is Nothing, Color.Empty, rowStyle.BackColor), If(col.Style Is Nothing, Color.Empty, col.Style.BackColor), alt, _styles.Normal.BackColor, BackColor)
+                fore = FirstColor(If(rowStyle Is Nothing, Color.Empty, rowStyle.ForeColor), If(col.Style Is Nothing, Color.Empty, col.Style.ForeColor), _styles.Normal.ForeColor, ForeColor)
+            End If
+            Using b As New SolidBrush(back)
+                g.FillRectangle(b, rc)
+            End Using
+            g.DrawRectangle(If(isFixed, SystemPens.ControlDark, Pens.Gainsboro), rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
+            If r = _row AndAlso c = _col AndAlso Not isFixed AndAlso Focused Then ControlPaint.DrawFocusRectangle(g, Rectangle.Inflate(rc, -1, -1))
+            Dim inner As Rectangle = Rectangle.Inflate(rc, -2, -1)
+            Dim img As Image = Nothing
+            If row IsNot Nothing AndAlso row.Images.TryGetValue(col, img) AndAlso img IsNot Nothing Then
+                Dim s As Integer = Math.Min(inner.Height, img.Height)
+                Dim iw As Integer = CInt(img.Width * s / Math.Max(1, img.Height))
+                g.DrawImage(img, inner.X, inner.Y + (inner.Height - s) \ 2, iw, s)
+                inner = New Rectangle(inner.X + iw + 2, inner.Y, Math.Max(0, inner.Width - iw - 2), inner.Height)
+            End If
+            If IsCheckCell(r, c) Then
+                Dim s As Integer = Math.Min(13, inner.Height)
+                Dim st As ButtonState = If(GetCellCheck(r, c) = CheckEnum.Checked, ButtonState.Checked, ButtonState.Normal) Or ButtonState.Flat
+                ControlPaint.DrawCheckBox(g, inner.X + (inner.Width - s) \ 2, inner.Y + (inner.Height - s) \ 2, s, s, st)
+                Return
+            End If
+            If text.Trim = "" Then Return
+            Dim fnt As Font = Font
+            If isFixed AndAlso _styles.Fixed.Font IsNot Nothing Then fnt = _styles.Fixed.Font
+            If Not isFixed AndAlso _styles.Normal.Font IsNot Nothing Then fnt = _styles.Normal.Font
+            If Not isFixed AndAlso col.Style IsNot Nothing AndAlso col.Style.Font IsNot Nothing Then fnt = col.Style.Font
+            If rowStyle IsNot Nothing AndAlso rowStyle.Font IsNot Nothing Then fnt = rowStyle.Font
+            Dim align As TextAlignEnum = If(isFixed, col.TextAlignFixed, col.TextAlign)
+            Using f As StringFormat = FormatOf(align, IsNumeric(text)), b As New SolidBrush(fore)
+                If Not isFixed Then f.FormatFlags = StringFormatFlags.NoWrap
+                g.DrawString(text, fnt, b, inner, f)
+            End Using
+        End Sub
+
+        ' ---- keyboard and mouse ----
+
+        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+            Select Case keyData And Keys.KeyCode
+                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Tab, Keys.Enter, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
+                    Return True
+            End Select
+            Return MyBase.IsInputKey(keyData)
+        End Function
+
+        ''' <summary>Moves the current cell; with extend, the selection anchor stays.</summary>
+        Private Sub MoveTo(r As Integer, c As Integer, extend As Boolean)
+            FinishEditing(False)
+            r = Math.Max(_rows.Fixed, Math.Min(RowLimit - 1, r))
+            c = Math.Max(_cols.Fixed, Math.Min(_cols.Count - 1, c))
+            Dim anchor As Integer = _anchorRow
+            _row = r : _col = c
+            _anchorRow = If(extend AndAlso anchor >= _rows.Fixed AndAlso anchor < _rows.Count, anchor, r)
+            EnsureVisible() : Invalidate()
+        End Sub
+
+        Private Function NextShownRow(r As Integer, dir As Integer) As Integer
+            Dim n As Integer = r + dir
+            While n >= _rows.Fixed AndAlso n < RowLimit AndAlso Not RowShown(n) : n += dir : End While
+            Return If(n >= _rows.Fixed AndAlso n < RowLimit, n, r)
+        End Function
+
+        Private Function NextShownCol(c As Integer, dir As Integer) As Integer
+            Dim n As Integer = c + dir
+            While n >= _cols.Fixed AndAlso n < _cols.Count AndAlso Not _cols(n).Visible : n += dir : End While
+            Return If(n >= _cols.Fixed AndAlso n < _cols.Count, n, c)
+        End Function
+
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.Handled OrElse e.SuppressKeyPress Then Return
+            Dim page As Integer = RowsThatFit()
+            Select Case e.KeyCode
+                Case Keys.Up : MoveTo(NextShownRow(_row, -1), _col, e.Shift)
+                Case Keys.Down : MoveTo(NextShownRow(_row, 1), _col, e.Shift)
+                Case Keys.Left : MoveTo(_row, NextShownCol(_col, -1), e.Shift)
+                Case Keys.Right : MoveTo(_row, NextShownCol(_col, 1), e.Shift)
+                Case Keys.Tab : MoveTo(_row, NextShownCol(_col, If(e.Shift, -1, 1)), False)
+                Case Keys.PageUp : MoveTo(_row - page, _col, e.Shift)
+                Case Keys.PageDown : MoveTo(_row + page, _col, e.Shift)
+                Case Keys.Home : MoveTo(If(e.Control, _rows.Fixed, _row), _cols.Fixed, e.Shift)
+                Case Keys.End : MoveTo(If(e.Control, RowLimit - 1, _row), _cols.Count - 1, e.Shift)
+                Case Keys.F2, Keys.Enter
+                    If Not CanEdit(_row, _col) OrElse IsCheckCell(_row, _col) Then Return
+                    StartEditing(Nothing)
+                Case Keys.Space
+                    If Not IsCheckCell(_row, _col) OrElse Not CanEdit(_row, _col) Then Return
+                    ToggleCheck(_row, _col)
+                Case Keys.C
+                    If Not e.Control OrElse Not AutoClipboard Then Return
+                    CopySelection()
+                Case Keys.V
+                    If Not e.Control OrElse Not AutoClipboard Then Return
+                    PasteAtCursor()
+                Case Else : Return
+            End Select
+            e.Handled = True
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            If e.Handled OrElse Char.IsControl(e.KeyChar) OrElse IsCheckCell(_row, _col) Then Return
+            If CanEdit(_row, _col) Then
+                StartEditing(e.KeyChar.ToString)
+                e.Handled = True
+            End If
+        End Sub
+
+        Private Sub CopySelection()
+            Dim sel As CellRange = Selection
+            If Not sel.IsValid OrElse sel.r2 >= _rows.Count Then Return
+            Dim wholeRows As Boolean = SelectionMode = SelectionModeEnum.ListBox OrElse SelectionMode = SelectionModeEnum.Row
+            Dim c1 As Integer = If(wholeRows, _cols.Fixed, sel.c1), c2 As Integer = If(wholeRows, _cols.Count - 1, sel.c2)
+            Dim sb As New System.Text.StringBuilder
+            For r As Integer = sel.r1 To sel.r2
+                Dim rr As Integer = r
+                sb.AppendLine(String.Join(vbTab, Enumerable.Range(c1, c2 - c1 + 1).Select(Function(c) GetDataDisplay(rr, c))))
+            Next
+            Clipboard.SetText(sb.ToString)
+        End Sub
+
+        Private Sub PasteAtCursor()
+            If Not Clipboard.ContainsText OrElse _row < _rows.Fixed Then Return
+            Dim lines() As String = Clipboard.GetText.TrimEnd(ChrW(13), ChrW(10)).Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None)
+            For i As Integer = 0 To lines.Length - 1
+                Dim r As Integer = _row + i
+                If r >= _rows.Count Then Exit For
+                Dim cells() As String = lines(i).Split(ChrW(9))
+                For j As Integer = 0 To cells.Length - 1
+                    If _col + j < _cols.Count AndAlso CanEdit(r, _col + j) AndAlso SetData(r, _col + j, cells(j)) Then RaiseEvent AfterEdit(Me, New RowColEventArgs(r, _col + j))
+                Next
+            Next
+        End Sub
+
+        Private _resizeCol As Integer = -1, _resizeStart As Integer, _resizeWidth As Integer
+
+        Private Function ResizeColumnAt(p As Point) As Integer
+            If AllowResizing <> AllowResizingEnum.Columns AndAlso AllowResizing <> AllowResizingEnum.Both Then Return -1
+            If p.Y >= FixedHeight() Then Return -1
+            For Each s As Span In ColSpans()
+                If Math.Abs(p.X - (s.Pos + s.Size)) <= 3 Then Return s.Index
+            Next
+            Return -1
+        End Function
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            FinishEditing(False)
+            Focus()
+            Dim r, c As Integer
+            _resizeCol = If(e.Button = MouseButtons.Left, ResizeColumnAt(e.Location), -1)
+            If _resizeCol >= 0 Then
+                _resizeStart = e.X : _resizeWidth = _cols(_resizeCol).WidthDisplay
+            ElseIf HitTest(e.Location, r, c) AndAlso r >= _rows.Fixed AndAlso c >= _cols.Fixed Then
+                MoveTo(r, c, (ModifierKeys And Keys.Shift) <> 0)
+                If e.Button = MouseButtons.Left AndAlso IsCheckCell(r, c) AndAlso CanEdit(r, c) Then ToggleCheck(r, c)
+            End If
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If _resizeCol >= 0 AndAlso e.Button = MouseButtons.Left Then
+                _cols(_resizeCol).Width = Math.Max(4, _resizeWidth + e.X - _resizeStart)
+            Else
+                Cursor = If(ResizeColumnAt(e.Location) >= 0, Cursors.VSplit, Cursors.Default)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            _resizeCol = -1
+            MyBase.OnMouseUp(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            Dim r, c As Integer
+            If HitTest(e.Location, r, c) AndAlso r = _row AndAlso c = _col AndAlso CanEdit(r, c) AndAlso Not IsCheckCell(r, c) Then StartEditing(Nothing)
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+            If Not _vScroll.Visible Then Return
+            FinishEditing(False)
+            _vScroll.Value = Math.Max(0, Math.Min(_vScroll.Maximum - _vScroll.LargeChange + 1, _vScroll.Value - Math.Sign(e.Delta) * 3))
+        End Sub
+
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e) : Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            MyBase.OnLostFocus(e) : Invalidate()
+        End Sub
+
+        Private Sub ToggleCheck(r As Integer, c As Integer)
+            SetCellCheck(r, c, If(GetCellCheck(r, c) = CheckEnum.Checked, CheckEnum.Unchecked, CheckEnum.Checked))
+            RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
+        End Sub
+
+        ''' <summary>Puts the text box over the current cell, holding the typed text or the cell's text.</summary>
+        Private Sub StartEditing(typed As String)
+            If _row < 0 OrElse _col < 0 Then Return
+            EnsureVisible()
+            Dim rc As Rectangle = CellRect(_row, _col)
+            If rc.IsEmpty Then Return
+            _editRow = _row : _editCol = _col
+            _editor.Font = Font
+            _editor.Bounds = New Rectangle(rc.X + 2, rc.Y + Math.Max(1, (rc.Height - _editor.PreferredHeight) \ 2), Math.Max(10, rc.Width - 4), Math.Min(rc.Height - 2, _editor.PreferredHeight))
+            _editor.Text = If(typed, If(_row < _rows.Count, GetDataDisplay(_row, _col), ""))
+            _editor.Visible = True
+            _editor.Focus()
+            If typed Is Nothing Then _editor.SelectAll() Else _editor.SelectionStart = _editor.Text.Length
+        End Sub
+
+        ''' <summary>Ends editing; unless cancelled the text goes into the cell (adding the new row first).</summary>
         Private Sub FinishEditing(cancel As Boolean)
+            If _editRow < 0 Then Return
+            Dim r As Integer = _editRow, c As Integer = _editCol
+            _editRow = -1 : _editCol = -1
+            Dim hadFocus As Boolean = _editor.Focused
+            _editor.Visible = False
+            If hadFocus Then Focus()
+            Invalidate()
+            If cancel Then Return
+            Dim text As String = _editor.Text
+            If r >= _rows.Count Then
+                If text = "" Then Return
+                _rows.Add()
+                r = _rows.Count - 1
+                RaiseEvent AfterAddRow(Me, New RowColEventArgs(r, c))
+            ElseIf text = GetDataDisplay(r, c) Then
+                Return
+            End If
+            If SetData(r, c, If(text = "", Nothing, text)) Then RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
         End Sub
 
         Private Sub Editor_KeyDown(sender As Object, e As KeyEventArgs)
+            Select Case e.KeyCode
+                Case Keys.Escape : FinishEditing(True)
+                Case Keys.Enter, Keys.Down : MoveTo(NextShownRow(_row, 1), _col, False)
+                Case Keys.Up : MoveTo(NextShownRow(_row, -1), _col, False)
+                Case Keys.Tab : MoveTo(_row, NextShownCol(_col, If(e.Shift, -1, 1)), False)
+                Case Else : Return
+            End Select
+            e.Handled = True : e.SuppressKeyPress = True
         End Sub
     End Class
 

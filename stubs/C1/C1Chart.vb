@@ -501,6 +501,7 @@ Namespace C1.Win.C1Chart
     ''' <summary>A plain 2D chart control.</summary>
     Public Class C1Chart
         Inherits Control
+        Implements System.ComponentModel.ISupportInitialize
 
         Private _propBag As String = ""
         Private _borderStyle As BorderStyle = BorderStyle.None
@@ -533,6 +534,12 @@ Namespace C1.Win.C1Chart
                 _borderStyle = value : Invalidate()
             End Set
         End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            Invalidate()
+        End Sub
 
         ''' <summary>Series layout; see the format at the top of this file.</summary>
         Public Property PropBag As String

@@ -453,6 +453,7 @@ Namespace C1.Win.C1FlexGrid
     ''' <summary>A grid that keeps its cells in memory, draws them and lets the user edit them.</summary>
     Public Class C1FlexGrid
         Inherits Control
+        Implements ISupportInitialize
 
         Private ReadOnly _rows As RowCollection
         Private ReadOnly _cols As ColumnCollection
@@ -594,6 +595,15 @@ Namespace C1.Win.C1FlexGrid
             _row = row : _col = col : _anchorRow = row
             EnsureVisible()
             Invalidate()
+        End Sub
+
+        ''' <summary>Designer batch start: layout waits until EndInit.</summary>
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            _updating = True
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            _updating = False
+            Changed()
         End Sub
 
         ' ---- cells ----

@@ -282,6 +282,13 @@ Namespace C1.Win.C1InputPanel
     ''' <summary>A scrolling panel that lays out its input items in lines.</summary>
     Public Class C1InputPanel
         Inherits Panel
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            SuspendLayout()
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ResumeLayout(True)
+        End Sub
         Public ReadOnly Property Items As InputComponentCollection
         Public Sub New()
             Items = New InputComponentCollection(Me)

@@ -51,6 +51,11 @@ Namespace C1.Win.C1Ribbon
     ''' <summary>A status bar with a left and a right pane of items.</summary>
     Public Class C1StatusBar
         Inherits StatusStrip
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Private ReadOnly _spring As New ToolStripStatusLabel With {.Spring = True}
         Public ReadOnly Property LeftPaneItems As RibbonItemCollection
         Public ReadOnly Property RightPaneItems As RibbonItemCollection

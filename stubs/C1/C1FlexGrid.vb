@@ -3,7 +3,9 @@
 ' itself, keeps its cells in memory and lets the user type into them.
 '
 ' Rows and columns are indexed from 0; the first Rows.Fixed rows and Cols.Fixed columns are fixed
-' (header) cells. Row 0 of the fixed rows shows each column's Caption.
+' (header) cells. Row 0 of the fixed rows shows each column's Caption. With AllowAddNew the last row
+' is the add-new row: it counts in Rows.Count, and typing into it raises AfterAddRow and adds the
+' next one. CellChanged is raised whenever a cell is set, by typing or by code (SetData, Rows(i)(j)).
 '
 ' ColumnInfo string (set from a form's .resx, before or after Rows/Cols counts are set):
 '   "<ColsCount>,<FixedCols>,0,0,0,<DefaultRowHeight>,Columns:<index>{Name:"z";Caption:"Depth (m)";Width:60;Visible:False;AllowEditing:False;TextAlign:CenterCenter;DataType:System.Single;}<TAB><index>{...}<TAB>"
@@ -339,7 +341,7 @@ Namespace C1.Win.C1FlexGrid
                 Return List.Count
             End Get
             Set(value As Integer)
-                If value < 0 Then value = 0
+                value = Math.Max(Floor(), value)
                 While List.Count > value : List.RemoveAt(List.Count - 1) : End While
                 While List.Count < value : List.Add(MakeItem()) : End While
                 Grid.Changed()
@@ -350,9 +352,14 @@ Namespace C1.Win.C1FlexGrid
                 Return _fixed
             End Get
             Set(value As Integer)
-                _fixed = Math.Max(0, value) : Grid.Changed()
+                _fixed = Math.Max(0, value)
+                Count = List.Count
             End Set
         End Property
+        ''' <summary>The fewest items the collection may hold.</summary>
+        Protected Overridable Function Floor() As Integer
+            Return 0
+        End Function
         Protected Function MakeItem() As T
             Dim it As New T()
             it.Grid = Grid
@@ -383,11 +390,11 @@ Namespace C1.Win.C1FlexGrid
         End Function
         Public Sub Remove(index As Integer)
             List.RemoveAt(index)
-            Grid.Changed()
+            Me.Count = List.Count
         End Sub
         Public Sub RemoveRange(index As Integer, count As Integer)
             List.RemoveRange(index, count)
-            Grid.Changed()
+            Me.Count = List.Count
         End Sub
         Friend Sub Reorder(items As List(Of T))
             List.Clear() : List.AddRange(items)
@@ -405,6 +412,10 @@ Namespace C1.Win.C1FlexGrid
         Friend Sub New(grid As C1FlexGrid)
             MyBase.New(grid, 50, 17)
         End Sub
+        ''' <summary>With AllowAddNew the add-new row stays below the fixed rows.</summary>
+        Protected Overrides Function Floor() As Integer
+            Return If(Grid.AllowAddNew, Fixed + 1, 0)
+        End Function
     End Class
 
     Public Class ColumnCollection
@@ -472,7 +483,18 @@ Namespace C1.Win.C1FlexGrid
         Public Event AfterEdit(sender As Object, e As RowColEventArgs)
         Public Event AfterAddRow(sender As Object, e As RowColEventArgs)
 
+        ''' <summary>With AllowAddNew the last row is the add-new row: it counts in Rows.Count, is
+        ''' always kept below the fixed rows, and typing into it adds the next one.</summary>
         Public Property AllowAddNew As Boolean
+            Get
+                Return _allowAddNew
+            End Get
+            Set(value As Boolean)
+                _allowAddNew = value
+                _rows.Count = _rows.Count
+            End Set
+        End Property
+        Private _allowAddNew As Boolean
         Public Property AllowDelete As Boolean
         Public Property AllowEditing As Boolean = True
         Public Property AllowMerging As AllowMergingEnum
@@ -924,10 +946,9 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        ''' <summary>Rows the user can reach: the grid's rows plus the new-row line when AllowAddNew is on.</summary>
         Private ReadOnly Property RowLimit As Integer
             Get
-                Return _rows.Count + If(AllowAddNew, 1, 0)
+                Return _rows.Count
             End Get
         End Property
 
@@ -1381,24 +1402,25 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
             If cancel Then Return
             Dim text As String = _editor.Text
-            If r >= _rows.Count Then
-                If text = "" Then Return
+            If r >= _rows.Count OrElse text = GetDataDisplay(r, c) Then Return
+            If AllowAddNew AndAlso r = _rows.Count - 1 Then
+                ' Typing into the add-new row makes it a data row, and a new add-new row follows.
                 _rows.Add()
-                r = _rows.Count - 1
                 RaiseEvent AfterAddRow(Me, New RowColEventArgs(r, c))
-            ElseIf text = GetDataDisplay(r, c) Then
-                Return
             End If
             If SetData(r, c, If(text = "", Nothing, text)) Then RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
         End Sub
 
         Private Sub Editor_KeyDown(sender As Object, e As KeyEventArgs)
             Select Case e.KeyCode
-                Case Keys.Escape : FinishEditing(True)
+                Case Keys.Escape : FinishEditing(True) : e.Handled = True : e.SuppressKeyPress = True : Return
+                Case Keys.Enter, Keys.Down, Keys.Up, Keys.Tab : FinishEditing(False)
+                Case Else : Return
+            End Select
+            Select Case e.KeyCode
                 Case Keys.Enter, Keys.Down : MoveTo(NextShownRow(_row, 1), _col, False)
                 Case Keys.Up : MoveTo(NextShownRow(_row, -1), _col, False)
                 Case Keys.Tab : MoveTo(_row, NextShownCol(_col, If(e.Shift, -1, 1)), False)
-                Case Else : Return
             End Select
             e.Handled = True : e.SuppressKeyPress = True
         End Sub

@@ -135,6 +135,7 @@ Public Class SmartSync
     Public Enum enDatabaseType
         gINT_File = 1
         MS_Access_File = 2
+        LogPlot = 3
     End Enum
 
 #End Region

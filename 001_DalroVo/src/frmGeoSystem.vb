@@ -312,7 +312,7 @@ Public Class frmGeoSystem
             tmpLayer.FromDepth = Val(dgLayers.Rows(tmpI)(0)) * xFactor
             ' For the last layer the To cell is empty, so Val gives 0.
             tmpLayer.ToDepth = Val(dgLayers.Rows(tmpI)(1)) * xFactor
-            tmpLayer.Lithology = dgLayers.Rows(tmpI)(2)
+            tmpLayer.LithologyDescr = dgLayers.Rows(tmpI)(2)
             tmpLY.Add(tmpLayer)
         Next
 
@@ -332,7 +332,7 @@ Public Class frmGeoSystem
             tmpBH.GWT.Exists = False
         Else
             tmpBH.GWT.Exists = True
-            tmpBH.GWT.Level = Val(lblGWT.Tag) * xFactor
+            tmpBH.GWT.WaterDepth = Val(lblGWT.Tag) * xFactor
         End If
 
         'import borehole

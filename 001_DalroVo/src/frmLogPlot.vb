@@ -134,7 +134,7 @@ Public Class frmLogPlot
             bzLY = New stData_SoilLayer
             bzLY.FromDepth = Val(dgLayers.Rows(L)(0)) * xFactor
             bzLY.ToDepth = Val(dgLayers.Rows(L)(1)) * xFactor
-            bzLY.Lithology = dgLayers.Rows(L)(3)
+            bzLY.LithologyDescr = dgLayers.Rows(L)(3)
             tmpLY.Add(bzLY)
         Next
         'SPT data

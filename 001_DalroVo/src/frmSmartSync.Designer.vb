@@ -14,7 +14,7 @@ Partial Friend Class frmSmartSync
     Public ReturnAllBoreholes As Boolean
     Public DepthUnit As String
     Private MetricOutputUnits As Boolean
-    Friend _Zscale As Single
+    Friend _Zscale As Single = 1
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer

@@ -358,8 +358,8 @@ Partial Friend Class frmSmartSync
 
             ' The scale turns source depths into output units: metres to feet is 3.28084 and feet
             ' to metres is 0.3048, so a 10 m layer bottom becomes 32.81 ft. When source and output
-            ' units already match, neither branch runs and _Zscale keeps whatever value it already
-            ' had. blnGIS is checked last so that it overrides both conversions with 1.
+            ' units already match, neither branch runs and _Zscale keeps its value, 1 unless set
+            ' before. blnGIS is checked last so that it overrides both conversions with 1.
             If DepthUnit = "m" And MetricOutputUnits = False Then _Zscale = 3.28084
             If DepthUnit.Trim = "ft" And MetricOutputUnits = True Then _Zscale = 0.3048
             If blnGIS Then _Zscale = 1
@@ -411,9 +411,9 @@ Partial Friend Class frmSmartSync
                 bh.SPT = SPT
                 bh.SoilLayers = SoilLayers
                 bh.Coordinates = Coordinates
-                ' The total depth is the bottom of the last soil layer, scaled. For example, a 12
-                ' ft bottom with metric output gives 3.66 m.
-                If bh.SoilLayers.Count > 0 Then bh.TotalDepth = bh.SoilLayers(bh.SoilLayers.Count - 1).ToDepth * _Zscale
+                ' The total depth is the bottom of the last soil layer, already scaled. For example,
+                ' a 12 ft bottom with metric output gives 3.66 m.
+                If bh.SoilLayers.Count > 0 Then bh.TotalDepth = bh.SoilLayers(bh.SoilLayers.Count - 1).ToDepth
                 ' By now SelectedIndex equals i, so without ReturnAllBoreholes only the borehole
                 ' selected before the loop is kept. Boreholes whose TotalDepth is not above zero
                 ' are never added, and that includes any with no soil layers.

@@ -104,6 +104,7 @@ Partial Public Class SptForm
             If cmbSelectDepth.Items.Count = 0 Then ShowResults()
             Z = Val(SptGrid.GetData(cmbSelectDepth.SelectedIndex, "z")) * Input_Units
             N = Val(SptGrid.GetData(cmbSelectDepth.SelectedIndex, "n"))
+            Selected_Depth = Val(SptGrid.GetData(cmbSelectDepth.SelectedIndex, "z")) : Selected_N60 = Val(SptGrid.GetData(cmbSelectDepth.SelectedIndex, "n60"))
             ' A zero blow count stops the run before validation and before any result is built.
             If N = 0 Then
                 If cmbSelectDepth.SelectedIndex > 0 And Z > 0 Then MsgBox("SPT blow count at depth Z=" & Z & " is zero!", MsgBoxStyle.Exclamation)
@@ -260,6 +261,16 @@ Partial Public Class SptForm
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "DoCalculate")
         End Try
     End Function
+    ''' <summary>
+    ''' Lists the depths of SptGrid in cmbSelectDepth, item i for grid row i (item 0 is the
+    ''' header), and selects the grid's current row, or the first data row.
+    ''' </summary>
+    Private Sub ShowResults()
+        For r As Integer = 0 To SptGrid.Rows.Count - 1
+            cmbSelectDepth.Items.Add(CStr(SptGrid.GetData(r, "z")))
+        Next
+        If cmbSelectDepth.Items.Count > 1 Then cmbSelectDepth.SelectedIndex = Max(1, Min(SptGrid.Row, cmbSelectDepth.Items.Count - 1))
+    End Sub
     ''' <summary>
     ''' Indexes with no case return Nothing, so the header shows only the parameter name.
     ''' </summary>

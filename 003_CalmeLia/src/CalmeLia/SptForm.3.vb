@@ -111,7 +111,7 @@ Namespace CalmeLia
                             r.Y.Add(Val(dgCorrelations.Rows(i)("val")) - 0.008 * (dMaxVal - dMinVal))
                             r.Y1.Add(Val(dgCorrelations.Rows(i)("val")) + 0.008 * (dMaxVal - dMinVal))
                         Else
-                            If dgCorrelations.Rows(i)(1).ToString.Trim.StartsWith("~") And dgCorrelations.Rows(i)("val").ToString.Contains("E") = False Then
+                            If dgCorrelations.Rows(i)("val").ToString.Trim.StartsWith("~") And dgCorrelations.Rows(i)("val").ToString.Contains("E") = False Then
                                 Dim dMaxv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
                                 Dim dMinv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
                                 r.X.Add(j)
@@ -289,7 +289,7 @@ Namespace CalmeLia
             End With
         End Sub
 
-        Private Sub frmSPT_FormClosing(sender As Object, e As FormClosingEventArgs)
+        Private Sub frmSPT_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
             On Error Resume Next
             If blnForceExit Then Exit Sub
             ' Answering yes ends the whole application with End, not only this form. blnForceExit

@@ -198,7 +198,7 @@ Partial Public Class SptForm
 
     End Sub
 
-    Private Sub SptForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub SptForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
 
         Try

@@ -148,7 +148,7 @@ Partial Public Class SptForm
         End With
     End Sub
 
-    Private Sub frmSPT_HelpButtonClicked(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmSPT_HelpButtonClicked(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         If tabMain.SelectedIndex = 0 Then
             'variable data
             Show_JaldetiaHelp(Me, "160")
@@ -185,7 +185,7 @@ Partial Public Class SptForm
                 .Initialize_SmartSync("YOUR-SMARTSYNC-APP-ID")
                 ' Depth units follow the current unit system, so imported depths arrive in the
                 ' same units the grids use.
-                .Import_SmartSync(IIf(UnitsSystem = enUnitsSystem.Metric, enDepthUnits.Depth_Meters, enDepthUnits.Depth_Feet), "", False, False, False)
+                .Import_SmartSync(IIf(UnitsSystem = enUnitsSystem.Metric, enDepthUnits.m, enDepthUnits.ft), "", False, False, False)
                 If .UserConfirmed Then
                     myProject.JobTitle = .Data.ProjectTitle
                     myProject.Testhole = .Data.Boreholes(0).Title

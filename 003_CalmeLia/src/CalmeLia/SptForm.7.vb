@@ -80,6 +80,14 @@ Partial Public Class SptForm
 
     End Sub
 
+    ''' <summary>
+    ''' Trial mode opens the example shipped in "Sample Data" beside the program; the caller sets
+    ''' blnIsLoading around it.
+    ''' </summary>
+    Private Sub LoadExampleFile()
+        LoadingTheSPTfile(System.Windows.Forms.Application.StartupPath & "\Sample Data\Example.spt")
+    End Sub
+
     Private Sub LoadFromSPTobject(intActiveRow As Int32)
         Try
 
@@ -232,11 +240,11 @@ Partial Public Class SptForm
     End Sub
 
     Private Sub btnImport_gINT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport_gINT.Click, mnuImportgINT.Click
-        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.gINT, "")
+        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.gINT_File, "")
     End Sub
 
     Private Sub btnImportAccess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImportAccess.Click, mnuImportAccess.Click
-        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.Access, "")
+        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.MS_Access_File, "")
     End Sub
 
     Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click, btnOpen.Click
@@ -438,7 +446,7 @@ Partial Public Class SptForm
         System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath & "\user manuals\")
     End Sub
 
-    Private Sub ch_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles chParam.MouseDown, chSPT.MouseDown, chDepthCorrelation.MouseDown, chHist.MouseDown, chCN.MouseDown
+    Private Sub ch_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles chParam.MouseDown, SptChart.MouseDown, chDepthCorrelation.MouseDown, chHist.MouseDown, chCN.MouseDown
         ZoomSPTgraph(sender)
     End Sub
 

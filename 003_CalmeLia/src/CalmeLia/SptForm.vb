@@ -19,7 +19,7 @@ Partial Public Class SptForm
     Private Const SRCCOPY As Integer = 13369376 'Screen capture
 
     Private blnIsLoading As Boolean
-    Private _sptData As SptDocument
+    Private _sptData As New SptDocument
     ''' <summary>
     ''' Int16 caps this count at 32,767. Any total above that overflows.
     ''' </summary>

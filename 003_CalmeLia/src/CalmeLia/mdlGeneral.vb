@@ -11,6 +11,7 @@ Module mdlGeneral
     ''' types is unique and a single type can be tested with Mod.
     ''' </summary>
     Public Enum enSoilType
+        Undefined = 0
         Clay = 2
         Silt = 3
         Sand = 5
@@ -55,6 +56,9 @@ Module mdlGeneral
     Public UI_Language As String = "EN"
 
     Public myProject As New Project(False)
+
+    ''' <summary>The running main window, under the name the other forms use for it.</summary>
+    Public frmSPT As SptForm
 
     ''' <summary>
     ''' Each default applies only when the key has never been saved; Units and Duncan_Dr are stored

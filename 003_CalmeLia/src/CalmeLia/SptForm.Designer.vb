@@ -488,9 +488,9 @@ Partial Class SptForm
         Me.GroundWaterCheck.Text = "Groundwater level (m)"
         Me.chkWaterCorrection.Text = "Apply groundwater correction (N > 15)"
         Me.chkApplySoilType.Text = "Show only the correlations for the layer's soil type"
-        Me.BoreholeCombo.Items.AddRange(New C1.Win.C1InputPanel.InputComponent() {Me.InputOption2, Me.InputOption3, Me.InputOption4})
-        Me.SamplerCombo.Items.AddRange(New C1.Win.C1InputPanel.InputComponent() {Me.InputOption5, Me.InputOption6})
-        Me.OverburdenCombo.Items.AddRange(New C1.Win.C1InputPanel.InputComponent() {Me.InputOption1, Me.InputOption7, Me.InputOption8, Me.InputOption9, Me.InputOption10, Me.InputOption11, Me.InputOption12, Me.InputOption13, Me.InputOption14})
+        Me.BoreholeCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption2, Me.InputOption3, Me.InputOption4})
+        Me.SamplerCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption5, Me.InputOption6})
+        Me.OverburdenCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption1, Me.InputOption7, Me.InputOption8, Me.InputOption9, Me.InputOption10, Me.InputOption11, Me.InputOption12, Me.InputOption13, Me.InputOption14})
         Me.C1InputPanel1.Items.AddRange(New C1.Win.C1InputPanel.InputComponent() {Me.InputGroupHeader1, Me.FootingWidthLabel, Me.txtB, Me.FootingLengthLabel, Me.txtL, Me.FootingDepthLabel, Me.txtDf, Me.LoadLabel, Me.txtP, Me.InputLabel5, Me.txtFS, Me.lblPileD, Me.txtPileDia, Me.InputGroupHeader3, Me.chkCorrections, Me.InputLabel8, Me.txtER, Me.InputLabel9, Me.BoreholeCombo, Me.InputLabel10, Me.SamplerCombo, Me.InputLabel1, Me.OverburdenCombo, Me.InputGroupHeader5, Me.GroundWaterCheck, Me.txtGWT, Me.chkWaterCorrection, Me.InputSeparator2, Me.chkApplySoilType})
         Me.txtB.Text = "1"
         Me.txtL.Text = "1"

@@ -329,11 +329,11 @@ Public Class frmWildcat
     End Sub
 
     Private Sub btnImport_gINT_Click(sender As Object, e As EventArgs) Handles btnImport_gINT.Click
-        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.gINT, "")
+        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.gINT_File, "")
     End Sub
 
     Private Sub btnImportAccess_Click(sender As Object, e As EventArgs) Handles btnImportAccess.Click
-        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.ms_access, "")
+        SmartSync_Click(DalroVo.SmartSync.enDatabaseType.MS_Access_File, "")
     End Sub
 
     Private Sub SmartSync_Click(smartFileType As DalroVo.SmartSync.enDatabaseType, Optional strFilename_3rdParty As String = "")
@@ -342,7 +342,7 @@ Public Class frmWildcat
             Dim SynchedData As New DalroVo.SmartSync
             With SynchedData
                 .Initialize_SmartSync("<SMARTSYNC-LICENSE-KEY>")
-                .Import_SmartSync(DalroVo.SmartSync.enDepthUnits.meter, "", False, CBool(smartFileType), False)
+                .Import_SmartSync(DalroVo.SmartSync.enDepthUnits.m, "", False, CBool(smartFileType), False)
                 ' If the user cancels the import, nothing in the project or grid changes.
                 If Not (.UserConfirmed) Then Return
 

@@ -235,7 +235,7 @@ Partial Class frmDCP
         Me.lnkQ.Image = Global.My.Resources.Resources.Information
         Me.lnkQ.Name = "lnkQ"
         Me.lnkQ.TabStop = True
-        Me.lnkQ.UseCompatibleTextRendering = True
+        Me.lnkQ.UseCompatibleTextRendering = False
         '
         'frmDCP
         '

@@ -1,0 +1,203 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports CalmeLia
+
+' The bearing capacity, DCP, Wildcat, options, print manager, statistics and report preview screens,
+' each driven through its own code without a message box.
+Public Class ScreensTests
+
+    Private Shared ReadOnly SampleDCP As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample Data", "DCP_Data.txt")
+
+    <Fact>
+    Public Sub Bearing_FillsQaTableForFiveWidths()
+        Settlement.SPTdata.Clear()
+        For z As Integer = 1 To 10
+            Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10 + z, 12 + z, z))
+        Next
+        Dim soil As New clsSoilMedia
+        soil.AddLayer(20, 19, "Sand", 0.5, 1)
+        Using f As New frmBearing
+            ' B1 = 1, B2 = 3 and L/B = 1 come with the screen; D = 1.5 m, Df = 1 m, FS = 3
+            f.LoadData(soil, 1.5, 1, 3)
+            Assert.Equal("B=1 m" & vbCrLf & "L=1 m", f.dgData.GetData(0, 1))
+            Assert.Equal("B=3 m" & vbCrLf & "L=3 m", f.dgData.GetData(0, 5))
+            Assert.Equal("Peck et al., 1974", f.dgData.GetData(5, 0))
+            ' N1(60) from 1.5 to 2.5 m is 14; Peck: 10.6 * 14 = 148
+            Assert.Equal(14.0, CDbl(f.dgData.GetData(7, 1)))
+            Assert.Equal(148.0, CDbl(f.dgData.GetData(5, 1)))
+            ' Parry does not apply while D > B: a blank cell for B = 1, a value from B = 1.5
+            Assert.Equal("", f.dgData.GetData(4, 1))
+            Assert.True(CDbl(f.dgData.GetData(4, 2)) > 0)
+            Assert.Equal(5, f.chQall.ChartGroups(0).ChartData.SeriesList(0).X.Length)
+
+            ' equal widths give a single column instead of a loop that never moves
+            f.Show()
+            f.txtB1.Text = "2" : f.txtB2.Text = "2"
+            f.dgData.Rows.Count = 1
+            f.btnCalc.PerformClick()
+            Assert.Equal("B=2 m" & vbCrLf & "L=2 m", f.dgData.GetData(0, 1))
+            Assert.NotNull(f.dgData.GetData(1, 1))
+            Assert.Null(f.dgData.GetData(1, 2))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DCP_BlowsGiveN60AndCorrectedN160()
+        Using f As New frmDCP
+            f.cmbCn.SelectedIndex = 0
+            ImportFromTextFile(f.dgData, SampleDCP)
+            Assert.Equal(12, f.dgData.Rows.Count)
+            ' 1.8 m, 14 blows, class A: N60 = 0.3875 * 14 + 4.125 = 9.55; CN = sqrt(100 / 32.4) = 1.76
+            Assert.Equal("A- Virgin Piedmont soil", f.dgData.GetData(6, 2))
+            Assert.Equal(10.0, CDbl(f.dgData.GetData(6, "n60")))
+            Assert.Equal(1.76, CDbl(f.dgData.GetData(6, "cn")))
+            Assert.Equal(17.0, CDbl(f.dgData.GetData(6, "n160")))
+            Assert.Contains(" / ", CStr(f.dgData.GetData(6, "cons")))
+            Assert.Equal(10, f.chSPT.ChartGroups(0).ChartData.SeriesList(1).X.Length)
+            ' the last method is no correction: CN = 1 and N1(60) = N60 on every row
+            f.cmbCn.SelectedIndex = f.cmbCn.Items.Count - 1
+            Assert.Equal(1.0, CDbl(f.dgData.GetData(6, "cn")))
+            Assert.Equal(10.0, CDbl(f.dgData.GetData(6, "n160")))
+            ' a class letter typed in is written out in full
+            f.dgData.SetData(7, 2, "B")
+            Assert.Equal("B- 95% compacted soil", f.dgData.GetData(7, 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Wildcat_BlowsGiveQdN60AndN160()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "Depth, Nd" & vbLf & "0.5,10" & vbLf & "1.5,20" & vbLf)
+        Try
+            Using f As New frmWildcat
+                ImportFromTextFile(f.dgData, file)
+                f.cmbCn.SelectedIndex = 0
+                ' 0.5 m: alpha 4.433, qd = 44.33 shown as 4.35 MPa, N60 = 0.286 * 44.33 = 13, CN held at 2
+                Assert.Equal(4.43, CDbl(f.dgData.GetData(2, "alpha")))
+                Assert.Equal(4.35, CDbl(f.dgData.GetData(2, "qd")))
+                Assert.Equal(13.0, CDbl(f.dgData.GetData(2, "n60")))
+                Assert.Equal(26.0, CDbl(f.dgData.GetData(2, "n160")))
+                ' the last reading, just above the add-new row, is worked out too
+                Assert.Equal(3.86, CDbl(f.dgData.GetData(3, "alpha")))
+                Assert.Equal(22.0, CDbl(f.dgData.GetData(3, "n60")))
+                Assert.Equal(1.92, CDbl(f.dgData.GetData(3, "cn")))
+                Assert.Equal(42.0, CDbl(f.dgData.GetData(3, "n160")))
+                Assert.Equal(2, f.chSPT.ChartGroups(0).ChartData.SeriesList(1).X.Length)
+                Assert.Equal(2, f.chQd.ChartGroups(0).ChartData.SeriesList(0).X.Length)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Options_SavedAndReadBack()
+        Dim keys() As String = {"AutoValid_Dr", "Duncan_Dr", "UIculture", "AutoValid_Fi", "AutoValid_Cn", "AutoValid_CSR", "AutoRound_BPT", "ShowHelpButton", "Units"}
+        Dim before As String() = keys.Select(Function(k) GetSetting(SoftwareName, "Options", k, "-")).ToArray
+        Try
+            Using f As New frmOptions
+                f.Show()
+                f.chkDr.Checked = False
+                f.cmbDr.SelectedIndex = 1
+                f.btnSave.PerformClick()
+            End Using
+            Assert.Equal("False", GetSetting(SoftwareName, "Options", "AutoValid_Dr"))
+            Assert.False(blnOpt_AutoDr)
+            Assert.Equal(RelativeDensity.RelativeDensityMethod.Meyerhof1957, Duncan_DrMethod)
+            Using f As New frmOptions
+                f.Show()
+                Assert.False(f.chkDr.Checked)
+                Assert.Equal(1, f.cmbDr.SelectedIndex)
+                Assert.True(f.rbMetric.Checked)
+                f.Close()
+            End Using
+        Finally
+            For i As Integer = 0 To keys.Length - 1
+                If before(i) = "-" Then
+                    Try : DeleteSetting(SoftwareName, "Options", keys(i)) : Catch : End Try
+                Else
+                    SaveSetting(SoftwareName, "Options", keys(i), before(i))
+                End If
+            Next
+            LoadPreferences()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PrintManager_CollectsCheckedPages()
+        Using f As New frmPrintManager
+            f.lstSingleDepth.Items.AddRange({"Relative density", "Friction angle", "Undrained shear strength"})
+            f.lstSingleDepth.SetItemChecked(0, True)
+            f.lstSingleDepth.SetItemChecked(2, True)
+            f.lstDepthCorrelations.Items.AddRange({"Method A", "Method B"})
+            f.lstDepthCorrelations.SetItemChecked(1, True)
+            f.Show()
+            f.btnPrint.PerformClick()
+            Assert.True(f.blnConfirmed)
+            Assert.True(f._blnPrintInputData)
+            Assert.Equal("0-2", f.SingleChoices)
+            Assert.Equal("1", f.DepthChoices)
+        End Using
+        ' nothing checked for the single depth: that part is switched off
+        Using f As New frmPrintManager
+            f.lstSingleDepth.Items.Add("Relative density")
+            f.Show()
+            f.btnPrint.PerformClick()
+            Assert.Equal("", f.SingleChoices)
+            Assert.False(f.chkSingleDepth.Checked)
+            Assert.False(f.lstSingleDepth.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Statistics_TitleNamesTheView()
+        Using f As New frmStatistics
+            f.strDepth = "Depth (m)=2.5"
+            f.Show()
+            Assert.Equal("CalmeLia - Statistical report for Depth (m)=2.5", f.Text)
+            f.Close()
+        End Using
+        Using f As New frmStatistics
+            f.IsDepthCorr = True
+            f.Show()
+            Assert.Equal("CalmeLia - Correlation with depth", f.Text)
+            f.Close()
+        End Using
+    End Sub
+
+    ' Mono renders print pages only for an installed printer, so the page is drawn by raising the
+    ' document's PrintPage with a bitmap's graphics, as a print controller does.
+    <Fact>
+    Public Sub Preview_DrawsDCPLogPages()
+        Using dcp As New frmDCP, f As New frmPreview
+            dcp.cmbCn.SelectedIndex = 0
+            ImportFromTextFile(dcp.dgData, SampleDCP)
+            f.IsDCP = True
+            f.dgDCP = dcp.dgData
+            f.DCPLogDepth = 1
+            f.DCP_NChartMax = 30
+            Dim more As New List(Of Boolean)
+            Dim inked As Integer
+            ' readings reach 3 m, so 1 m pages give three pages
+            For p As Integer = 1 To 3
+                Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
+                    GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
+                    more.Add(e.HasMorePages)
+                    If p = 1 Then
+                        For x As Integer = 0 To bmp.Width - 1 Step 5
+                            For y As Integer = 0 To bmp.Height - 1 Step 5
+                                If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then inked += 1
+                            Next
+                        Next
+                    End If
+                End Using
+            Next
+            Assert.Equal({True, True, False}, more.ToArray)
+            Assert.True(inked > 500)
+        End Using
+    End Sub
+
+End Class

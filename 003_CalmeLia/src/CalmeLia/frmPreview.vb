@@ -141,8 +141,8 @@ Public Class frmPreview
                     ' _param_4 to _param_7. Indices past the last file are skipped because their
                     ' params image does not exist.
                     _IndexCorr = (_n_corrCHpage - 1) * 4 + _CNC - 1
-                    Dim PathParams As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\print\_param_" & _IndexCorr & ".png"
-                    Dim PathStats As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\print\_stat_" & _IndexCorr & ".png"
+                    Dim PathParams As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/_param_" & _IndexCorr & ".png"
+                    Dim PathStats As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/_stat_" & _IndexCorr & ".png"
                     Loc1 = New Point(e.MarginBounds.Left + (e.MarginBounds.Width / 4) * (_CNC - 1), e.MarginBounds.Top)
                     ' Params images fill the top half of each quarter-width column, and stats
                     ' images start at its vertical midpoint.
@@ -234,7 +234,7 @@ DrawDepthCorrection:
                 e.Graphics.DrawImage(SPTimage, New RectangleF(New PointF(e.MarginBounds.Left + RectSz.Width, e.MarginBounds.Top + e.MarginBounds.Height * 0.35), New SizeF(e.MarginBounds.Width * 0.2, e.MarginBounds.Height * 0.6)))
                 e.Graphics.DrawImage(CNimage, New RectangleF(New PointF(e.MarginBounds.Left + RectSz.Width * 1.5, e.MarginBounds.Top + e.MarginBounds.Height * 0.35), New SizeF(e.MarginBounds.Width * 0.2, e.MarginBounds.Height * 0.6)))
                 ' Image.FromFile throws if the stratigraphy bitmap is not in the print folder.
-                e.Graphics.DrawImage(Image.FromFile(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\print\_stratigraphy.bmp"), New RectangleF(New PointF(e.MarginBounds.Left + RectSz.Width * 2.0, e.MarginBounds.Top + e.MarginBounds.Height * 0.35), New SizeF(e.MarginBounds.Width * 0.17, e.MarginBounds.Height * 0.6)))
+                e.Graphics.DrawImage(Image.FromFile(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/_stratigraphy.bmp"), New RectangleF(New PointF(e.MarginBounds.Left + RectSz.Width * 2.0, e.MarginBounds.Top + e.MarginBounds.Height * 0.35), New SizeF(e.MarginBounds.Width * 0.17, e.MarginBounds.Height * 0.6)))
 
                 m_PageNum += 1
                 Exit Sub
@@ -448,7 +448,7 @@ DrawDepthCorrection:
                     ' image becomes 38 wide at 19 px rows. When there is no such file, the text is
                     ' printed instead.
                     If j = varColsX.Length - 2 And Not IsHeader Then
-                        Dim path As String = Application.StartupPath & "\EQ\" & stm & ".png"
+                        Dim path As String = Application.StartupPath & "/EQ/" & stm & ".png"
                         If IO.File.Exists(path) Then
                             g.DrawImage(Image.FromFile(path), varColsX(j), sngY, Image.FromFile(path).Width * sngRowHeight / Image.FromFile(path).Height, sngRowHeight)
                         Else

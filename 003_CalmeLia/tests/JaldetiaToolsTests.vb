@@ -12,6 +12,7 @@ Public Class JaldetiaToolsTests
 
     <Fact>
     Public Sub History_IsNewestFirst_WithoutDuplicates_AndKeptForANewProject()
+        Dim saved As String = Project.HistoryFolder
         Project.HistoryFolder = TempPath("")
         Dim p As New Project(False)
         p.AddToHistory("CalmeLiaTest", "C:\jobs\a.spt")
@@ -26,6 +27,7 @@ Public Class JaldetiaToolsTests
         Assert.Equal({"C:\jobs\b.spt"}, p.GetHistory("CalmeLiaTest"))
         Assert.Empty(p.GetHistory("OtherProgram"))
         Directory.Delete(Project.HistoryFolder, True)
+        Project.HistoryFolder = saved
     End Sub
 
     Private Shared Function WriteWorkbook(ParamArray rows As Object()()) As String

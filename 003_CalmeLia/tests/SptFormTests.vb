@@ -7,6 +7,8 @@ Public Class SptFormTests
     ' the correlations for its first depth.
     <Fact>
     Public Sub Start_OpensTrialModeWithTheExampleCalculated()
+        ' Units chosen beforehand, so the first-run question (a modal window) does not come up.
+        SaveSetting("CalmeLia", "Options", "Units", "1")
         Using frm As New SptForm()
             frm.Show()
             Assert.True(IsTrialVersion)

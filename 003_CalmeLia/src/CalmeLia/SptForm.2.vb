@@ -267,7 +267,7 @@ Partial Public Class SptForm
     ''' </summary>
     Private Sub ShowResults()
         For r As Integer = 0 To SptGrid.Rows.Count - 1
-            cmbSelectDepth.Items.Add(CStr(SptGrid.GetData(r, "z")))
+            cmbSelectDepth.Items.Add(SptGrid.GetData(r, "z") & "")
         Next
         If cmbSelectDepth.Items.Count > 1 Then cmbSelectDepth.SelectedIndex = Max(1, Min(SptGrid.Row, cmbSelectDepth.Items.Count - 1))
     End Sub
@@ -338,9 +338,10 @@ Partial Public Class SptForm
                     If a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim <> "" Then
                         Try
                             ' The flag image is loaded from worldflags\<name>.png under the
-                            ' startup folder. A load failure shows a message for that row, and
-                            ' filling continues.
-                            dgCorrelations.SetCellImage(r, 2, Image.FromFile(Application.StartupPath & "\worldflags\" & a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim & ".png"))
+                            ' startup folder (the picture reader takes no "\" on Linux, hence the
+                            ' Replace). A load failure shows a message for that row, and filling
+                            ' continues.
+                            dgCorrelations.SetCellImage(r, 2, Image.FromFile((Application.StartupPath & "\worldflags\" & a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim & ".png").Replace("\"c, IO.Path.DirectorySeparatorChar)))
                             Debug.Print("flag: " & a(r - 1).ToString.Split(New Char() {Chr(9)})(5))
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Flag")

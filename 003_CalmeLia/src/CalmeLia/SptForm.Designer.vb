@@ -424,10 +424,16 @@ Partial Class SptForm
         Me.dgCorrelations.Cols("shw").DataType = GetType(Boolean)
         Me.dgMethods.Cols("shw").DataType = GetType(Boolean)
         Me.dgStatistics.AllowEditing = False
+        Me.dgCorrelations.Cols("shw").Width = 24
+        Me.dgCorrelations.Cols("src").Width = 220
+        Me.dgCorrelations.Cols("flag").Width = 24
+        Me.dgCorrelations.Cols("ref").Width = 200
+        Me.dgMethods.Cols("shw").Width = 24
         Me.chHist.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
         '
         'tabInput
         '
+        Me.tabInput.Size = New Size(1282, 578)
         Place(Me.Label8, Me.tabInput, 8, 8, 430, 18, "Soil layers (from existing grade)")
         Place(Me.dgSoil, Me.tabInput, 8, 28, 430, 190)
         Place(Me.btnImportSoil, Me.tabInput, 8, 222, 100, 24, "Import...")
@@ -449,10 +455,6 @@ Partial Class SptForm
         Place(Me.btnStep2, Me.tabInput, 1172, 556, 100, 24, "Step 2")
         Me.btnStep1.Visible = False
         Me.btnStep2.Visible = False
-        Me.SptGrid.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom
-        Me.btnImportSPT.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
-        Me.btnDelRowSPT.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
-        Me.btnClear2.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
         Me.tabInput.Text = "Input Data"
         '
         'C1InputPanel1
@@ -486,8 +488,8 @@ Partial Class SptForm
         Me.InputOption14.Text = "Gibbs and Holtz (1957)"
         Me.InputGroupHeader5.Text = "Groundwater"
         Me.GroundWaterCheck.Text = "Groundwater level (m)"
-        Me.chkWaterCorrection.Text = "Apply groundwater correction (N > 15)"
-        Me.chkApplySoilType.Text = "Show only the correlations for the layer's soil type"
+        Me.chkWaterCorrection.Text = "Correct N > 15 below water"
+        Me.chkApplySoilType.Text = "Filter by the layer's soil type"
         Me.BoreholeCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption2, Me.InputOption3, Me.InputOption4})
         Me.SamplerCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption5, Me.InputOption6})
         Me.OverburdenCombo.Items.AddRange(New C1.Win.C1InputPanel.InputOption() {Me.InputOption1, Me.InputOption7, Me.InputOption8, Me.InputOption9, Me.InputOption10, Me.InputOption11, Me.InputOption12, Me.InputOption13, Me.InputOption14})
@@ -505,6 +507,7 @@ Partial Class SptForm
         '
         'tabResults
         '
+        Me.tabResults.Size = New Size(1282, 578)
         Me.cmbSoilParameter.DropDownStyle = ComboBoxStyle.DropDownList
         Me.cmbSoilParameter.Items.AddRange(New Object() {"Overburden correction CN", "Other SPT corrections", "Consistency", "Young's modulus Es", "Friction angle Phi", "Relative density Dr", "Undrained shear strength Su", "Shear wave velocity Vs", "Shear modulus Gmax", "Liquefaction CSR", "Becker penetration test BPT", "Pressuremeter PMT", "Pile bearing capacity", "Allowable bearing capacity qa", "Settlement", "Miscellaneous", "CBR"})
         Me.cmbSelectDepth.DropDownStyle = ComboBoxStyle.DropDownList
@@ -527,8 +530,6 @@ Partial Class SptForm
         Place(Me.lblTip, Me.tabResults, 776, 508, 496, 40)
         Me.prgProgress.Visible = False
         Me.lblTip.Visible = False
-        Me.dgCorrelations.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom
-        Me.chParam.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Right
         Me.tabResults.Text = "Results"
         Me.tabMain.TabPages.AddRange(New TabPage() {Me.tabInput, Me.tabResults})
         Me.tabMain.Dock = DockStyle.Fill
@@ -543,6 +544,7 @@ Partial Class SptForm
         Me.TabPage2.Text = "Statistics"
         Me.tabParameters.TabPages.AddRange(New TabPage() {Me.ch_tab_2, Me.TabPage2})
         Me.tabParameters.Visible = False
+        Me.TabPage1.Size = New Size(954, 578)
         Place(Me.Label21, Me.TabPage1, 8, 8, 230, 18, "Parameter")
         Place(Me.lstDepthParameter, Me.TabPage1, 8, 28, 230, 240)
         Place(Me.Label22, Me.TabPage1, 8, 274, 230, 18, "Methods")
@@ -555,7 +557,6 @@ Partial Class SptForm
         Place(Me.chDepthCorrelation, Me.TabPage1, 246, 28, 700, 520)
         Me.btnCompare.Visible = False
         Me.chkCrossLegend.Checked = True
-        Me.dgMethods.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom
         Me.chDepthCorrelation.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Right
         Me.TabPage1.Text = "Correlation with Depth"
         Me.tabDepthCorr.TabPages.Add(Me.TabPage1)

@@ -1,16 +1,37 @@
 Imports CalmeLia
+Imports System.Windows.Forms
 
 Public Class SptFormTests
+    Implements IDisposable
 
-    ' The start as My.MyApplication does it: the main window is created and shown. The licence
-    ' stand-in refuses, so the window runs in trial mode, loads the shipped example and calculates
-    ' the correlations for its first depth.
+    ' Windows other than the main one (message boxes, file dialogs) that came up during a test. A
+    ' timer closes them, so that the test fails on them instead of waiting for a click.
+    Private ReadOnly otherWindows As New List(Of String)
+    Private watchdog As Timer
+
+    ' Creates the main window as My.MyApplication does, with the units chosen beforehand so that
+    ' the first-run question does not come up, and shows it (its Load runs).
+    Private Function StartMainWindow() As SptForm
+        SaveSetting("CalmeLia", "Options", "Units", "1")
+        watchdog = New Timer With {.Interval = 3000}
+        AddHandler watchdog.Tick, Sub()
+                                      For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f IsNot SptForm).ToList()
+                                          otherWindows.Add(w.GetType().Name)
+                                          w.Close()
+                                      Next
+                                  End Sub
+        watchdog.Start()
+        Dim frm As New SptForm()
+        frm.Show()
+        Return frm
+    End Function
+
+    ' The licence stand-in refuses, so the window runs in trial mode, loads the shipped example
+    ' and calculates the correlations of its first depth.
     <Fact>
     Public Sub Start_OpensTrialModeWithTheExampleCalculated()
-        ' Units chosen beforehand, so the first-run question (a modal window) does not come up.
-        SaveSetting("CalmeLia", "Options", "Units", "1")
-        Using frm As New SptForm()
-            frm.Show()
+        Using frm As SptForm = StartMainWindow()
+            Assert.Empty(otherWindows)
             Assert.True(IsTrialVersion)
             Assert.Same(frm, frmSPT)
             Assert.EndsWith("Example.spt", frm.lblFilename.Text)
@@ -18,8 +39,23 @@ Public Class SptFormTests
             Assert.NotNull(frm.SptGrid.GetData(1, "n60"))
             Assert.True(frm.dgCorrelations.Rows.Count > 1)
             Assert.False(String.IsNullOrEmpty(CStr(frm.dgCorrelations.GetData(1, "val"))))
-            frm.Close()
         End Using
+    End Sub
+
+    ' File > Open in trial mode shows the program's refusal (a message box, no file dialog) and
+    ' keeps the example.
+    <Fact>
+    Public Sub Open_IsRefusedInTrialMode()
+        Using frm As SptForm = StartMainWindow()
+            Dim loaded As String = frm.lblFilename.Text
+            frm.mnuOpen.PerformClick()
+            Assert.Equal({"MessageBoxForm"}, otherWindows)
+            Assert.Equal(loaded, frm.lblFilename.Text)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If watchdog IsNot Nothing Then watchdog.Dispose()
     End Sub
 
 End Class

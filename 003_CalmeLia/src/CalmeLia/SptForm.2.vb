@@ -337,11 +337,11 @@ Partial Public Class SptForm
                     .Item("var") = a(r - 1).ToString.Split(New Char() {Chr(9)})(4)
                     If a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim <> "" Then
                         Try
-                            ' The flag image is loaded from worldflags\<name>.png under the
-                            ' startup folder (the picture reader takes no "\" on Linux, hence the
+                            ' The flag image is loaded from worldflags\<name>.png beside the
+                            ' program (the picture reader takes no "\" on Linux, hence the
                             ' Replace). A load failure shows a message for that row, and filling
                             ' continues.
-                            dgCorrelations.SetCellImage(r, 2, Image.FromFile((Application.StartupPath & "\worldflags\" & a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim & ".png").Replace("\"c, IO.Path.DirectorySeparatorChar)))
+                            dgCorrelations.SetCellImage(r, 2, Image.FromFile((My.Application.Info.DirectoryPath & "\worldflags\" & a(r - 1).ToString.Split(New Char() {Chr(9)})(5).Trim & ".png").Replace("\"c, IO.Path.DirectorySeparatorChar)))
                             Debug.Print("flag: " & a(r - 1).ToString.Split(New Char() {Chr(9)})(5))
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Flag")

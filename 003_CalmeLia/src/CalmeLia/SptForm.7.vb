@@ -85,7 +85,7 @@ Partial Public Class SptForm
     ''' blnIsLoading around it.
     ''' </summary>
     Private Sub LoadExampleFile()
-        LoadingTheSPTfile(System.Windows.Forms.Application.StartupPath & "\Sample Data\Example.spt")
+        LoadingTheSPTfile(My.Application.Info.DirectoryPath & "\Sample Data\Example.spt")
     End Sub
 
     Private Sub LoadFromSPTobject(intActiveRow As Int32)

@@ -126,6 +126,8 @@ Partial Public Class SptForm
                 ' document are cleared before refilling.
                 dgSoil.Rows.Count = 1
                 SptGrid.Rows.Count = 1
+                ' The depth list is rebuilt from the new rows by the next calculation (ShowResults).
+                cmbSelectDepth.Items.Clear()
 
                 ' Rows are split on "|" and cells on ",", matching the format written by
                 ' getStringFromGrid.

@@ -8,7 +8,7 @@ Imports DalroVo.SmartSync
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class SmartSyncTests
-    Implements IDisposable
+    Inherits FormTestBase
 
     ' A "gINT file": SQLite holding the gINT tables and fields that the import's SQL names. {0} is
     ' the project's depth unit.
@@ -31,23 +31,8 @@ Public Class SmartSyncTests
         "CREATE TABLE SPT (BoreholeID TEXT, Depth REAL, Blows TEXT);" &
         "INSERT INTO SPT VALUES ('A-1', 1, '12/0.3'), ('A-1', 3, '50/0.1'), ('A-1', 4, '70/0.3');"
 
-    ' Texts of the message boxes the library showed; each box is closed as soon as it is up.
-    Private ReadOnly Messages As New List(Of String)
-    Private WithEvents tmrBoxes As New Timer With {.Interval = 50, .Enabled = True}
-    Private ReadOnly Files As New List(Of String)
-
-    Private Sub tmrBoxes_Tick(sender As Object, e As EventArgs) Handles tmrBoxes.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If f.GetType.Name = "MessageBoxForm" Then
-                Messages.Add(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                f.Close()
-            End If
-        Next
-    End Sub
-
     Private Function MakeDb(sql As String, ext As String) As String
-        Dim f As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ext)
-        Files.Add(f)
+        Dim f As String = NewFile(ext)
         Using c As New SqliteConnection("Data Source=" & f)
             c.Open()
             Using cmd As New SqliteCommand(sql, c)
@@ -184,14 +169,8 @@ Public Class SmartSyncTests
         Assert.StartsWith("Cannot connect to database: ", Messages.Single)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        tmrBoxes.Dispose()
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Dispose()
-        Next
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         General.gINTcnn.Close()
-        For Each f In Files
-            File.Delete(f)
-        Next
     End Sub
 End Class

@@ -152,6 +152,23 @@ Public Class SmartSyncTests
     End Sub
 
     <Fact>
+    Public Sub A_saved_mapping_file_brings_back_the_choices()
+        Dim db As String = MakeDb(String.Format(GINT, "ft"), ".gpj"), map As String = NewFile(".ini")
+        Dim frm = OpenForm(db, True)
+        frm.cmbGroundwater_Table.Text = "POINT" : frm.cmbWaterLevel.Text = "Water_Depth"
+        frm.lstBlows.SetItemChecked(2, True)
+        frm.chkRefusalBlows.Checked = True
+        ' What Save mapping and Load mapping do once the user has named the file.
+        GetType(frmSmartSync).GetMethod("SaveMySettings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {map})
+        frm.Close()
+        frm = OpenForm(db, True)
+        GetType(frmSmartSync).GetMethod("LoadMySettings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {map})
+        Assert.Equal("Water_Depth", frm.cmbWaterLevel.Text)
+        Assert.Equal({"Blows_3"}, frm.lstBlows.CheckedItems.Cast(Of String))
+        Assert.True(frm.chkRefusalBlows.Checked)
+    End Sub
+
+    <Fact>
     Public Sub Import_SmartSync_refuses_without_the_licence()
         Dim sync As New SmartSync
         sync.Initialize_SmartSync("<SMARTSYNC-LICENSE-KEY>")

@@ -8,7 +8,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Friend Class OleDbConnection
-        Implements IDisposable
 
         Public ConnectionString As String = ""
         Friend Sqlite As SqliteConnection
@@ -52,10 +51,6 @@ Namespace Global.System.Data.OleDb
             End Using
             Return dt
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
     Friend Class OleDbParameterCollection
@@ -68,8 +63,8 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Friend Class OleDbCommand
-        Public CommandText As String
-        Public Connection As OleDbConnection
+        Private ReadOnly CommandText As String
+        Private ReadOnly Connection As OleDbConnection
         Public ReadOnly Parameters As New OleDbParameterCollection
 
         Public Sub New(ByVal cmdText As String, ByVal conn As OleDbConnection)

@@ -12,16 +12,13 @@ Namespace Global.VES.SymbolTable
 
     <ProgId("VES.SymbolTable.EXEServer")>
     Public Class EXEServer
-        Private strLogFile As String = ""
 
+        ' The server's debug log; this stand-in keeps none.
         Public Sub DebugOn(ByVal logFile As String)
-            strLogFile = logFile
         End Sub
 
         Public Function ProjectBind(ByVal projectName As String, ByVal folder As String, ByVal a As Integer, ByVal b As Integer, ByVal readOnlyFlag As Boolean) As SymbolProject
-            Dim strFile As String = IO.Path.Combine(folder, projectName)
-            If strLogFile <> "" Then IO.File.AppendAllText(strLogFile, "ProjectBind " & strFile & Environment.NewLine)
-            Return New SymbolProject(strFile)
+            Return New SymbolProject(IO.Path.Combine(folder, projectName))
         End Function
 
         Public Sub Release(ByVal project As Object)

@@ -1,7 +1,6 @@
 ' JaldetiaTools: the maker's own helper library that CalmeLia calls, rewritten from its callers
 ' (not a stand-in: it is the project's missing logic). This file holds the start-up checks (culture,
-' first run) and the About box. The two QLM_ members stand in for the call to the maker's licence
-' server, which cannot be reached: the check always refuses, so the program runs in trial mode.
+' first run) and the About box. The licence-server calls (QLM_) stand in stubs/Licensing/Licence.vb.
 
 Imports System.Globalization
 Imports System.Windows.Forms
@@ -9,20 +8,6 @@ Imports System.Windows.Forms
 Namespace JaldetiaTools
 
     Partial Public Class Project
-
-        ''' <summary>
-        ''' Licence check at start-up. Returns True for trial mode. No licence server is reachable,
-        ''' so it always refuses.
-        ''' </summary>
-        Public Function QLM_CheckLicenseStartUp(appName As String, version As String, description As String, owner As Object) As Boolean
-            _appName = appName
-            Return True
-        End Function
-
-        ''' <summary>Would open the licence manager of the licence server; tells that none is reachable.</summary>
-        Public Sub QLM_OpenLicenseManager(blnShowActivation As Boolean)
-            MsgBox("No licence server can be reached. The program runs in trial mode.", MsgBoxStyle.Information, "License Manager")
-        End Sub
 
         ''' <summary>
         ''' Culture name (e.g. "en-CA") for the interface language stored in the options

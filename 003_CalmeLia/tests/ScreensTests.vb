@@ -2,6 +2,10 @@ Imports System.Drawing
 Imports System.Drawing.Printing
 Imports CalmeLia
 
+' The screens share module state with the main window (Settlement.SPTdata, the options), so the
+' test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The bearing capacity, DCP, Wildcat, options, print manager, statistics and report preview screens,
 ' each driven through its own code without a message box.
 Public Class ScreensTests

@@ -260,7 +260,7 @@ Public Class frmWildcat
             ' The file is written before the user confirms, so it is replaced even if they answer
             ' No. Each line is "depth , N60".
             Dim ioFile As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\_tmpWildcat.tmp")
-            For r As Integer = 1 To (dgData.Rows.Count - 1)
+            For r As Integer = 2 To (dgData.Rows.Count - 1)
                 ' Depth is converted from metres to feet for US customary units, so 2.5 becomes
                 ' 8.2.
                 If Me.dgData.Rows(r).Item("z") IsNot Nothing Then ioFile.WriteLine(Math.Round(Val(Me.dgData.Rows(r).Item("z")) * IIf(mdlGeneral.UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(Me.dgData.Rows(r).Item("n60")))

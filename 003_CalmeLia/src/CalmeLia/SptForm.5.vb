@@ -167,7 +167,7 @@ Partial Public Class SptForm
     ''' widths, then "~~~" directly followed by the saved grid text.
     ''' </summary>
     Private Sub WriteTableToFile(ByVal dg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal dgFileName As String, ByVal dgTitle As String)
-        Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\print\"
+        Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/"
         Try
             ' In btnPrint_Click the print folder was removed first, so the first call here creates
             ' it. Later calls find it holding files, the non-recursive Delete throws and is
@@ -241,7 +241,7 @@ Partial Public Class SptForm
             .ShowDialog()
             If Not .blnConfirmed Then Exit Sub
 
-            Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\print\"
+            Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/"
 
             Try
                 If System.IO.Directory.Exists(Path) Then

@@ -376,16 +376,9 @@ Partial Public Class SptForm
         ' Passing g gives the bitmap the screen's resolution.
         Dim bmp As New Bitmap(Me.picSoil.Width + 7, Me.picSoil.Height + 20, g)
 
-        ' Get the form screenshot in the bmp object.
-        Dim memoryImage As Graphics = Graphics.FromImage(bmp)
-        Dim dc1 As IntPtr = memoryImage.GetHdc()
-        Dim dc2 As IntPtr = GetWindowDC(Me.Handle)
-        ' This copies pixels from the window as shown on screen, title bar and borders included.
-        ' picSoil must be visible and uncovered, or whatever lies over it is saved instead.
-        ' Copying beyond the bitmap's own size is clipped.
-        BitBlt(dc1, 0, 0, Me.picSoil.Width + 12, Me.picSoil.Height + 24, dc2, Me.picSoil.Left + Me.tabMain.Left + 6, Me.tabMain.Top + 115, SRCCOPY)
-
-        memoryImage.ReleaseHdc(dc1)
+        ' Draws picSoil, as it is painted, into the bmp object. (A copy of the screen through
+        ' gdi32's BitBlt needs Windows and fails elsewhere.)
+        Me.picSoil.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
 
         Return bmp
     End Function

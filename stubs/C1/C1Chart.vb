@@ -9,7 +9,8 @@
 '   series per <Series> element. Attributes, all optional: Label (text), Color (color name or
 '   #RRGGBB; line and symbol colour, default Black), Symbol (SymbolShapeEnum name, default Box),
 '   Pattern (LinePatternEnum name, default Solid), Thickness (line width, default 1), Size (symbol
-'   size, default 5). Other elements and attributes are ignored.
+'   size, default 5). <Axis Name="X|Y|Y2" Text=".." Reversed="True" Compass="North" /> sets that
+'   axis; <Legend Visible="True" /> shows the legend. Other elements and attributes are ignored.
 
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
@@ -573,6 +574,15 @@ Namespace C1.Win.C1Chart
                     If se.Attribute("Size") IsNot Nothing Then s.SymbolStyle.Size = CInt(se.Attribute("Size"))
                 Next
                 g += 1
+            Next
+            For Each ax As XElement In root.Elements("Axis")
+                Dim a As Axis = If(CStr(ax.Attribute("Name")) = "X", ChartArea.AxisX, If(CStr(ax.Attribute("Name")) = "Y2", ChartArea.AxisY2, ChartArea.AxisY))
+                If ax.Attribute("Text") IsNot Nothing Then a.Text = CStr(ax.Attribute("Text"))
+                If ax.Attribute("Reversed") IsNot Nothing Then a.Reversed = CBool(ax.Attribute("Reversed"))
+                If ax.Attribute("Compass") IsNot Nothing Then a.Compass = CType([Enum].Parse(GetType(CompassEnum), CStr(ax.Attribute("Compass"))), CompassEnum)
+            Next
+            For Each lg As XElement In root.Elements("Legend")
+                Legend.Visible = CBool(lg.Attribute("Visible"))
             Next
         End Sub
 

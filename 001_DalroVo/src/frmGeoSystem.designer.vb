@@ -77,7 +77,7 @@ Partial Class frmGeoSystem
         Me.lnkHelp2.TabIndex = 35
         Me.lnkHelp2.Text = "Depth unit :"
         Me.lnkHelp2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.lnkHelp2.UseCompatibleTextRendering = True
+        Me.lnkHelp2.UseCompatibleTextRendering = False
         '
         'cmbDepthUnit
         '

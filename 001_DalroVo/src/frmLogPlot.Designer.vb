@@ -212,7 +212,7 @@ Partial Class frmLogPlot
         Me.lnkHelp2.TabStop = True
         Me.lnkHelp2.Text = "Depth unit (help) :"
         Me.lnkHelp2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.lnkHelp2.UseCompatibleTextRendering = True
+        Me.lnkHelp2.UseCompatibleTextRendering = False
         '
         'cmbDepthUnit
         '

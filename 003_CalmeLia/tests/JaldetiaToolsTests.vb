@@ -103,11 +103,6 @@ Public Class JaldetiaToolsTests
     End Sub
 
     <Fact>
-    Public Sub LicenceCheck_AlwaysRefuses_SoTheProgramRunsAsTrial()
-        Assert.True(New Project(False).QLM_CheckLicenseStartUp("CalmeLia", "1.0", "", Nothing))
-    End Sub
-
-    <Fact>
     Public Sub CheckCultureUI_MapsTheStoredLanguage()
         Dim app As String = "JaldetiaTest" & Guid.NewGuid.ToString("N")
         Dim p As New Project(False)

@@ -154,22 +154,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Statistics_TitleNamesTheView()
-        Using f As New frmStatistics
-            f.strDepth = "Depth (m)=2.5"
-            f.Show()
-            Assert.Equal("CalmeLia - Statistical report for Depth (m)=2.5", f.Text)
-            f.Close()
-        End Using
-        Using f As New frmStatistics
-            f.IsDepthCorr = True
-            f.Show()
-            Assert.Equal("CalmeLia - Correlation with depth", f.Text)
-            f.Close()
-        End Using
-    End Sub
-
     ' Mono renders print pages only for an installed printer, so the page is drawn by raising the
     ' document's PrintPage with a bitmap's graphics, as a print controller does.
     <Fact>

@@ -54,6 +54,28 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' The statistics that frmStatistics shows: count, min, max and mean of the correlation results
+    ' shown for the selected depth, as SptForm fills them. A range ("~ a to b") counts as its
+    ' midpoint and widens min and max to its bounds.
+    <Fact>
+    Public Sub Statistics_SummariseTheShownCorrelations()
+        Using frm As SptForm = StartMainWindow()
+            Dim vals As New List(Of Double), bounds As New List(Of Double)
+            For i As Integer = 1 To frm.dgCorrelations.Rows.Count - 1
+                Dim v As String = CStr(frm.dgCorrelations.GetData(i, "val"))
+                If Not CBool(frm.dgCorrelations.GetData(i, "shw")) OrElse v = "-" Then Continue For
+                Dim ab As Double() = Text.RegularExpressions.Regex.Matches(v, "[\d.]+").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) Val(m.Value)).ToArray()
+                vals.Add(ab.Average) : bounds.AddRange(ab)
+            Next
+            GetType(SptForm).GetMethod("Draw_StatisticsChart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, Nothing)
+            Assert.True(vals.Count > 1)
+            Assert.Equal(vals.Count, CInt(frm.dgStatistics.GetData(1, 1)))
+            Assert.Equal(bounds.Min, CDbl(frm.dgStatistics.GetData(2, 1)), 1)
+            Assert.Equal(bounds.Max, CDbl(frm.dgStatistics.GetData(3, 1)), 1)
+            Assert.Equal(vals.Average, CDbl(frm.dgStatistics.GetData(4, 1)), 1)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If watchdog IsNot Nothing Then watchdog.Dispose()
     End Sub

@@ -63,10 +63,10 @@ Public Class frmPreview
             g.DrawImage(Image.FromFile(myProject.CompanyLogoPath), New RectangleF(sngY_Top + 1, sngY_Top - 33, 60, 30))
             g.DrawString("                  " & _
                          "Project: " & myProject.JobTitle & " | Job No.: " & myProject.JobCode & " | Location: " & myProject.Address & " | Client: " & myProject.Client & _
-                         IIf(myProject.Boreholes.Count > 0, " | Borehole:" & myProject.Boreholes(0).Title, ""), New Font("Calibri", 8), Brushes.Black, sngY_Top, sngY_Top - 16)
+                         If(myProject.Boreholes.Count > 0, " | Borehole:" & myProject.Boreholes(0).Title, ""), New Font("Calibri", 8), Brushes.Black, sngY_Top, sngY_Top - 16)
         Else
             g.DrawString("Project: " & myProject.JobTitle & " | Job No.: " & myProject.JobCode & " | Location: " & myProject.Address & " | Client: " & myProject.Client & _
-                         IIf(myProject.Boreholes.Count > 0, " | Borehole:" & myProject.Boreholes(0).Title & "{" & myProject.Boreholes(0).Coordinates.X & "," & myProject.Boreholes(0).Coordinates.Y & "," & myProject.Boreholes(0).Coordinates.Z & "}", ""), New Font("Calibri", 8), Brushes.Black, sngY_Top, sngY_Top - 16)
+                         If(myProject.Boreholes.Count > 0, " | Borehole:" & myProject.Boreholes(0).Title & "{" & myProject.Boreholes(0).Coordinates.X & "," & myProject.Boreholes(0).Coordinates.Y & "," & myProject.Boreholes(0).Coordinates.Z & "}", ""), New Font("Calibri", 8), Brushes.Black, sngY_Top, sngY_Top - 16)
         End If
 
 

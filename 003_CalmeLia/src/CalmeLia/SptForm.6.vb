@@ -507,7 +507,7 @@ Partial Public Class SptForm
                 If _sptData.DepthCorrelationOptions.EndsWith(",") Then _sptData.DepthCorrelationOptions = _sptData.DepthCorrelationOptions.Substring(0, _sptData.DepthCorrelationOptions.Length - 1)
                 ' The label holds a full path only after a previous save or open, so a bare name
                 ' is not reused as the path.
-                If lblFilename.Text.Contains("\") Then _sptData.FileName = lblFilename.Text
+                If lblFilename.Text.Contains(IO.Path.DirectorySeparatorChar) Then _sptData.FileName = lblFilename.Text
                 If sender Is mnuSaveAs Then
                     ' Save As clears the file name so the previous path is never reused.
                     _sptData.FileName = ""

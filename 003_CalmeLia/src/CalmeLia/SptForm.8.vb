@@ -339,9 +339,9 @@ Partial Public Class SptForm
 
             SaveStratigraphyToFile(sfg.FileName)
 
-            ' Opens the folder of the saved file. A name with no backslash makes Substring throw,
+            ' Opens the folder of the saved file. A name with no folder separator makes Substring throw,
             ' and the Catch below reports it.
-            Process.Start(sfg.FileName.Substring(0, sfg.FileName.LastIndexOf("\")))
+            Process.Start(sfg.FileName.Substring(0, sfg.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             ' SaveStratigraphyToFile hides the link, so it is shown again here on failure.
             lnkSaveLayering.Visible = True

@@ -76,6 +76,41 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' With "Apply corrections to N" off, the correlations take N as the N60, as SptGrid shows it:
+    ' at 1.5 m (N = 6, C = 0.75) N1(60) is CN × 6.
+    <Fact>
+    Public Sub CorrectionsOff_CorrelationsUseN()
+        Using frm As SptForm = StartMainWindow()
+            frm.chkCorrections.Checked = False
+            frm.cmbSelectDepth.SelectedIndex = 1
+            frm.cmbSoilParameter.SelectedIndex = 1
+            Dim val = Function(src As String) CDbl(frm.dgCorrelations.GetData(Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).First(Function(r) CStr(frm.dgCorrelations.GetData(r, "src")) = src), "val"))
+            Assert.Equal(val("Overburden CN") * 6, val("N1(60) = CN.N60"), 1)
+        End Using
+    End Sub
+
+    ' The depth list follows the SPT grid: after the rows are replaced it holds the new depths only
+    ' (not the empty add-new row), so the depth plot gets one point a depth, none at 0, and the
+    ' results are those of the selected depth again afterwards.
+    <Fact>
+    Public Sub DepthList_FollowsTheGridRows()
+        Using frm As SptForm = StartMainWindow()
+            Dim rows = {({1.0, 5.0}), ({2.5, 9.0}), ({4.0, 12.0})}
+            frm.SptGrid.Rows.Count = 1
+            frm.SptGrid.Rows.Count = rows.Length + 2
+            For i As Integer = 0 To rows.Length - 1
+                frm.SptGrid.SetData(i + 1, "z", rows(i)(0)) : frm.SptGrid.SetData(i + 1, "n", rows(i)(1))
+            Next
+            frm.SptGrid.Row = 2
+            frm.lstDepthParameter.SelectedIndex = 7
+            Assert.Empty(otherWindows)
+            Assert.Equal({"1", "2.5", "4"}, frm.cmbSelectDepth.Items.Cast(Of Object).Skip(1).Select(Function(o) o.ToString))
+            Assert.Equal({1.0, 2.5, 4.0}, Enumerable.Range(0, 3).Select(Function(i) CDbl(frm.chDepthCorrelation.ChartGroups(0).ChartData(0).Y(i))))
+            Assert.Equal(2, frm.cmbSelectDepth.SelectedIndex)
+            Assert.StartsWith("Z=2.5 m", frm.lblDepthUnit.Text)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If watchdog IsNot Nothing Then watchdog.Dispose()
     End Sub

@@ -142,8 +142,8 @@ Partial Public Class SptForm
                     N60 = 15 + 0.5 * (N60 - 15)
                 End If
                 ' .N60 was set to the raw N above. CalculateAllFactors must run first so that C
-                ' holds the combined correction.
-                .N60 = .N60 * .Corrections.C
+                ' holds the combined correction. With corrections off, N is the N60, as in SptGrid.
+                If chkCorrections.Checked Then .N60 = .N60 * .Corrections.C
                 With .Soil
                     ' Row 0 is the caption row. Depths and unit weights are converted to metric as
                     ' each layer is added.
@@ -263,13 +263,18 @@ Partial Public Class SptForm
     End Function
     ''' <summary>
     ''' Lists the depths of SptGrid in cmbSelectDepth, item i for grid row i (item 0 is the
-    ''' header), and selects the grid's current row, or the first data row.
+    ''' header), up to the first row with no depth (the add-new row). It is rebuilt when the SPT
+    ''' rows change; the selected row stays selected, and a new list selects the grid's current
+    ''' row, or the first data row.
     ''' </summary>
     Private Sub ShowResults()
+        Dim selected As Integer = If(cmbSelectDepth.SelectedIndex > 0, cmbSelectDepth.SelectedIndex, SptGrid.Row)
+        cmbSelectDepth.Items.Clear()
         For r As Integer = 0 To SptGrid.Rows.Count - 1
+            If r > 0 And SptGrid.GetData(r, "z") & "" = "" Then Exit For
             cmbSelectDepth.Items.Add(SptGrid.GetData(r, "z") & "")
         Next
-        If cmbSelectDepth.Items.Count > 1 Then cmbSelectDepth.SelectedIndex = Max(1, Min(SptGrid.Row, cmbSelectDepth.Items.Count - 1))
+        If cmbSelectDepth.Items.Count > 1 Then cmbSelectDepth.SelectedIndex = Max(1, Min(selected, cmbSelectDepth.Items.Count - 1))
     End Sub
     ''' <summary>
     ''' Indexes with no case return Nothing, so the header shows only the parameter name.
@@ -314,7 +319,9 @@ Partial Public Class SptForm
             For r As Integer = 1 To n_Corr
                 With dgCorrelations.Rows(r)
                     'show only applicable correlations
-                    If btnStatistics.Enabled Then .Item("shw") = True
+                    ' (statistics are on for this parameter: see cmbSoilParameter_SelectedIndexChanged;
+                    ' btnStatistics.Enabled reads False under Mono while a dialog is modal)
+                    If Not {1, 2, 15}.Contains(cmbSoilParameter.SelectedIndex) Then .Item("shw") = True
                     .Item("src") = a(r - 1).ToString.Split(New Char() {Chr(9)})(0)
                     str = a(r - 1).ToString.Split(New Char() {Chr(9)})(1)
                     .Item("val") = str

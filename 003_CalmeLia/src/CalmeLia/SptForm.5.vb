@@ -146,6 +146,7 @@ Partial Public Class SptForm
         ' Edits made by the redraw itself must not start another redraw.
         If blnIsLoading = True Then Exit Sub
         DrawSPT_Chart()
+        ShowResults()
     End Sub
     Private Sub ClearTable(ByVal dg As C1.Win.C1FlexGrid.C1FlexGrid)
         ' Answering No leaves the table untouched. Setting Rows.Count = 1 keeps only the header
@@ -153,6 +154,7 @@ Partial Public Class SptForm
         If MsgBox(getResourceString("ClearData"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         DrawSPT_Chart()
         dg.Rows.Count = 1
+        ShowResults()
     End Sub
 
     Private Sub btnClear1_Click(sender As Object, e As EventArgs) Handles btnClear1.Click

@@ -126,8 +126,6 @@ Partial Public Class SptForm
                 ' document are cleared before refilling.
                 dgSoil.Rows.Count = 1
                 SptGrid.Rows.Count = 1
-                ' The depth list is rebuilt from the new rows by the next calculation (ShowResults).
-                cmbSelectDepth.Items.Clear()
 
                 ' Rows are split on "|" and cells on ",", matching the format written by
                 ' getStringFromGrid.
@@ -146,6 +144,8 @@ Partial Public Class SptForm
                     SptGrid.Row = intActiveRow
                 Catch ex As Exception
                 End Try
+                ' The depth list is rebuilt by the next calculation (ShowResults), at the active row.
+                cmbSelectDepth.Items.Clear()
 
                 ' Options are only staged in the Tag when they contain "|".
                 ' Draw_DepthCorrelationChart reads them from there and clears the Tag.
@@ -373,8 +373,10 @@ Partial Public Class SptForm
         chDepthCorrelation.Legend.Visible = chkCrossLegend.Checked
         prgProgress.Visible = False
         dgCorrelations.Visible = True
-        ' The saved SptGrid row number is used as the depth index here.
+        ' The saved SptGrid row number is used as the depth index here. The results, like
+        ' Selected_Depth and Selected_N60, are then calculated for that depth again.
         cmbSelectDepth.SelectedIndex = intActiveSounding
+        DoCalculate(True, False)
     End Sub
 
     Private Sub chkPolar_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPolar.CheckedChanged

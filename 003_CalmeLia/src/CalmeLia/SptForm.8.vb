@@ -174,8 +174,8 @@ Partial Public Class SptForm
             frm.Controls.Add(tabParameters)
             frm.HelpButton = blnShowHelpButton
             frm.MinimizeBox = Not blnShowHelpButton
-            ' The depth shown comes from the currently selected SPT row.
-            frm.strDepth = "Depth (" & IIf(UnitsSystem = enUnitsSystem.Metric, "m)=", "ft)=") & SptGrid.GetData(SptGrid.Row, "z")
+            ' The depth shown is the one the results were last calculated for.
+            frm.strDepth = "Depth (" & IIf(UnitsSystem = enUnitsSystem.Metric, "m)=", "ft)=") & Selected_Depth
 
             frm.ShowDialog()
         Catch ex As Exception
@@ -444,6 +444,7 @@ Partial Public Class SptForm
                 End If
 
                 SptGrid.Rows.Remove(Me.SptGrid.Row)
+                ShowResults()
             Else
                 ' A plain Delete clears only the current cell.
                 SptGrid.SetData(Me.SptGrid.Row, Me.SptGrid.Col, "")

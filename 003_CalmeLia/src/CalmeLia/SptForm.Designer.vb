@@ -547,6 +547,7 @@ Partial Class SptForm
         Me.TabPage1.Size = New Size(954, 578)
         Place(Me.Label21, Me.TabPage1, 8, 8, 230, 18, "Parameter")
         Place(Me.lstDepthParameter, Me.TabPage1, 8, 28, 230, 240)
+        Me.lstDepthParameter.Tag = ""
         Place(Me.Label22, Me.TabPage1, 8, 274, 230, 18, "Methods")
         Place(Me.dgMethods, Me.TabPage1, 8, 294, 230, 220)
         Place(Me.btn_crossAll, Me.TabPage1, 8, 520, 70, 24, "All")

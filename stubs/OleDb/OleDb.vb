@@ -108,9 +108,10 @@ Namespace Global.System.Data.OleDb
             Return r.Read
         End Function
 
+        ''' <summary>A REAL column comes as a Double, as from Jet/ACE (Mono.Data.Sqlite gives a Single).</summary>
         Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
             Get
-                Return r.GetValue(ordinal)
+                Return If(TypeOf r.GetValue(ordinal) Is Single, r.GetDouble(ordinal), r.GetValue(ordinal))
             End Get
         End Property
 
@@ -118,7 +119,7 @@ Namespace Global.System.Data.OleDb
         Default Public ReadOnly Property Item(ByVal name As String) As Object
             Get
                 For i As Integer = 0 To r.FieldCount - 1
-                    If String.Compare(r.GetName(i), name, True) = 0 Then Return r.GetValue(i)
+                    If String.Compare(r.GetName(i), name, True) = 0 Then Return Item(i)
                 Next
                 Throw New IndexOutOfRangeException(name)
             End Get

@@ -326,7 +326,7 @@ Partial Friend Class frmSmartSync
         lstPenetrations.Visible = Not rbSame.Checked
     End Sub
 
-    Private Sub cmbProj_Title_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbProj_Title.SelectedIndexChanged
+    Private Sub cmbProj_Title_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbProj_Title.SelectedIndexChanged, cmbProj_Number.SelectedIndexChanged, cmbProj_Address.SelectedIndexChanged
         lblProject.Text = ReadFromTable(cmbProj_Table.Text, cmbProj_Title.Text)
         lblProject.Tag = ReadFromTable(cmbProj_Table.Text, cmbProj_Number.Text)
         ' Number and address are packed into the Tag as "number|address" for Import_Click to
@@ -426,8 +426,8 @@ Partial Friend Class frmSmartSync
             Next
 
             strProjectTitle = lblProject.Text
-            ' The Tag holds "number|address", written when the project title changes. Index (1)
-            ' needs that pipe to be there, otherwise Split throws.
+            ' The Tag holds "number|address", written when the project title, number or address
+            ' changes. Index (1) needs that pipe to be there, otherwise Split throws.
             strProjectNumber = lblProject.Tag.ToString.Split("|")(0)
             strProjectAddress = lblProject.Tag.ToString.Split("|")(1)
             ' The flag is set before Close so the caller can tell a completed import from a

@@ -169,7 +169,7 @@ Partial Friend Class frmSmartSync
     Private Sub cmbProj_DepthUnit_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDepthUnit_Field.SelectedIndexChanged
         Try
 
-            DepthUnit = ReadFromTable(cmbProj_Table.Text, cmbDepthUnit_Field.Text)
+            DepthUnit = ReadFromTable(cmbDepthUnit_Table.Text, cmbDepthUnit_Field.Text)
 
             If DepthUnit IsNot Nothing Then
 

@@ -143,6 +143,28 @@ Public Class SmartSyncTests
     End Sub
 
     <Fact>
+    Public Sub Imports_full_coordinates_the_project_number_and_address_and_the_unit_from_its_own_table()
+        Dim db As String = MakeDb(
+            "CREATE TABLE PROJECT (Name TEXT, Number TEXT, Address TEXT);" &
+            "INSERT INTO PROJECT VALUES ('Mill Creek Bridge', 'MC-2291', '4 River Lane');" &
+            "CREATE TABLE UNITS (Input_Unit TEXT); INSERT INTO UNITS VALUES ('ft');" &
+            "CREATE TABLE POINT (POINTID TEXT, East REAL, North REAL);" &
+            "INSERT INTO POINT VALUES ('BH-1', 600200.75, 4180200.25), ('BH-2', 600300.5, 4180300.125);" &
+            "CREATE TABLE LITHOLOGY (POINTID TEXT, DEPTH REAL, BOTTOM REAL, GRAPHIC TEXT);" &
+            "INSERT INTO LITHOLOGY VALUES ('BH-1', 0, 10, 'CL'), ('BH-2', 0, 20, 'SP');", ".gpj")
+        For Each metric As Boolean In {True, False}
+            With OpenForm(db, metric)
+                .cmbDepthUnit_Table.Text = "UNITS"
+                .cmbCoordinatesTable.Text = "POINT"
+                .Import_Click()
+                Assert.Equal({"Mill Creek Bridge", "MC-2291", "4 River Lane", "ft"}, {.strProjectTitle, .strProjectNumber, .strProjectAddress, .DepthUnit})
+                Assert.Equal({"600200.75", "4180200.25", "600300.5", "4180300.125"}, .Boreholes.SelectMany(Function(b) {b.Coordinates.X, b.Coordinates.Y}))
+                Assert.Equal(If(metric, 3.05, 10), CDbl(.Boreholes(0).TotalDepth), 2)
+            End With
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Keeps_only_the_selected_borehole_unless_all_are_asked_for()
         Dim frm = OpenForm(MakeDb(String.Format(GINT, "m"), ".gpj"), True)
         frm.ReturnAllBoreholes = False

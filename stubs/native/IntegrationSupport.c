@@ -1,6 +1,7 @@
 /* Stand-in for IntegrationSupport.dll, the native library that 002_IntegrationSupportDotNet wraps. The sign-in
    and dashboard service behind it is not rebuilt: the calls answer as a client that reaches no service and has
-   nobody signed in. The AES string calls, the inactivity settings and GetProcessIdFromThread do their work.
+   nobody signed in. The AES string calls and GetProcessIdFromThread do their work; the inactivity settings are
+   only stored, and nothing acts on them.
    The stdcall AES exports are named without decoration; the kernel32 stand-in maps the decorated names. */
 #include <openssl/evp.h>
 #include <openssl/rand.h>

@@ -188,4 +188,32 @@ Public Class ScreensTests
         End Using
     End Sub
 
+    ' A Wildcat log for a project that holds only its test hole, as the example and a new project
+    ' do: two readings 6 m apart on 5 m pages give two pages.
+    <Fact>
+    Public Sub Preview_DrawsWildcatLogWithoutBorehole()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "0.5,10" & vbLf & "6.5,20" & vbLf)
+        myProject.Boreholes.Clear()
+        Try
+            Using w As New frmWildcat, f As New frmPreview
+                ImportFromTextFile(w.dgData, file)
+                w.cmbCn.SelectedIndex = 0
+                f.IsWildcat = True : f.dgWildcat = w.dgData
+                f.Wildcat_QdChartMax = w.chQd.ChartArea.AxisX.Max : f.Wildcat_NChartMax = w.chSPT.ChartArea.AxisX.Max
+                Dim more As New List(Of Boolean)
+                For p As Integer = 1 To 2
+                    Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+                        Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
+                        GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
+                        more.Add(e.HasMorePages)
+                    End Using
+                Next
+                Assert.Equal({True, False}, more.ToArray)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class

@@ -765,7 +765,7 @@ DrawDepthCorrection:
             info = info + "Job Code : " + myProject.JobCode + vbCrLf
             info = info + "Client : " + myProject.Client + vbCrLf
             info = info + "Address : " + myProject.Address
-            info2 = info2 + info + vbCrLf + "Borehole : " + myProject.Boreholes(0).Title + vbCrLf
+            info2 = info2 + info + vbCrLf + "Borehole : " + If(myProject.Boreholes.Count > 0, myProject.Boreholes(0).Title, myProject.Testhole) + vbCrLf
             info2 = info2 + "Logged By : " + myProject.CalculatedBy
 
             .DrawString(info2, fnt2, Brushes.Black, e.MarginBounds.Width / 2 - 50, e.MarginBounds.Top + 50)

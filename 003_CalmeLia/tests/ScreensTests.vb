@@ -216,4 +216,29 @@ Public Class ScreensTests
         End Try
     End Sub
 
+    ' A file without separators gives the program's message (closed here) and leaves the table.
+    <Fact>
+    Public Sub Import_WithoutSeparatorsKeepsTheTable()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "12" & vbLf & "34" & vbLf)
+        Dim closed As New List(Of String)
+        Try
+            Using f As New frmDCP, t As New Windows.Forms.Timer With {.Interval = 500}
+                ImportFromTextFile(f.dgData, SampleDCP)
+                AddHandler t.Tick, Sub()
+                                       For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                           closed.Add(w.GetType.Name) : w.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                ImportFromTextFile(f.dgData, file)
+                Assert.Equal({"MessageBoxForm"}, closed)
+                Assert.Equal(12, f.dgData.Rows.Count)
+                Assert.Equal("0.6", CStr(f.dgData.GetData(2, 0)))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class

@@ -104,10 +104,6 @@ Module mdlGeneral
 
 
             Try
-                ' Dropping to the fixed row count clears earlier data rows and keeps the header
-                ' rows.
-                g.Rows.Count = g.Rows.Fixed
-
                 Dim reader As StreamReader = New StreamReader(.FileName)
                 Dim strLine As String
                 Dim strSep As String
@@ -134,7 +130,12 @@ Module mdlGeneral
                 Else
                     MsgBox("Imported file does not contain any of the following separators:" & vbCrLf _
                         & " , ; | space" & vbCrLf & vbCrLf & "Please edit the file and try again!", vbCritical)
+                    reader.Close()
+                    Exit Sub
                 End If
+                ' Dropping to the fixed row count clears earlier data rows and keeps the header
+                ' rows.
+                g.Rows.Count = g.Rows.Fixed
                 FillGrid_FromLine(g, strLine, strSep)
 
                 ' Import stops at the first blank line after the data starts, so anything below a

@@ -188,4 +188,57 @@ Public Class ScreensTests
         End Using
     End Sub
 
+    ' A Wildcat log for a project that holds only its test hole, as the example and a new project
+    ' do: two readings 6 m apart on 5 m pages give two pages.
+    <Fact>
+    Public Sub Preview_DrawsWildcatLogWithoutBorehole()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "0.5,10" & vbLf & "6.5,20" & vbLf)
+        myProject.Boreholes.Clear()
+        Try
+            Using w As New frmWildcat, f As New frmPreview
+                ImportFromTextFile(w.dgData, file)
+                w.cmbCn.SelectedIndex = 0
+                f.IsWildcat = True : f.dgWildcat = w.dgData
+                f.Wildcat_QdChartMax = w.chQd.ChartArea.AxisX.Max : f.Wildcat_NChartMax = w.chSPT.ChartArea.AxisX.Max
+                Dim more As New List(Of Boolean)
+                For p As Integer = 1 To 2
+                    Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+                        Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())
+                        GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
+                        more.Add(e.HasMorePages)
+                    End Using
+                Next
+                Assert.Equal({True, False}, more.ToArray)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' A file without separators gives the program's message (closed here) and leaves the table.
+    <Fact>
+    Public Sub Import_WithoutSeparatorsKeepsTheTable()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "12" & vbLf & "34" & vbLf)
+        Dim closed As New List(Of String)
+        Try
+            Using f As New frmDCP, t As New Windows.Forms.Timer With {.Interval = 500}
+                ImportFromTextFile(f.dgData, SampleDCP)
+                AddHandler t.Tick, Sub()
+                                       For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                           closed.Add(w.GetType.Name) : w.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                ImportFromTextFile(f.dgData, file)
+                Assert.Equal({"MessageBoxForm"}, closed)
+                Assert.Equal(12, f.dgData.Rows.Count)
+                Assert.Equal("0.6", CStr(f.dgData.GetData(2, 0)))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class

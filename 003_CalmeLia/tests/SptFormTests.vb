@@ -76,6 +76,25 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' Clear under each grid, answered Yes, leaves it without data: only its empty add-new row.
+    <Fact>
+    Public Sub Clear_LeavesEmptyGrids()
+        Using frm As SptForm = StartMainWindow(), yes As New Timer With {.Interval = 300}
+            AddHandler yes.Tick, Sub()
+                                     For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f IsNot SptForm).ToList()
+                                         w.DialogResult = DialogResult.Yes
+                                     Next
+                                 End Sub
+            yes.Start()
+            frm.btnClear2.PerformClick()
+            frm.btnClear1.PerformClick()
+            For Each g As C1.Win.C1FlexGrid.C1FlexGrid In {frm.dgSoil, frm.SptGrid}
+                Assert.Equal(2, g.Rows.Count)
+                Assert.All(Enumerable.Range(0, g.Cols.Count), Sub(c) Assert.Null(g.GetData(1, c)))
+            Next
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If watchdog IsNot Nothing Then watchdog.Dispose()
     End Sub

@@ -341,8 +341,10 @@ Namespace C1.Win.C1FlexGrid
                 Return List.Count
             End Get
             Set(value As Integer)
+                ' Rows with an add-new row, asked for fewer, make their last row anew (empty).
+                Dim keep As Integer = If(Floor() > 0 AndAlso value < List.Count, Math.Max(Floor(), value) - 1, value)
                 value = Math.Max(Floor(), value)
-                While List.Count > value : List.RemoveAt(List.Count - 1) : End While
+                While List.Count > keep : List.RemoveAt(List.Count - 1) : End While
                 While List.Count < value : List.Add(MakeItem()) : End While
                 Grid.Changed()
             End Set

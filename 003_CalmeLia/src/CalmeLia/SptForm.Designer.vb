@@ -419,6 +419,14 @@ Partial Class SptForm
         SetColumns(Me.dgCorrelations, "shw|", "src|", "flag|", "val|", "clay|Clay", "silt|Silt", "sand|Sand", "gravel|Gravel", "com|Comments", "ref|Reference", "var|Variable")
         SetColumns(Me.dgMethods, "shw|", "src|Method", "com|Comments")
         SetColumns(Me.dgStatistics, "name|Statistic", "value|Value")
+        For Each col As C1.Win.C1FlexGrid.Column In Me.SptGrid.Cols.Concat(Me.dgSoil.Cols)
+            If col.Name <> "soil" Then col.DataType = GetType(Single)
+        Next
+        Me.dgSoil.Name = "dgSoil"
+        Me.SptGrid.Name = "SptGrid"
+        Me.dgCorrelations.Name = "dgCorrelations"
+        Me.dgMethods.Name = "dgMethods"
+        Me.dgStatistics.Name = "dgStatistics"
         Me.dgSoil.AllowAddNew = True
         Me.SptGrid.AllowAddNew = True
         Me.dgCorrelations.Cols("shw").DataType = GetType(Boolean)
@@ -448,6 +456,8 @@ Partial Class SptForm
         Place(Me.C1InputPanel1, Me.tabInput, 446, 28, 300, 526)
         Place(Me.Label18, Me.tabInput, 754, 8, 210, 18, "Stratigraphy")
         Place(Me.picSoil, Me.tabInput, 754, 28, 210, 498)
+        AddHandler Me.dgSoil.CellChanged, Sub() Me.picSoil.Invalidate()
+        AddHandler Me.SptGrid.CellChanged, Sub() Me.picSoil.Invalidate()
         Place(Me.lnkSaveLayering, Me.tabInput, 754, 532, 210, 18, "Save as image...")
         Place(Me.SptChart, Me.tabInput, 972, 8, 300, 270)
         Place(Me.chCN, Me.tabInput, 972, 284, 300, 270)
@@ -559,6 +569,7 @@ Partial Class SptForm
         Me.chkCrossLegend.Checked = True
         Me.chDepthCorrelation.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Right
         Me.TabPage1.Text = "Correlation with Depth"
+        Me.tabDepthCorr.Size = New Size(962, 604)
         Me.tabDepthCorr.TabPages.Add(Me.TabPage1)
         Me.tabDepthCorr.Visible = False
         '

@@ -407,16 +407,6 @@ Namespace C1.Win.C1Chart
                 Return _groups.Length
             End Get
         End Property
-        Public ReadOnly Property Group0 As ChartGroup
-            Get
-                Return _groups(0)
-            End Get
-        End Property
-        Public ReadOnly Property Group1 As ChartGroup
-            Get
-                Return _groups(1)
-            End Get
-        End Property
     End Class
 
     Public Class Legend

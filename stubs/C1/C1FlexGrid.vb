@@ -443,16 +443,6 @@ Namespace C1.Win.C1FlexGrid
                 Return r1 >= 0 AndAlso c1 >= 0 AndAlso r2 >= 0 AndAlso c2 >= 0
             End Get
         End Property
-        Public ReadOnly Property TopRow As Integer
-            Get
-                Return Math.Min(r1, r2)
-            End Get
-        End Property
-        Public ReadOnly Property BottomRow As Integer
-            Get
-                Return Math.Max(r1, r2)
-            End Get
-        End Property
     End Class
 
     Namespace Util.BaseControls

@@ -218,11 +218,6 @@ Namespace C1.Win.C1InputPanel
                 _box.SelectedIndex = value
             End Set
         End Property
-        Public ReadOnly Property SelectedOption As InputOption
-            Get
-                Return If(_box.SelectedIndex >= 0, Items(_box.SelectedIndex), Nothing)
-            End Get
-        End Property
         ''' <summary>Text of the selected option; setting it selects the option with that text.</summary>
         Public Shadows Property Text As String
             Get

@@ -341,8 +341,10 @@ Namespace C1.Win.C1FlexGrid
                 Return List.Count
             End Get
             Set(value As Integer)
+                ' Rows with an add-new row, asked for fewer, make their last row anew (empty).
+                Dim keep As Integer = If(Floor() > 0 AndAlso value < List.Count, Math.Max(Floor(), value) - 1, value)
                 value = Math.Max(Floor(), value)
-                While List.Count > value : List.RemoveAt(List.Count - 1) : End While
+                While List.Count > keep : List.RemoveAt(List.Count - 1) : End While
                 While List.Count < value : List.Add(MakeItem()) : End While
                 Grid.Changed()
             End Set
@@ -439,16 +441,6 @@ Namespace C1.Win.C1FlexGrid
         Public ReadOnly Property IsValid As Boolean
             Get
                 Return r1 >= 0 AndAlso c1 >= 0 AndAlso r2 >= 0 AndAlso c2 >= 0
-            End Get
-        End Property
-        Public ReadOnly Property TopRow As Integer
-            Get
-                Return Math.Min(r1, r2)
-            End Get
-        End Property
-        Public ReadOnly Property BottomRow As Integer
-            Get
-                Return Math.Max(r1, r2)
             End Get
         End Property
     End Class

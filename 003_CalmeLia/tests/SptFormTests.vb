@@ -101,7 +101,7 @@ Public Class SptFormTests
             For i As Integer = 0 To rows.Length - 1
                 frm.SptGrid.SetData(i + 1, "z", rows(i)(0)) : frm.SptGrid.SetData(i + 1, "n", rows(i)(1))
             Next
-            frm.SptGrid.Row = 2
+            frm.cmbSelectDepth.SelectedIndex = 2
             frm.lstDepthParameter.SelectedIndex = 7
             Assert.Empty(otherWindows)
             Assert.Equal({"1", "2.5", "4"}, frm.cmbSelectDepth.Items.Cast(Of Object).Skip(1).Select(Function(o) o.ToString))
@@ -111,7 +111,42 @@ Public Class SptFormTests
         End Using
     End Sub
 
-    ' Clear under each grid, answered Yes, leaves it without data: only its empty add-new row.
+    ' The depth pass (Depth Plot, and Print through lstDepthParameter) gives back the depth that was
+    ' selected before it, wherever the SPT grid's cursor is.
+    <Fact>
+    Public Sub DepthPass_GivesBackTheSelectedDepth()
+        Using frm As SptForm = StartMainWindow()
+            frm.SptGrid.Row = 1
+            frm.cmbSelectDepth.SelectedIndex = 6
+            frm.lstDepthParameter.SelectedIndex = 7
+            Assert.Equal(6, frm.cmbSelectDepth.SelectedIndex)
+            Assert.Equal(9.0F, CSng(GetType(SptForm).GetField("Selected_Depth", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)))
+        End Using
+    End Sub
+
+    ' SPT rows typed before any soil layer are taken and drawn; once a layer is there, Calculate
+    ' gives their CN from its overburden stress (the example's CN method and water table at 2 m).
+    <Fact>
+    Public Sub SptRowsBeforeSoilLayers_AreTakenAndCorrectedLater()
+        Using frm As SptForm = StartMainWindow()
+            frm.dgSoil.Rows.Count = 1
+            frm.SptGrid.Rows.Count = 1
+            frm.SptGrid.Rows.Count = 4
+            For i As Integer = 1 To 2
+                frm.SptGrid.SetData(i, "z", 1.5F * i) : frm.SptGrid.SetData(i, "n", 10.0F)
+            Next
+            Assert.Equal(2, frm.SptChart.ChartGroups(0).ChartData(0).X.Length)
+            frm.dgSoil.Rows.Count = 3
+            frm.dgSoil.SetData(1, 0, 10.0F) : frm.dgSoil.SetData(1, 1, 20.0F) : frm.dgSoil.SetData(1, 2, "Sand") : frm.dgSoil.SetData(1, 3, 0.3F)
+            frm.btnCalculate.PerformClick()
+            Assert.Empty(otherWindows)
+            Dim n60 As Single = CSng(frm.SptGrid.GetData(2, "n60"))
+            Assert.Equal(Math.Round(AllSPT_Corrections.getCN(frm.OverburdenCombo.SelectedIndex + 1, 3 * 20 - 9.807F, n60), 2), CDbl(frm.SptGrid.GetData(2, "cn")), 2)
+        End Using
+    End Sub
+
+    ' Clear under each grid, answered Yes, leaves it without data: only its empty add-new row, and
+    ' the SPT chart without points.
     <Fact>
     Public Sub Clear_LeavesEmptyGrids()
         Using frm As SptForm = StartMainWindow(), yes As New Timer With {.Interval = 300}
@@ -121,8 +156,9 @@ Public Class SptFormTests
                                      Next
                                  End Sub
             yes.Start()
-            frm.btnClear2.PerformClick()
             frm.btnClear1.PerformClick()
+            frm.btnClear2.PerformClick()
+            Assert.Equal(0, frm.SptChart.ChartGroups(0).ChartData(0).X.Length)
             For Each g As C1.Win.C1FlexGrid.C1FlexGrid In {frm.dgSoil, frm.SptGrid}
                 Assert.Equal(2, g.Rows.Count)
                 Assert.All(Enumerable.Range(0, g.Cols.Count), Sub(c) Assert.Null(g.GetData(1, c)))

@@ -152,8 +152,8 @@ Partial Public Class SptForm
         ' Answering No leaves the table untouched. Setting Rows.Count = 1 keeps only the header
         ' row.
         If MsgBox(getResourceString("ClearData"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        DrawSPT_Chart()
         dg.Rows.Count = 1
+        DrawSPT_Chart()
         ShowResults()
     End Sub
 

@@ -275,7 +275,7 @@ Partial Public Class SptForm
 
         ' Saved so the depth selection can be restored after the loop below steps through every
         ' depth.
-        Dim intActiveSounding As Int32 = SptGrid.Row
+        Dim intActiveSounding As Int32 = cmbSelectDepth.SelectedIndex
 
         ' From here on, any failing step is skipped and drawing carries on, so the chart can come
         ' out partial.
@@ -373,8 +373,8 @@ Partial Public Class SptForm
         chDepthCorrelation.Legend.Visible = chkCrossLegend.Checked
         prgProgress.Visible = False
         dgCorrelations.Visible = True
-        ' The saved SptGrid row number is used as the depth index here. The results, like
-        ' Selected_Depth and Selected_N60, are then calculated for that depth again.
+        ' The saved depth is selected again. The results, like Selected_Depth and Selected_N60,
+        ' are then calculated for that depth again.
         cmbSelectDepth.SelectedIndex = intActiveSounding
         DoCalculate(True, False)
     End Sub

@@ -36,9 +36,9 @@ Friend Class clsSoilMedia
             End If
             ztop = ztemp
         Next
-        ' Below the last layer, its unit weight is extended downward. This needs at least one
-        ' layer whenever z > 0.
-        If z > ztemp Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
+        ' Below the last layer, its unit weight is extended downward. With no layers there is no
+        ' weight above z.
+        If z > ztemp And Layers.Count > 0 Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
 
         ' Pore pressure is subtracted only for the part of z below the water table.
         If GroundwaterTable.Exists And GroundwaterTable.Level < z Then

@@ -1214,6 +1214,11 @@ Namespace C1.Win.C1FlexGrid
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ''' <summary>Typed characters start editing (Mono otherwise reads them as the form's mnemonics).</summary>
+        Protected Overrides Function IsInputChar(charCode As Char) As Boolean
+            Return True
+        End Function
+
         ''' <summary>Moves the current cell; with extend, the selection anchor stays.</summary>
         Private Sub MoveTo(r As Integer, c As Integer, extend As Boolean)
             FinishEditing(False)

@@ -25,6 +25,8 @@ Friend Class clsSoilMedia
         Dim sig As Single
         Dim ztemp As Single
         Dim ztop As Single
+        ' With no layers yet (SPT rows typed first) there is no soil weight, nor stress, above z.
+        If Layers.Count = 0 Then Return 0
         For Each L As clsSoilLayer In Layers
             ztemp = ztop + L.Thickness
             ' Stops once the layer containing z has been added, because ztop then lies below z.
@@ -36,9 +38,9 @@ Friend Class clsSoilMedia
             End If
             ztop = ztemp
         Next
-        ' Below the last layer, its unit weight is extended downward. With no layers there is no
-        ' weight above z.
-        If z > ztemp And Layers.Count > 0 Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
+        ' Below the last layer, its unit weight is extended downward. This needs at least one
+        ' layer whenever z > 0.
+        If z > ztemp Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
 
         ' Pore pressure is subtracted only for the part of z below the water table.
         If GroundwaterTable.Exists And GroundwaterTable.Level < z Then

@@ -111,7 +111,8 @@ Namespace Global.System.Data.OleDb
         ''' <summary>A REAL column comes as a Double, as from Jet/ACE (Mono.Data.Sqlite gives a Single).</summary>
         Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
             Get
-                Return If(TypeOf r.GetValue(ordinal) Is Single, r.GetDouble(ordinal), r.GetValue(ordinal))
+                Dim value As Object = r.GetValue(ordinal)
+                Return If(TypeOf value Is Single, r.GetDouble(ordinal), value)
             End Get
         End Property
 

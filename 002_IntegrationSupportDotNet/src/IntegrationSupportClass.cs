@@ -17,14 +17,14 @@ namespace IntegrationSupportDotNet
         private delegate int InitWelrodexExDelegate(string AppName, string AppCode, string AppVersiong, string AppPass, int AppUrl, int AppHwnd, int iThreadId, int AppControl, int AppMode);
         private delegate void NotifyAppCloseDelegate();
         private delegate void GetRequestIdentifierValueDelegate(byte[] AppCode, byte[] Identifier, byte[] SessionId, byte[] Server, int size);
-        private delegate long GetProcessIdFromThreadDelegate(long ThreadId);
+        private delegate int GetProcessIdFromThreadDelegate(int ThreadId);
         /// <summary>
         /// No length travels with bReturn, so the caller must allocate it large enough for whatever
         /// the native function writes.
         /// </summary>
         private delegate void AesEncryptStringDelegate(string message, string Password, byte[] bReturn);
         private delegate void AesDecryptStringDelegate(string message, string Password, byte[] bReturn);
-        private delegate long getDashboardWindowHandleDelegate();
+        private delegate IntPtr getDashboardWindowHandleDelegate();
         private delegate int getDashboardVerificationMessageDelegate();
         private delegate void AesBase64EncryptStringDelegate(string message, string Password, byte[] bReturn);
         private delegate void AesBase64DecryptStringDelegate(string message, string Password, byte[] bReturn);
@@ -104,7 +104,7 @@ namespace IntegrationSupportDotNet
 
         public long GetProcessIdFromThread(long ThreadId)
         {
-            return _GetProcessIdFromThread(ThreadId);
+            return _GetProcessIdFromThread((int)ThreadId);
         }
 
         public void AesEncryptString(string message, string Password, byte[] bReturn)
@@ -119,7 +119,7 @@ namespace IntegrationSupportDotNet
 
         public long getDashboardWindowHandle()
         {
-            return _getDashboardWindowHandle();
+            return (long)_getDashboardWindowHandle();
         }
 
         public int getDashboardVerificationMessage()

@@ -43,14 +43,14 @@ void GetRequestIdentifierValue(char *AppCode, char *Identifier, char *SessionId,
 }
 
 /* The process id when the thread (a Linux thread id) belongs to this process, else 0. */
-int64_t GetProcessIdFromThread(int64_t ThreadId)
+int GetProcessIdFromThread(int ThreadId)
 {
     char path[64];
-    snprintf(path, sizeof path, "/proc/self/task/%lld", (long long)ThreadId);
+    snprintf(path, sizeof path, "/proc/self/task/%d", ThreadId);
     return ThreadId > 0 && access(path, F_OK) == 0 ? getpid() : 0;
 }
 
-int64_t getDashboardWindowHandle(void) { return 0; }
+intptr_t getDashboardWindowHandle(void) { return 0; }
 int getDashboardVerificationMessage(void) { return 0; }
 void ResetInactivity(void) { last_activity = time(NULL); }
 void EnableInactivityTimeout(int bEnable) { inactivity_enabled = bEnable != 0; last_activity = time(NULL); }

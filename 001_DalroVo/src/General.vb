@@ -313,9 +313,11 @@ Module General
         ' values.
         Dim arrBlows As Object = strBlowsFields.Split("|")
 
-        ' The depth is written into the SQL text and matched by exact equality, so Z must equal
-        ' the stored value exactly. Only the borehole name goes in as a parameter.
-        Dim cmd As New OleDb.OleDbCommand("SELECT * FROM [" & strTestTable & "] WHERE ([" & strDepthField & "]=" & Z & " AND [" & strBoreholeField & "]=?)", gINTcnn)
+        ' The depth is matched by exact equality, so Z must equal the stored value exactly. It goes
+        ' in as a parameter, as the 7 significant digits of the Single (0.1 stays 0.1), before the
+        ' borehole name: OLE DB parameters are positional.
+        Dim cmd As New OleDb.OleDbCommand("SELECT * FROM [" & strTestTable & "] WHERE ([" & strDepthField & "]=? AND [" & strBoreholeField & "]=?)", gINTcnn)
+        cmd.Parameters.AddWithValue("@z", CDbl(CDec(Z)))
         cmd.Parameters.AddWithValue("@bhname", If(strBoreholeName, ""))
         reader = cmd.ExecuteReader
 

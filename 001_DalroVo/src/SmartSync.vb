@@ -254,7 +254,7 @@ Public Class SmartSync
                         Data.DepthUnit = enDepthUnits.ft
                     End If
 
-                    Data.Get_CoordinatesStatus()
+                    Data.Coordinates_Status = Data.Get_CoordinatesStatus()
 
                     ' A _Zscale other than 1 means depths were converted. The notice is suppressed
                     ' in silent mode.

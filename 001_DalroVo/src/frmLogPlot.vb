@@ -175,7 +175,7 @@ Public Class frmLogPlot
             Do Until .EndOfStream
                 sLine = .ReadLine
                 '
-                If sLine.StartsWith("CURVE:") And sLine.Contains(cmbCurveBlocks.Text.Trim) Then Exit Do
+                If sLine.StartsWith("CURVE:") AndAlso sLine.Split(":")(1).Trim = cmbCurveBlocks.Text.Trim Then Exit Do
             Loop
             '
             Do Until .EndOfStream

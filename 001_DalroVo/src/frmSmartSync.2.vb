@@ -262,10 +262,10 @@ Partial Friend Class frmSmartSync
                         End If
                     Next
 
-                    ' When the summed penetration falls short of the refusal penetration, the
-                    ' count becomes the refusal blow count. For example, 150 + 100 = 250 < 300
-                    ' gives N = refusal blows.
-                    If dRef_pen < refusalPen Then iBlows = Val(txtRefusalBlows.Text)
+                    ' With the check enabled, when the summed penetration falls short of the
+                    ' refusal penetration, the count becomes the refusal blow count. For example,
+                    ' 150 + 100 = 250 < 300 gives N = refusal blows.
+                    If chkRefusalPenetration.Checked = True And dRef_pen < refusalPen Then iBlows = Val(txtRefusalBlows.Text)
                 End If
             Else
                 'we need to check if the blow counts are in the same field
@@ -276,9 +276,9 @@ Partial Friend Class frmSmartSync
                     If Not i = "" And Not myField = "" Then
                         If i.Contains(myField) Then
                             ' The text before the separator is the blows and the text after it is
-                            ' the penetration.
-                            Dim iLastPenetration As Integer = CInt(i.Split(myField)(0))
-                            dRef_pen = CSng(i.Split(myField)(1))
+                            ' the penetration. Val reads a missing or non-numeric part as 0.
+                            Dim iLastPenetration As Integer = Val(i.Split(myField)(0))
+                            dRef_pen = Val(i.Split(myField)(1))
                             ' A short penetration with the check enabled fixes N at the refusal
                             ' blows and stops adding further columns. The depth is still recorded.
                             If chkRefusalPenetration.Checked = True And dRef_pen < Val(txtRefusalPenetration.Text) Then iBlows = Val(txtRefusalBlows.Text) : Exit For 'we need to set the refusal blowcount and exit the loop
@@ -445,8 +445,14 @@ Partial Friend Class frmSmartSync
     End Sub
 
     Private Sub lst_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles lstBlows.ItemCheck, lstPenetrations.ItemCheck
-        CalculateAllSPT(False)
-        picGround.Refresh()
+        ' ItemCheck comes before the item's state changes, so the calculation is posted to run once
+        ' it has changed. Before the window exists LoadMySettings calculates after its checks.
+        If Not IsHandleCreated Then Exit Sub
+        BeginInvoke(New MethodInvoker(Sub()
+                                          If IsDisposed Then Exit Sub
+                                          CalculateAllSPT(False)
+                                          picGround.Refresh()
+                                      End Sub))
     End Sub
 
     Private Sub txtRefusal_TextChanged(sender As Object, e As EventArgs) Handles txtRefusalPenetration.TextChanged, txtRefusalBlows.TextChanged, txtSameField_Separator.TextChanged

@@ -358,10 +358,11 @@ Partial Friend Class frmSmartSync
 
             ' The scale turns source depths into output units: metres to feet is 3.28084 and feet
             ' to metres is 0.3048, so a 10 m layer bottom becomes 32.81 ft. When source and output
-            ' units already match, neither branch runs and _Zscale keeps its value, 1 unless set
-            ' before. blnGIS is checked last so that it overrides both conversions with 1.
+            ' units already match, or no unit was read, neither branch runs and _Zscale stays 1.
+            ' blnGIS is checked last so that it overrides both conversions with 1.
+            _Zscale = 1
             If DepthUnit = "m" And MetricOutputUnits = False Then _Zscale = 3.28084
-            If DepthUnit.Trim = "ft" And MetricOutputUnits = True Then _Zscale = 0.3048
+            If Trim(DepthUnit) = "ft" And MetricOutputUnits = True Then _Zscale = 0.3048
             If blnGIS Then _Zscale = 1
 
             ' The selection is remembered before the loop moves it, because the loop below changes
@@ -522,8 +523,9 @@ Partial Friend Class frmSmartSync
     End Sub
 
     ''' <summary>
-    ''' The file is looked up in the startup folder first, then in the user's application data
-    ''' folder. Lines are read by position and must match the order in SaveMySettings.
+    ''' Without a file name the user's mapping in the application data folder is read, made on first
+    ''' use from the typical mapping of the startup folder. Lines are read by position and must
+    ''' match the order in SaveMySettings.
     ''' </summary>
     Private Sub LoadMySettings(Optional ByVal strMappingFile As String = "")
         Dim r As StreamReader
@@ -535,11 +537,14 @@ Partial Friend Class frmSmartSync
         Try
             If strMappingFile = "" Then
                 strMappingFile = System.Windows.Forms.Application.StartupPath & "\gINT_Typical.ini"
-            End If
-
-            If Not System.IO.File.Exists(strMappingFile) Then
+                ' SaveMySettings writes here, so the user's saved mapping wins. With neither file
+                ' (a first run without the typical mapping) the defaults stay.
                 strMappingFileCurrent = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\gINT_Typical.ini"
-                If System.IO.File.Exists(strMappingFileCurrent) Then strMappingFile = strMappingFileCurrent Else System.IO.File.Copy(strMappingFile, strMappingFileCurrent, True)
+                If Not System.IO.File.Exists(strMappingFileCurrent) Then
+                    If Not System.IO.File.Exists(strMappingFile) Then Exit Sub
+                    System.IO.File.Copy(strMappingFile, strMappingFileCurrent, True)
+                End If
+                strMappingFile = strMappingFileCurrent
             End If
             lblMappingFile.Text = "Mapping File " & strMappingFileCurrent
             r = New StreamReader(strMappingFile)

@@ -76,4 +76,19 @@ Public Class ImportFormsTests
             Assert.Equal({12.0F, 20.0F}, bh.SPT.Select(Function(s) s.N60))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub frmLogPlot_loads_the_curve_block_of_the_selected_name()
+        Dim f As String = NewFile(".dat", "LogPlot data", "LITH:", "0" & vbTab & "6" & vbTab & "Dense SAND", "wet^", "END-DATA:",
+                                  "CURVE: SPT-N60", "1" & vbTab & "15", "END-DATA:",
+                                  "CURVE: SPT", "1.5" & vbTab & "12", "3" & vbTab & "20", "END-DATA:")
+        Using frm As New frmLogPlot With {.MetricOutputUnits = True}
+            frm.Show()
+            General.dataFilename = f
+            frm.GetType.GetMethod("LoadLogPlot", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+            frm.cmbCurveBlocks.SelectedIndex = 1
+            frm.btnImport.PerformClick()
+            Assert.Equal({12.0F, 20.0F}, frm.tmpBoreholes.Single.SPT.Select(Function(s) s.N60))
+        End Using
+    End Sub
 End Class

@@ -190,6 +190,83 @@ Public Class SmartSyncTests
         Assert.True(frm.chkRefusalBlows.Checked)
     End Sub
 
+    ' One borehole, in metres, with a blow count and a penetration field in the BLOWS table; the
+    ' second test has no penetration and its blows are written "20/".
+    Private Const PENETRATIONS As String =
+        "CREATE TABLE PROJECT (Name TEXT, Input_Unit TEXT); INSERT INTO PROJECT VALUES ('Pier 4', 'm');" &
+        "CREATE TABLE POINT (POINTID TEXT); INSERT INTO POINT VALUES ('BH-1');" &
+        "CREATE TABLE LITHOLOGY (POINTID TEXT, DEPTH REAL, BOTTOM REAL, GRAPHIC TEXT); INSERT INTO LITHOLOGY VALUES ('BH-1', 0, 5, 'SP');" &
+        "CREATE TABLE BLOWS (POINTID TEXT, DEPTH REAL, Blows_1 TEXT, Pen_1 REAL); INSERT INTO BLOWS VALUES ('BH-1', 1, '12', 0.15), ('BH-1', 2, '20/', NULL);"
+
+    <Fact>
+    Public Sub A_short_penetration_gives_the_refusal_blows_only_when_that_check_is_on()
+        Dim db As String = MakeDb(PENETRATIONS, ".gpj")
+        For Each refusal As Boolean In {False, True}
+            With OpenForm(db, True)
+                .lstBlows.SetItemChecked(.lstBlows.Items.IndexOf("Blows_1"), True)
+                .lstPenetrations.SetItemChecked(.lstPenetrations.Items.IndexOf("Pen_1"), True)
+                .chkRefusalPenetration.Checked = refusal
+                .Import_Click()
+                AssertSPT(.Boreholes.Single.SPT, If(refusal, {1.0F, 50, 2, 50}, {1.0F, 12, 2, 20}))
+            End With
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Reads_blows_and_penetration_in_one_field_when_the_penetration_is_missing()
+        With OpenForm(MakeDb(PENETRATIONS, ".gpj"), True)
+            .lstBlows.SetItemChecked(.lstBlows.Items.IndexOf("Blows_1"), True)
+            .rbSame.Checked = True : .txtSameField_Separator.Text = "/"
+            .Import_Click()
+            AssertSPT(.Boreholes.Single.SPT, 1, 12, 2, 20)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub The_preview_follows_each_check_of_a_blow_field()
+        With OpenForm(MakeDb(String.Format(GINT, "m"), ".gpj"), True)
+            ' BH-1 at 1.5 m: 4, 6 and 7 blows.
+            .lstBlows.SetItemChecked(1, True) : Application.DoEvents()
+            Assert.Equal(6, CInt(.dgTests.GetData(1, 1)))
+            .lstBlows.SetItemChecked(2, True) : Application.DoEvents()
+            Assert.Equal(13, CInt(.dgTests.GetData(1, 1)))
+            .lstBlows.SetItemChecked(1, False) : Application.DoEvents()
+            Assert.Equal(7, CInt(.dgTests.GetData(1, 1)))
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub Finds_the_blows_at_a_fractional_depth_where_the_decimal_separator_is_a_comma()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            With OpenForm(MakeDb(String.Format(GINT, "m"), ".gpj"), True)
+                .lstBlows.SetItemChecked(2, True)
+                .Import_Click()
+                AssertSPT(.Boreholes(0).SPT, 1.5, 7, 3, 15, 6, 40)
+            End With
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Imports_depths_as_they_are_when_the_project_gives_no_depth_unit()
+        With OpenForm(MakeDb(String.Format(GINT, "m") & "DELETE FROM PROJECT;", ".gpj"), True)
+            .Import_Click()
+            Assert.True(.blnUserConfirmed)
+            Assert.Equal(10, CDbl(.Boreholes(0).TotalDepth), 2)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub Opens_without_a_message_before_any_mapping_file_exists()
+        ' The test host's folder holds no gINT_Typical.ini, and the user has saved no mapping yet.
+        File.Delete(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, "gINT_Typical.ini"))
+        OpenForm(MakeDb(String.Format(GINT, "m"), ".gpj"), True)
+        Assert.Empty(Messages)
+    End Sub
+
     <Fact>
     Public Sub Import_SmartSync_refuses_without_the_licence()
         Dim sync As New SmartSync

@@ -43,19 +43,19 @@ Public Class frmGeoSystem
             'get the two necessary parameters based on user input
             Dim LocalFilePath As String = lblFilename.Text.Substring(0, lblFilename.Text.LastIndexOf("\") + 1)
             Dim ProjectName As String = lblFilename.Text.Substring(lblFilename.Text.LastIndexOf("\") + 1)
-            db = OsObject.ProjectBind(ProjectName, LocalFilePath, 0, 0, False)
-
-            'set depth unit based on db.Units
-            If db.Units <> 0 Then
-                cmbDepthUnit.SelectedIndex = 0      'metric
-            Else
-                cmbDepthUnit.SelectedIndex = 4      'imperial
-            End If
-
-            Dim obj As Object
-            'read the borehole names
-            lstBoreholes.Items.Clear()
             Try
+                db = OsObject.ProjectBind(ProjectName, LocalFilePath, 0, 0, False)
+
+                'set depth unit based on db.Units
+                If db.Units <> 0 Then
+                    cmbDepthUnit.SelectedIndex = 0      'metric
+                Else
+                    cmbDepthUnit.SelectedIndex = 4      'imperial
+                End If
+
+                Dim obj As Object
+                'read the borehole names
+                lstBoreholes.Items.Clear()
                 With db
                     obj = .BeginSequentialList
                     Try
@@ -75,10 +75,10 @@ Public Class frmGeoSystem
 
             Finally
                 'clean up
-                OsObject.Release(db)
+                If db IsNot Nothing Then OsObject.Release(db)
                 db = Nothing
 
-                ' The server is released and shut down even when reading fails.
+                ' The server is released and shut down even when binding or reading fails.
                 OsObject.Quit()
                 OsObject = Nothing
             End Try
@@ -120,8 +120,8 @@ Public Class frmGeoSystem
                     .EndSequentialList()
                 End Try
 
-                'get current borehole
-                objG = .ReferenceGroupReadOnly(strBH)
+                'get current borehole: strBH is its place in the list, which gives its group number
+                objG = .ReferenceGroupReadOnly(lstGroup(CInt(strBH)))
 
                 'clear datagrids
                 dgSPT.Rows.Count = 1

@@ -5,7 +5,7 @@
 '   UNITS<TAB><0 = imperial, other = metric>                    (optional, default 0)
 '   <group name><TAB><id><TAB><symbol><TAB><value>              (one line per value)
 ' Groups come in the order they first appear and are numbered from 1; a group's IDMax is its highest id.
-' A symbol with no value reads as "". ReferenceGroupReadOnly takes a group's name or its 0-based place.
+' A symbol with no value reads as "". ReferenceGroupReadOnly takes a group's name or its group number.
 Imports System.Runtime.InteropServices
 
 Namespace Global.VES.SymbolTable
@@ -61,7 +61,7 @@ Namespace Global.VES.SymbolTable
 
         Public Function ReferenceGroupReadOnly(ByVal reference As String) As SymbolGroup
             Dim g As SymbolGroup = Groups.Find(Function(x) x.GroupName = reference)
-            If g Is Nothing AndAlso IsNumeric(reference) Then g = Groups(CInt(reference))
+            If g Is Nothing AndAlso IsNumeric(reference) Then g = Groups.Find(Function(x) x.GroupNumber = CInt(reference))
             Return g
         End Function
     End Class

@@ -189,7 +189,7 @@ Module General
             ' Empty strings, not Nothing, mark a missing axis for HasCoordinates.
             c.X = ""
             c.Y = ""
-            c.Y = ""
+            c.Z = ""
 
             ' "(none)" is the value that skips an axis, so that coordinate stays empty.
             If strXField <> "(none)" Then

@@ -165,6 +165,7 @@ Partial Friend Class frmSmartSync
         End If
 
         g.DrawRectangle(New Pen(Color.Black, 1), 15, 15, picGround.Width - 30, picGround.Height - 30)
+        myPen.Dispose() : myPen2.Dispose() : myFont.Dispose() : myFontBold.Dispose()
     End Sub
 
     Private Sub picGround_Paint(sender As Object, e As PaintEventArgs) Handles picGround.Paint
@@ -215,6 +216,7 @@ Partial Friend Class frmSmartSync
         ' remain.
         dgTests.Rows.Count = 1
         If lstBlows.CheckedItems.Count = 0 Then
+            SPT = New List(Of SmartSync.stData_SPT)
             Exit Sub
         End If
 
@@ -404,10 +406,11 @@ Partial Friend Class frmSmartSync
             Dim screenSize As Rectangle = Screen.PrimaryScreen.Bounds
             Dim bitmap As New Bitmap(picGround.Bounds.Width, picGround.Bounds.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Dim graphic As Graphics = Graphics.FromImage(bitmap)
-            ' Pixels are read from the screen at the form's position, so anything covering
-            ' picGround at that moment ends up in the image.
-            graphic.CopyFromScreen(Left + picGround.Bounds.X + 3, Top + 30 + picGround.Bounds.Y, 0, 0, picGround.Bounds.Size, CopyPixelOperation.SourceCopy)
+            ' Pixels are read from the screen at picGround's own screen position, so anything
+            ' covering picGround at that moment ends up in the image.
+            graphic.CopyFromScreen(picGround.Parent.PointToScreen(picGround.Location), Point.Empty, picGround.Bounds.Size, CopyPixelOperation.SourceCopy)
             bitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Png)
+            graphic.Dispose() : bitmap.Dispose()
             MsgBox("Schematic Stragraphy Saved:" & vbCrLf & SaveFileDialog1.FileName, MsgBoxStyle.Information)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -23,11 +23,10 @@ Partial Class frmSmartSync
             If MsgBox("Warning!" & vbNewLine & "Manually editing the mapping file can have an impact on how SmartSync loads project data from your databse files. " & _
                       "Please refer to the user's manual and read about the Mapping Files before editing this file.", MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "Mapping File") = MsgBoxResult.Cancel Then Exit Sub
             ' The first 13 characters of the label text are skipped as a prefix before the path.
-            ' Shorter text, or a path that cannot be opened, throws and is silently ignored by the
-            ' empty Catch.
+            ' Shorter text, or a path that cannot be opened, throws and the message is shown.
             Process.Start(lblMappingFile.Text.Substring(13))
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Mapping File")
         End Try
     End Sub
 

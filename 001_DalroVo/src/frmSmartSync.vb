@@ -71,6 +71,8 @@ Partial Friend Class frmSmartSync
             cmbTest_Table.Items.Clear()
             cmbCoordinatesTable.Items.Clear()
             cmbCoordinatesTable.Items.Add("(none)")
+            cmbDepthUnit_Table.Items.Clear()
+            cmbGroundwater_Table.Items.Clear()
 
             ' get list of tables into combo boxes
             For Each strTable In getTablesList()
@@ -290,9 +292,9 @@ Partial Friend Class frmSmartSync
 
         FillFieldsListCombo(cmbSoilLayers_Table.Text, cmbSoilLayers_From)
         Application.DoEvents()
-        If cmbSoilLayers_Descr.Items.Contains("Graphic") Then cmbSoilLayers_Descr.Text = "Graphic"
         FillFieldsListCombo(cmbSoilLayers_Table.Text, cmbSoilLayers_To)
         FillFieldsListCombo(cmbSoilLayers_Table.Text, cmbSoilLayers_Descr)
+        If cmbSoilLayers_Descr.Items.Contains("Graphic") Then cmbSoilLayers_Descr.Text = "Graphic"
 
     End Sub
 

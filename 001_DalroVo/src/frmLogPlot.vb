@@ -59,51 +59,56 @@ Public Class frmLogPlot
         Dim sLine As String
         '
         firstRow = True
-        With sr
-            Do Until .EndOfStream
-                sLine = .ReadLine
+        ' The file is closed also when a line cannot be read; the caller reports the error.
+        Try
+            With sr
+                Do Until .EndOfStream
+                    sLine = .ReadLine
+                    '
+                    If sLine.StartsWith("LITH:") Then Exit Do
+                Loop
                 '
-                If sLine.StartsWith("LITH:") Then Exit Do
-            Loop
-            '
-            Do Until .EndOfStream
-                sLine = .ReadLine
+                Do Until .EndOfStream
+                    sLine = .ReadLine
+                    '
+                    If sLine.EndsWith("END-DATA:") Then Exit Do
+                    '
+                    If firstRow Then
+                        ' Only the first line after a line ending in "^" starts a new layer. The lines
+                        ' that follow it are skipped until the next "^" line. The first line after
+                        ' LITH: always counts as a record.
+                        firstRow = False ' here there should be a row ...
+                        rRows += 1 ' next row for the new record
+                        dgLayers.Rows.Count += 1
+                        'now buld the datagrid row from the file's row (tab delimited)
+                        dgLayers.Rows(rRows)(0) = sLine.Split(vbTab)(0)
+                        dgLayers.Rows(rRows)(1) = sLine.Split(vbTab)(1)
+                        ' Thickness is the absolute gap between From and To, so 2.5 and 4.0 give 1.5
+                        ' whichever one comes first.
+                        dgLayers.Rows(rRows)(2) = Math.Abs(Val(dgLayers.Rows(rRows)(0)) - Val(dgLayers.Rows(rRows)(1)))
+                        dgLayers.Rows(rRows)(3) = sLine.Split(vbTab)(2)
+                    End If
+                    If sLine.EndsWith("^") Then
+                        firstRow = True
+                    End If
+                Loop
                 '
-                If sLine.EndsWith("END-DATA:") Then Exit Do
-                '
-                If firstRow Then
-                    ' Only the first line after a line ending in "^" starts a new layer. The lines
-                    ' that follow it are skipped until the next "^" line. The first line after
-                    ' LITH: always counts as a record.
-                    firstRow = False ' here there should be a row ...
-                    rRows += 1 ' next row for the new record
-                    dgLayers.Rows.Count += 1
-                    'now buld the datagrid row from the file's row (tab delimited)
-                    dgLayers.Rows(rRows)(0) = sLine.Split(vbTab)(0)
-                    dgLayers.Rows(rRows)(1) = sLine.Split(vbTab)(1)
-                    ' Thickness is the absolute gap between From and To, so 2.5 and 4.0 give 1.5
-                    ' whichever one comes first.
-                    dgLayers.Rows(rRows)(2) = Math.Abs(Val(dgLayers.Rows(rRows)(0)) - Val(dgLayers.Rows(rRows)(1)))
-                    dgLayers.Rows(rRows)(3) = sLine.Split(vbTab)(2)
-                End If
-                If sLine.EndsWith("^") Then
-                    firstRow = True
-                End If
-            Loop
-            '
-            Do Until .EndOfStream
-                sLine = .ReadLine
-                '
-                'also fill in the combo box
-                If sLine.StartsWith("CURVE:") Then
-                    ' The block name is the text after the first colon, trimmed. The lookup on
-                    ' selection matches against this name.
-                    cmbCurveBlocks.Items.Add(sLine.Split(":")(1).Trim)
-                End If
-            Loop
+                Do Until .EndOfStream
+                    sLine = .ReadLine
+                    '
+                    'also fill in the combo box
+                    If sLine.StartsWith("CURVE:") Then
+                        ' The block name is the text after the first colon, trimmed. The lookup on
+                        ' selection matches against this name.
+                        cmbCurveBlocks.Items.Add(sLine.Split(":")(1).Trim)
+                    End If
+                Loop
 
-            .Close()
-        End With
+                .Close()
+            End With
+        Finally
+            sr.Close()
+        End Try
         '
         If cmbCurveBlocks.Items.Count > 0 Then cmbCurveBlocks.SelectedIndex = 0
     End Sub
@@ -170,31 +175,38 @@ Public Class frmLogPlot
         '
         dgTests.Rows.Count = 2 ' reset grid
         firstRow = True
-        With sr
-            'skip to the right place
-            Do Until .EndOfStream
-                sLine = .ReadLine
+        ' A line the block cannot be read from is reported here, and the file is closed either way.
+        Try
+            With sr
+                'skip to the right place
+                Do Until .EndOfStream
+                    sLine = .ReadLine
+                    '
+                    If sLine.StartsWith("CURVE:") AndAlso sLine.Split(":")(1).Trim = cmbCurveBlocks.Text.Trim Then Exit Do
+                Loop
                 '
-                If sLine.StartsWith("CURVE:") AndAlso sLine.Split(":")(1).Trim = cmbCurveBlocks.Text.Trim Then Exit Do
-            Loop
-            '
-            Do Until .EndOfStream
-                sLine = .ReadLine
-                '
-                If sLine.EndsWith("END-DATA:") Then Exit Do  ' by default there are always 2 of blocks like this.
-                '
-                rRows += 1 ' next row for the new record
-                dgTests.Rows.Count += 1
-                dgTests.Rows(rRows)(0) = sLine.Split(vbTab)(0)
-                ' Column 1 is the distance from the first reading in the block. For example, a
-                ' first depth of 1.5 and a row depth of 4.5 give 3.0. Import reads its depth from
-                ' this column.
-                dgTests.Rows(rRows)(1) = Math.Abs(Val(dgTests.Rows(rRows)(0)) - Val(dgTests.Rows(1)(0)))
-                dgTests.Rows(rRows)(2) = sLine.Split(vbTab)(1)
-            Loop
+                Do Until .EndOfStream
+                    sLine = .ReadLine
+                    '
+                    If sLine.EndsWith("END-DATA:") Then Exit Do  ' by default there are always 2 of blocks like this.
+                    '
+                    rRows += 1 ' next row for the new record
+                    dgTests.Rows.Count += 1
+                    dgTests.Rows(rRows)(0) = sLine.Split(vbTab)(0)
+                    ' Column 1 is the distance from the first reading in the block. For example, a
+                    ' first depth of 1.5 and a row depth of 4.5 give 3.0. Import reads its depth from
+                    ' this column.
+                    dgTests.Rows(rRows)(1) = Math.Abs(Val(dgTests.Rows(rRows)(0)) - Val(dgTests.Rows(1)(0)))
+                    dgTests.Rows(rRows)(2) = sLine.Split(vbTab)(1)
+                Loop
 
-            .Close()
-        End With
+                .Close()
+            End With
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     Private Sub cmbDepthUnit_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDepthUnit.SelectedIndexChanged

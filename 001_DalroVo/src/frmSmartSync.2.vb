@@ -165,6 +165,7 @@ Partial Friend Class frmSmartSync
         End If
 
         g.DrawRectangle(New Pen(Color.Black, 1), 15, 15, picGround.Width - 30, picGround.Height - 30)
+        myPen.Dispose() : myPen2.Dispose() : myFont.Dispose() : myFontBold.Dispose()
     End Sub
 
     Private Sub picGround_Paint(sender As Object, e As PaintEventArgs) Handles picGround.Paint
@@ -215,6 +216,7 @@ Partial Friend Class frmSmartSync
         ' remain.
         dgTests.Rows.Count = 1
         If lstBlows.CheckedItems.Count = 0 Then
+            SPT = New List(Of SmartSync.stData_SPT)
             Exit Sub
         End If
 
@@ -262,10 +264,10 @@ Partial Friend Class frmSmartSync
                         End If
                     Next
 
-                    ' When the summed penetration falls short of the refusal penetration, the
-                    ' count becomes the refusal blow count. For example, 150 + 100 = 250 < 300
-                    ' gives N = refusal blows.
-                    If dRef_pen < refusalPen Then iBlows = Val(txtRefusalBlows.Text)
+                    ' With the check enabled, when the summed penetration falls short of the
+                    ' refusal penetration, the count becomes the refusal blow count. For example,
+                    ' 150 + 100 = 250 < 300 gives N = refusal blows.
+                    If chkRefusalPenetration.Checked = True And dRef_pen < refusalPen Then iBlows = Val(txtRefusalBlows.Text)
                 End If
             Else
                 'we need to check if the blow counts are in the same field
@@ -276,9 +278,9 @@ Partial Friend Class frmSmartSync
                     If Not i = "" And Not myField = "" Then
                         If i.Contains(myField) Then
                             ' The text before the separator is the blows and the text after it is
-                            ' the penetration.
-                            Dim iLastPenetration As Integer = CInt(i.Split(myField)(0))
-                            dRef_pen = CSng(i.Split(myField)(1))
+                            ' the penetration. Val reads a missing or non-numeric part as 0.
+                            Dim iLastPenetration As Integer = Val(i.Split(myField)(0))
+                            dRef_pen = Val(i.Split(myField)(1))
                             ' A short penetration with the check enabled fixes N at the refusal
                             ' blows and stops adding further columns. The depth is still recorded.
                             If chkRefusalPenetration.Checked = True And dRef_pen < Val(txtRefusalPenetration.Text) Then iBlows = Val(txtRefusalBlows.Text) : Exit For 'we need to set the refusal blowcount and exit the loop
@@ -404,10 +406,11 @@ Partial Friend Class frmSmartSync
             Dim screenSize As Rectangle = Screen.PrimaryScreen.Bounds
             Dim bitmap As New Bitmap(picGround.Bounds.Width, picGround.Bounds.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Dim graphic As Graphics = Graphics.FromImage(bitmap)
-            ' Pixels are read from the screen at the form's position, so anything covering
-            ' picGround at that moment ends up in the image.
-            graphic.CopyFromScreen(Left + picGround.Bounds.X + 3, Top + 30 + picGround.Bounds.Y, 0, 0, picGround.Bounds.Size, CopyPixelOperation.SourceCopy)
+            ' Pixels are read from the screen at picGround's own screen position, so anything
+            ' covering picGround at that moment ends up in the image.
+            graphic.CopyFromScreen(picGround.Parent.PointToScreen(picGround.Location), Point.Empty, picGround.Bounds.Size, CopyPixelOperation.SourceCopy)
             bitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Png)
+            graphic.Dispose() : bitmap.Dispose()
             MsgBox("Schematic Stragraphy Saved:" & vbCrLf & SaveFileDialog1.FileName, MsgBoxStyle.Information)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -445,8 +448,14 @@ Partial Friend Class frmSmartSync
     End Sub
 
     Private Sub lst_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles lstBlows.ItemCheck, lstPenetrations.ItemCheck
-        CalculateAllSPT(False)
-        picGround.Refresh()
+        ' ItemCheck comes before the item's state changes, so the calculation is posted to run once
+        ' it has changed. Before the window exists LoadMySettings calculates after its checks.
+        If Not IsHandleCreated Then Exit Sub
+        BeginInvoke(New MethodInvoker(Sub()
+                                          If IsDisposed Then Exit Sub
+                                          CalculateAllSPT(False)
+                                          picGround.Refresh()
+                                      End Sub))
     End Sub
 
     Private Sub txtRefusal_TextChanged(sender As Object, e As EventArgs) Handles txtRefusalPenetration.TextChanged, txtRefusalBlows.TextChanged, txtSameField_Separator.TextChanged

@@ -117,4 +117,22 @@ Public Class SptDocumentTests
         IO.File.Delete(f)
     End Sub
 
+    <Fact>
+    Public Sub SingleValueResults_KeepTheirFractionUnderACommaCulture()
+        ' The methods hold the number as text and read it back before the unit change and rounding.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            ' 500·(20 + 15)/1000 = 17.5 MPa, 2.5·7 = 17.5 kPa, 20/34·95.76 = 56.3 kPa
+            Assert.Equal(17.5, CDbl(ElasticModulus.getEs_Sand(ElasticModulus.ModulusMethod.Bowls_Table5_6__Sand_NormallyConsolidated1, 20, 1, 20, 20)), 3)
+            Assert.Equal(17.5, CDbl(Su.getSu(Su.enSPT_Su.Bowles1988, 7, 7)), 3)
+            Assert.Equal(56.3, CDbl(Pile.getPileBearing(Pile.enSPT_Pile.fus_ReeseWright1977, 20, 20, New stFooting)), 3)
+            ' 95.64·20^0.301 = 235.6 m/s, rounded to 236
+            Assert.Equal(236.0, CDbl(ShearWaveVelocity.getVs(ShearWaveVelocity.SptVelocityMethod.Maheswari_Boominathan_Dodagoudar, 20)), 3)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
 End Class

@@ -202,15 +202,15 @@ Friend Module ElasticModulus
 
         End Select
 
-        ' Only single-value results reach this point; Val turns the text back into a number for
+        ' Only single-value results reach this point; CDbl turns the text back into a number for
         ' the unit change.
-        myEs = Val(myEs)
+        myEs = CDbl(myEs)
 
         ' Example: 10 becomes 208.9 after rounding.
         If mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.US_Customary Then myEs = myEs * 20.885416340332036
 
 
-        myEs = Math.Round(Val(myEs), 1)
+        myEs = Math.Round(CDbl(myEs), 1)
 
         Return myEs
 

@@ -42,8 +42,8 @@ Module Pile
             Case enSPT_Pile.qup_Detta
                 Dim qup_low As Single = 1.75 * N60 * 95.76
                 Dim qup_high As Single = (35 / 6) * N60 * 95.76
-                ' Only this branch returns a range as text. It must exit here, because the Val
-                ' call at the end would keep only the leading number.
+                ' Only this branch returns a range as text. It must exit here, because the CDbl
+                ' call at the end cannot read a range.
                 getPileBearing = "~ " & Math.Round(qup_low * f_conv, 1) & " to " & Math.Round(qup_high * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_QuirosReese1977
@@ -111,7 +111,7 @@ Module Pile
         End If
 
         ' A ref outside the enum matches no case and ends up as "0".
-        getPileBearing = Math.Round(Val(getPileBearing), 1)
+        getPileBearing = Math.Round(CDbl(getPileBearing), 1)
 
 
     End Function

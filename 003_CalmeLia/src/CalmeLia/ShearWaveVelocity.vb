@@ -327,7 +327,7 @@ Module ShearWaveVelocity
         ' method matched by no Case returns an empty string.
         If IsNumeric(res) Then
             'POMNOZI sa konverzionim faktorom, da bi se dobili rezultati za m/s ILI feet/s zavisno od UnitsSystem flaga
-            res = Math.Round(Val(res) * usCoeff)
+            res = Math.Round(CDbl(res) * usCoeff)
         End If
         Return res
     End Function

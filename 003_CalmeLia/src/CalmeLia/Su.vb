@@ -217,9 +217,9 @@ Module Su
         ' Only single-value cases reach this point, and s still holds kPa text here.
         If UnitsSystem = enUnitsSystem.US_Customary Then s = CDbl(s) * k
 
-        ' Val parses the text back to a number. Metric keeps 1 decimal and US keeps 2, because US
+        ' CDbl parses the text back to a number. Metric keeps 1 decimal and US keeps 2, because US
         ' values are about 48 times smaller. Example: 90 kPa becomes 1.88.
-        s = Math.Round(Val(s), IIf(UnitsSystem = enUnitsSystem.Metric, 1, 2))
+        s = Math.Round(CDbl(s), IIf(UnitsSystem = enUnitsSystem.Metric, 1, 2))
         Return s
 
     End Function

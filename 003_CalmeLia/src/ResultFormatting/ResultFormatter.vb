@@ -98,7 +98,7 @@ Module ResultFormatter
 
         If AppConfig.AppOptions.Unit = AppConfig.AppOptions.UnitSystem.Imperial Then VC = VC * Ak
 
-        Return Math.Round(Val(VC), 1)
+        Return Math.Round(CDbl(VC), 1)
 
 
     End Function

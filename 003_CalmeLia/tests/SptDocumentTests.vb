@@ -135,4 +135,25 @@ Public Class SptDocumentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Calculate_PileShaftFrictionAveragesNAlongTheShaft()
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Dim d As New SptDocument
+        d.Soil.AddLayer(20, 20, "Sand", 0.3, 1)
+        d.N60 = 40
+        d.Footing.Width = 1 : d.Footing.Length = 1 : d.Footing.Load = 100
+        ' a 10 m pile, 0.5 m wide: N60 = 10 at 2 and 5 m along the shaft, 40 at 9 m near the tip
+        d.Footing.PileLength = 10 : d.Footing.PileDiameter = 0.5
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10, 10, 2))
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10, 10, 5))
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(40, 40, 9))
+        d.Calculate(10)
+        Dim rows() As String = d.TextResults.Pile.Split("|"c)
+        ' the shaft average is (10 + 10 + 40)/3 = 20: Meyerhof fs = 20 and 2·20 kPa, Quiros-Reese 2.49·20
+        Assert.Equal(20.0, CDbl(rows(Pile.enSPT_Pile.fus_Meyerhof_small - 1).Split(vbTab)(1)), 3)
+        Assert.Equal(40.0, CDbl(rows(Pile.enSPT_Pile.fus_Meyerhof_large - 1).Split(vbTab)(1)), 3)
+        Assert.Equal(49.8, CDbl(rows(Pile.enSPT_Pile.fus_QuirosReese1977 - 1).Split(vbTab)(1)), 3)
+    End Sub
+
 End Class

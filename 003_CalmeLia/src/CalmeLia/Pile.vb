@@ -7,8 +7,8 @@ Module Pile
     ''' end.
     ''' </summary>
     Function getPileBearing(ref As enSPT_Pile, N60 As Single, N1_60 As Single, f As stFooting, Optional SigEff As Single = 0) As String
-        ' Averages N over depths from 8 pile diameters above the pile tip to 3 diameters below it.
-        Dim af = Settlement.getAverageSPT(f.PileLength - 8 * f.PileDiameter, f.PileLength + 3 * f.PileDiameter, False)
+        ' Averages N along the shaft, from the surface down to the pile tip, for the shaft friction.
+        Dim af = Settlement.getAverageSPT(0, f.PileLength, False)
 
         'f_conv: Unit conversion for pile bearing
         Dim f_conv As Single = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.020885416340332037)

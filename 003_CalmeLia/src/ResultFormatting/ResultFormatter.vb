@@ -28,9 +28,8 @@ Module ResultFormatter
 
         Dim Dr As Single
 
-        ' Averages from 8 diameters above the depth to 3 below it. Depth 10 with Diameter 0.5
-        ' spans 6 to 11.5.
-        Dr = hVrkpHEYUEjrdE8kecu.ValueRange.GetAverage(Str.Depth - 8 * Str.Diameter, Str.Depth + 3 * Str.Diameter)
+        ' Averages along the shaft, from the surface down to the depth, for the shaft friction.
+        Dr = hVrkpHEYUEjrdE8kecu.ValueRange.GetAverage(0, Str.Depth)
         Dim Ak As Single : Ak = IIf(AppConfig.AppOptions.Unit = AppConfig.AppOptions.UnitSystem.Metric, 1, 0.020885416340332037)
         Dim VC As String
 

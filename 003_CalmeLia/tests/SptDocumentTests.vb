@@ -156,4 +156,25 @@ Public Class SptDocumentTests
         Assert.Equal(49.8, CDbl(rows(Pile.enSPT_Pile.fus_QuirosReese1977 - 1).Split(vbTab)(1)), 3)
     End Sub
 
+    <Fact>
+    Public Sub Calculate_SettlementOfA2mFooting()
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Dim d As New SptDocument
+        d.Soil.AddLayer(20, 20, "Sand", 0.3, 1)
+        d.N60 = 20
+        d.Footing.Width = 2 : d.Footing.Length = 2 : d.Footing.Load = 200
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(20, 20, 2))
+        d.Calculate(1)
+        Dim s() As String = d.TextResults.Settlement.Split("|"c)
+        ' net pressure 200 - 20 = 180 kPa; N60 = 20 from D to D + B
+        ' Peck, Hanson and Thornburn: sv' = 60 kPa at D + B, above 0.25 tsf, so CN = 0.77·log10(20/pp)
+        Dim pp As Double = 60 / 95.67
+        Assert.Equal(180 / 95.67 / (0.11 * 0.77 * Math.Log10(20 / pp) * 20) * 2.54,
+                     CDbl(s(Settlement.SettlementMethod.PeckHansonThornburn1974 - 1).Split(vbTab)(1)), 3)
+        ' Burland and Burbidge, normally consolidated: (B/0.3048 m)^0.7, influence depth 1.4·B^0.75 < 2B
+        Assert.Equal(0.14 * 1.71 / 20 ^ 1.4 * (2 / 0.3048) ^ 0.7 * 180 / 95.67 * 30.48,
+                     CDbl(s(Settlement.SettlementMethod.BurlandBurbidge1985_NormallyCons - 1).Split(vbTab)(1)), 3)
+    End Sub
+
 End Class

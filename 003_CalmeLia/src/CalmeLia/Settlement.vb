@@ -69,13 +69,14 @@ Module Settlement
                 Else
                     Cw = 1
                 End If
-                ' pp = 0 is handled apart because 20 / pp would divide by zero.
+                ' The corrected N: from 0.25 tsf up CN = 0.77·log10(20/pp), below it CN falls
+                ' linearly from 2 at pp = 0 (2 - 2.16·0.25 meets the log at about 1.46).
                 If pp = 0 Then
                     qa = 2 * N
-                ElseIf pp <= 0.25 Then
-                    qa = 0.77 * Math.Log10(20 / pp) * N
+                ElseIf pp < 0.25 Then
+                    qa = (2 - 2.16 * pp) * N
                 Else
-                    qa = 0.4 * N
+                    qa = 0.77 * Math.Log10(20 / pp) * N
                 End If
 
                 S1 = (qn / 95.67 / (0.11 * Cw * qa)) * 2.54  '(cm)
@@ -124,9 +125,9 @@ Module Settlement
                 ' Blow counts under 15 are raised by 25%.
                 If N < 15 Then N *= 1.25
                 If ref = SettlementMethod.BurlandBurbidge1985_NormallyCons Then
-                    S1 = 0.14 * (1.71 / (N ^ 1.4)) * lz * (f.Width / 0.3048) * (qn / (95.67)) '(cm)
+                    S1 = 0.14 * (1.71 / (N ^ 1.4)) * lz * (f.Width / 0.3048) ^ 0.7 * (qn / (95.67)) '(cm)
                 Else
-                    S1 = 0.047 * (0.57 / (N ^ 1.4)) * lz * (f.Width / 0.3048) * (qn / (95.67)) '(cm)
+                    S1 = 0.047 * (0.57 / (N ^ 1.4)) * lz * (f.Width / 0.3048) ^ 0.7 * (qn / (95.67)) '(cm)
                 End If
                 ' The shape factor is 1 for a square footing (L/B = 1 gives 1.25 / 1.25).
                 S1 *= (1.25 * f.Length / f.Width / (0.25 + f.Length / f.Width)) ^ 2 * 30.48 '(cm)

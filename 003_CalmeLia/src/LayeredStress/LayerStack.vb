@@ -52,7 +52,7 @@ Friend Class LayerStack
             ' give 0.
             If H >= L And H < NewL Then
                 If WaterTable.Exists Then
-                    If WaterTable.Level < H Then
+                    If DeductBuoyancy And WaterTable.Level < H Then
                         wd = I.UnitWeight - 9.807
                     Else
                         wd = I.UnitWeight

@@ -24,7 +24,7 @@ Module CyclicResistanceRatioCalculator
             Case CyclicResistanceRatioMethod.NCEER1997
                 ' At the cutoff the fixed value 0.8 replaces the curve, whose 1 / (34 − N160) term
                 ' grows without bound as N160 nears 34.
-                If N160 > 34 Then
+                If N160 >= 34 Then
                     getCRR = 0.8
                 Else
                     ' Worked example: N160 = 10 gives 1/24 + 10/135 + 50/145² − 0.005 ≈ 0.113.

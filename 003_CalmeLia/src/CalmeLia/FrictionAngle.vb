@@ -132,8 +132,13 @@ Friend Module FrictionAngle
 
             Case FrictionAngleMethod.MohChinLinWoo1989
                 On Error Resume Next
-                ' For SvEff above 1912.365 the log turns negative, and Math.Sqrt then returns NaN.
-                myPhi = 28 + (1.3 * Math.Sqrt((0.77 * Math.Log10((1912.365 / (SvEff)))) * N60))
+                ' For SvEff above 1912.365 the log turns negative and Math.Sqrt returns NaN, and at
+                ' 0 the log is infinite: both are out of range.
+                If SvEff <= 0 Or SvEff > 1912.365 Then
+                    myPhi = -99999
+                Else
+                    myPhi = 28 + (1.3 * Math.Sqrt((0.77 * Math.Log10((1912.365 / (SvEff)))) * N60))
+                End If
 
             Case FrictionAngleMethod.Peck1953
                 myPhi = 27 + Math.Sqrt(0.3 * N60)

@@ -216,7 +216,7 @@ Module Misc
                 MinUW = 15.7667139 * Math.Exp(0.0002 * AvgValue)
                 MaxUW = 9.807 * (0.1055 * Math.Log(AvgValue) + 1.3871)
 
-                s = "~ " & Math.Round(MinUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1) & " to " & Math.Round(MaxUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.24), 1)
+                s = "~ " & Math.Round(MinUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1) & " to " & Math.Round(MaxUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1)
             Case enSPT_Misc.OCR_MayneKemper1984
                 'https://www.jstor.org/stable/pdf/30207111.pdf
                 'http://osugis.okstate.edu/content/geotech/sub/In%20Situ%20Testing.pdf

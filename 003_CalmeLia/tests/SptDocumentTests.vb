@@ -177,4 +177,31 @@ Public Class SptDocumentTests
                      CDbl(s(Settlement.SettlementMethod.BurlandBurbidge1985_NormallyCons - 1).Split(vbTab)(1)), 3)
     End Sub
 
+    <Fact>
+    Public Sub Calculate_StressFromTheDocumentIsInKPa()
+        ' sv' = 100 kPa at 5 m, N60 = N1(60) = 20
+        Dim d As New SptDocument
+        d.Soil.AddLayer(10, 20, "Sand", 0.3, 1)
+        d.Footing.Width = 1 : d.Footing.Length = 1 : d.Footing.Load = 100
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(20, 20, 5))
+        Dim vs As Integer = Array.IndexOf([Enum].GetValues(GetType(ShearWaveVelocity.SptVelocityMethod)), ShearWaveVelocity.SptVelocityMethod.DeJong_Sand)
+        Dim g0 As Integer = Array.IndexOf([Enum].GetValues(GetType(Misc.enSPT_Misc)), Misc.enSPT_Misc.G0_Seed1986)
+        Try
+            For Each u In {mdlGeneral.enUnitsSystem.Metric, mdlGeneral.enUnitsSystem.US_Customary}
+                mdlGeneral.UnitsSystem = u
+                d.N60 = 20
+                d.Calculate(5)
+                Assert.Equal(100.0, d.SigmaVeff, 3)
+                ' DeJong sands: 30·N60^0.23·sv'^0.23 m/s with sv' in kPa, in ft/s with US units
+                Dim v As Double = 30 * 20 ^ 0.23 * 100 ^ 0.23 * IIf(u = mdlGeneral.enUnitsSystem.Metric, 1, 1000 / 304.8)
+                Assert.Equal(Math.Round(v), CDbl(d.TextResults.Vs.Split("|"c)(vs).Split(vbTab)(1)))
+                ' Seed 1986: 20000·N1(60)^0.333·sqrt(sv' in psf) psf, in MPa or ksf
+                Dim g As Double = 20 * 20 ^ 0.333 * Math.Sqrt(100 / 0.04788) * IIf(u = mdlGeneral.enUnitsSystem.Metric, 0.04788, 1)
+                Assert.Equal(g, CDbl(d.TextResults.Misc.Split("|"c)(g0).Split(vbTab)(1)), 1)
+            Next
+        Finally
+            mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        End Try
+    End Sub
 End Class

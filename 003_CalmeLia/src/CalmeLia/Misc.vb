@@ -275,12 +275,12 @@ Module Misc
             Case enSPT_Misc.G0_Seed1986
 
                 If UnitsSystem = enUnitsSystem.Metric Then
-                    ' SigvEff enters both branches unconverted, and the metric result is the US
-                    ' result times 0.04788 (20000 * 0.04788 / 1000 = 0.9576). If SigvEff is left
-                    ' at 0, the result is 0.
-                    s = Math.Round(20000 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff) * 0.04788 / 1000, 1)
+                    ' SigvEff comes in kPa and enters both branches in psf (kPa / 0.04788), and the
+                    ' metric result is the US result times 0.04788 (20000 * 0.04788 / 1000 =
+                    ' 0.9576). If SigvEff is left at 0, the result is 0.
+                    s = Math.Round(20000 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff / 0.04788) * 0.04788 / 1000, 1)
                 Else    'UnitsSystem = enUnitsSystem.US_Customary
-                    s = Math.Round(20 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff), 1)
+                    s = Math.Round(20 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff / 0.04788), 1)
                 End If
 
             Case enSPT_Misc.v1_RoyHughesCampanella

@@ -116,7 +116,8 @@ Friend Class SptDocument
             .Phi = Rows(GetType(FrictionAngle.FrictionAngleMethod), enSoilType.Sand, Function(m) FrictionAngle.getPhi(m, N60, N1_60, Dr, SigmaVeff))
             .Dr = Rows(GetType(RelativeDensity.RelativeDensityMethod), enSoilType.Sand, Function(m) RelativeDensity.getDr(SigmaVeff, N60, m, N1_60, D50))
             .Su = Rows(GetType(Su.enSPT_Su), enSoilType.Clay * enSoilType.Silt, Function(m) Su.getSu(m, N60, N1_60))
-            .Vs = Rows(GetType(ShearWaveVelocity.SptVelocityMethod), enSoilType.All, Function(m) ShearWaveVelocity.getVs(m, N60, N1_60, Z, SigmaVeff))
+            ' getVs takes the stress in psf with US units (kPa / 0.04788).
+            .Vs = Rows(GetType(ShearWaveVelocity.SptVelocityMethod), enSoilType.All, Function(m) ShearWaveVelocity.getVs(m, N60, N1_60, Z, SigmaVeff / IIf(UnitsSystem = enUnitsSystem.US_Customary, 0.04788, 1)))
             .Gmax = Rows(GetType(Gmax.enSPT_Gmax), enSoilType.All, Function(m) Gmax.getGmax(m, N60, N1_60, SigmaVeff))
             .CSR = Rows(GetType(CyclicResistanceRatioCalculator.CyclicResistanceRatioMethod), enSoilType.Sand, Function(m) CyclicResistanceRatioCalculator.getCRR(N60, N1_60, m))
             .PMT = Rows(GetType(PMT.enSPT_PMT), enSoilType.All, Function(m) PMT.getPMT(m, N60, N1_60, m.ToString.StartsWith("PMT")))

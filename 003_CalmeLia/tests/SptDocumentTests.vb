@@ -117,4 +117,91 @@ Public Class SptDocumentTests
         IO.File.Delete(f)
     End Sub
 
+    <Fact>
+    Public Sub SingleValueResults_KeepTheirFractionUnderACommaCulture()
+        ' The methods hold the number as text and read it back before the unit change and rounding.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            ' 500·(20 + 15)/1000 = 17.5 MPa, 2.5·7 = 17.5 kPa, 20/34·95.76 = 56.3 kPa
+            Assert.Equal(17.5, CDbl(ElasticModulus.getEs_Sand(ElasticModulus.ModulusMethod.Bowls_Table5_6__Sand_NormallyConsolidated1, 20, 1, 20, 20)), 3)
+            Assert.Equal(17.5, CDbl(Su.getSu(Su.enSPT_Su.Bowles1988, 7, 7)), 3)
+            Assert.Equal(56.3, CDbl(Pile.getPileBearing(Pile.enSPT_Pile.fus_ReeseWright1977, 20, 20, New stFooting)), 3)
+            ' 95.64·20^0.301 = 235.6 m/s, rounded to 236
+            Assert.Equal(236.0, CDbl(ShearWaveVelocity.getVs(ShearWaveVelocity.SptVelocityMethod.Maheswari_Boominathan_Dodagoudar, 20)), 3)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Calculate_PileShaftFrictionAveragesNAlongTheShaft()
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Dim d As New SptDocument
+        d.Soil.AddLayer(20, 20, "Sand", 0.3, 1)
+        d.N60 = 40
+        d.Footing.Width = 1 : d.Footing.Length = 1 : d.Footing.Load = 100
+        ' a 10 m pile, 0.5 m wide: N60 = 10 at 2 and 5 m along the shaft, 40 at 9 m near the tip
+        d.Footing.PileLength = 10 : d.Footing.PileDiameter = 0.5
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10, 10, 2))
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10, 10, 5))
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(40, 40, 9))
+        d.Calculate(10)
+        Dim rows() As String = d.TextResults.Pile.Split("|"c)
+        ' the shaft average is (10 + 10 + 40)/3 = 20: Meyerhof fs = 20 and 2·20 kPa, Quiros-Reese 2.49·20
+        Assert.Equal(20.0, CDbl(rows(Pile.enSPT_Pile.fus_Meyerhof_small - 1).Split(vbTab)(1)), 3)
+        Assert.Equal(40.0, CDbl(rows(Pile.enSPT_Pile.fus_Meyerhof_large - 1).Split(vbTab)(1)), 3)
+        Assert.Equal(49.8, CDbl(rows(Pile.enSPT_Pile.fus_QuirosReese1977 - 1).Split(vbTab)(1)), 3)
+    End Sub
+
+    <Fact>
+    Public Sub Calculate_SettlementOfA2mFooting()
+        mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        Dim d As New SptDocument
+        d.Soil.AddLayer(20, 20, "Sand", 0.3, 1)
+        d.N60 = 20
+        d.Footing.Width = 2 : d.Footing.Length = 2 : d.Footing.Load = 200
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(20, 20, 2))
+        d.Calculate(1)
+        Dim s() As String = d.TextResults.Settlement.Split("|"c)
+        ' net pressure 200 - 20 = 180 kPa; N60 = 20 from D to D + B
+        ' Peck, Hanson and Thornburn: sv' = 60 kPa at D + B, above 0.25 tsf, so CN = 0.77·log10(20/pp)
+        Dim pp As Double = 60 / 95.67
+        Assert.Equal(180 / 95.67 / (0.11 * 0.77 * Math.Log10(20 / pp) * 20) * 2.54,
+                     CDbl(s(Settlement.SettlementMethod.PeckHansonThornburn1974 - 1).Split(vbTab)(1)), 3)
+        ' Burland and Burbidge, normally consolidated: (B/0.3048 m)^0.7, influence depth 1.4·B^0.75 < 2B
+        Assert.Equal(0.14 * 1.71 / 20 ^ 1.4 * (2 / 0.3048) ^ 0.7 * 180 / 95.67 * 30.48,
+                     CDbl(s(Settlement.SettlementMethod.BurlandBurbidge1985_NormallyCons - 1).Split(vbTab)(1)), 3)
+    End Sub
+
+    <Fact>
+    Public Sub Calculate_StressFromTheDocumentIsInKPa()
+        ' sv' = 100 kPa at 5 m, N60 = N1(60) = 20
+        Dim d As New SptDocument
+        d.Soil.AddLayer(10, 20, "Sand", 0.3, 1)
+        d.Footing.Width = 1 : d.Footing.Length = 1 : d.Footing.Load = 100
+        Settlement.SPTdata.Clear()
+        Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(20, 20, 5))
+        Dim vs As Integer = Array.IndexOf([Enum].GetValues(GetType(ShearWaveVelocity.SptVelocityMethod)), ShearWaveVelocity.SptVelocityMethod.DeJong_Sand)
+        Dim g0 As Integer = Array.IndexOf([Enum].GetValues(GetType(Misc.enSPT_Misc)), Misc.enSPT_Misc.G0_Seed1986)
+        Try
+            For Each u In {mdlGeneral.enUnitsSystem.Metric, mdlGeneral.enUnitsSystem.US_Customary}
+                mdlGeneral.UnitsSystem = u
+                d.N60 = 20
+                d.Calculate(5)
+                Assert.Equal(100.0, d.SigmaVeff, 3)
+                ' DeJong sands: 30·N60^0.23·sv'^0.23 m/s with sv' in kPa, in ft/s with US units
+                Dim v As Double = 30 * 20 ^ 0.23 * 100 ^ 0.23 * IIf(u = mdlGeneral.enUnitsSystem.Metric, 1, 1000 / 304.8)
+                Assert.Equal(Math.Round(v), CDbl(d.TextResults.Vs.Split("|"c)(vs).Split(vbTab)(1)))
+                ' Seed 1986: 20000·N1(60)^0.333·sqrt(sv' in psf) psf, in MPa or ksf
+                Dim g As Double = 20 * 20 ^ 0.333 * Math.Sqrt(100 / 0.04788) * IIf(u = mdlGeneral.enUnitsSystem.Metric, 0.04788, 1)
+                Assert.Equal(g, CDbl(d.TextResults.Misc.Split("|"c)(g0).Split(vbTab)(1)), 1)
+            Next
+        Finally
+            mdlGeneral.UnitsSystem = mdlGeneral.enUnitsSystem.Metric
+        End Try
+    End Sub
 End Class

@@ -216,7 +216,7 @@ Module Misc
                 MinUW = 15.7667139 * Math.Exp(0.0002 * AvgValue)
                 MaxUW = 9.807 * (0.1055 * Math.Log(AvgValue) + 1.3871)
 
-                s = "~ " & Math.Round(MinUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1) & " to " & Math.Round(MaxUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.24), 1)
+                s = "~ " & Math.Round(MinUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1) & " to " & Math.Round(MaxUW * IIf(UnitsSystem = enUnitsSystem.Metric, 1, 6.3654), 1)
             Case enSPT_Misc.OCR_MayneKemper1984
                 'https://www.jstor.org/stable/pdf/30207111.pdf
                 'http://osugis.okstate.edu/content/geotech/sub/In%20Situ%20Testing.pdf
@@ -275,12 +275,12 @@ Module Misc
             Case enSPT_Misc.G0_Seed1986
 
                 If UnitsSystem = enUnitsSystem.Metric Then
-                    ' SigvEff enters both branches unconverted, and the metric result is the US
-                    ' result times 0.04788 (20000 * 0.04788 / 1000 = 0.9576). If SigvEff is left
-                    ' at 0, the result is 0.
-                    s = Math.Round(20000 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff) * 0.04788 / 1000, 1)
+                    ' SigvEff comes in kPa and enters both branches in psf (kPa / 0.04788), and the
+                    ' metric result is the US result times 0.04788 (20000 * 0.04788 / 1000 =
+                    ' 0.9576). If SigvEff is left at 0, the result is 0.
+                    s = Math.Round(20000 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff / 0.04788) * 0.04788 / 1000, 1)
                 Else    'UnitsSystem = enUnitsSystem.US_Customary
-                    s = Math.Round(20 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff), 1)
+                    s = Math.Round(20 * N1_60 ^ 0.333 * Math.Sqrt(SigvEff / 0.04788), 1)
                 End If
 
             Case enSPT_Misc.v1_RoyHughesCampanella

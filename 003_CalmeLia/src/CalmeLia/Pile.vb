@@ -7,8 +7,8 @@ Module Pile
     ''' end.
     ''' </summary>
     Function getPileBearing(ref As enSPT_Pile, N60 As Single, N1_60 As Single, f As stFooting, Optional SigEff As Single = 0) As String
-        ' Averages N over depths from 8 pile diameters above the pile tip to 3 diameters below it.
-        Dim af = Settlement.getAverageSPT(f.PileLength - 8 * f.PileDiameter, f.PileLength + 3 * f.PileDiameter, False)
+        ' Averages N along the shaft, from the surface down to the pile tip, for the shaft friction.
+        Dim af = Settlement.getAverageSPT(0, f.PileLength, False)
 
         'f_conv: Unit conversion for pile bearing
         Dim f_conv As Single = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.020885416340332037)
@@ -42,8 +42,8 @@ Module Pile
             Case enSPT_Pile.qup_Detta
                 Dim qup_low As Single = 1.75 * N60 * 95.76
                 Dim qup_high As Single = (35 / 6) * N60 * 95.76
-                ' Only this branch returns a range as text. It must exit here, because the Val
-                ' call at the end would keep only the leading number.
+                ' Only this branch returns a range as text. It must exit here, because the CDbl
+                ' call at the end cannot read a range.
                 getPileBearing = "~ " & Math.Round(qup_low * f_conv, 1) & " to " & Math.Round(qup_high * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_QuirosReese1977
@@ -111,7 +111,7 @@ Module Pile
         End If
 
         ' A ref outside the enum matches no case and ends up as "0".
-        getPileBearing = Math.Round(Val(getPileBearing), 1)
+        getPileBearing = Math.Round(CDbl(getPileBearing), 1)
 
 
     End Function

@@ -46,6 +46,32 @@ Public Class ScreensTests
         End Using
     End Sub
 
+    ' B1 = 1 and B2 = 1.2 m step by 0.05 m: five widths, the last one B2, and no message.
+    <Fact>
+    Public Sub Bearing_NarrowWidthRangeFillsFiveColumns()
+        Settlement.SPTdata.Clear()
+        For z As Integer = 1 To 10
+            Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10 + z, 12 + z, z))
+        Next
+        Dim soil As New clsSoilMedia
+        soil.AddLayer(20, 19, "Sand", 0.5, 1)
+        Dim closed As New List(Of String)
+        Using f As New frmBearing, t As New Windows.Forms.Timer With {.Interval = 500}
+            AddHandler t.Tick, Sub()
+                                   For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                       If w IsNot f Then closed.Add(w.GetType.Name) : w.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            f.txtB1.Text = "1" : f.txtB2.Text = "1.2"
+            f.LoadData(soil, 1.5, 1, 3)
+            Assert.Empty(closed)
+            Assert.Equal("B=1 m" & vbCrLf & "L=1 m", f.dgData.GetData(0, 1))
+            Assert.Equal("B=1.2 m" & vbCrLf & "L=1.2 m", f.dgData.GetData(0, 5))
+            Assert.Equal(5, f.chQall.ChartGroups(0).ChartData.SeriesList(0).X.Length)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DCP_BlowsGiveN60AndCorrectedN160()
         Using f As New frmDCP

@@ -58,7 +58,7 @@ Friend Class frmBearing
             sngBMax = Val(Me.txtB2.Text) * Fto2m
 
             ' A zero step would never advance the loop. When B1 equals B2, a step of 2 jumps past
-            ' sngBMax + 0.1 after one pass, so only column 1 is filled.
+            ' sngBMax + 1 after one pass, so only column 1 is filled.
             sngBStp = (sngBMax - sngBMin) / 4
             If sngBStp = 0 Then
                 sngBStp = 2
@@ -66,9 +66,9 @@ Friend Class frmBearing
 
             With mySPT
                 ' Step is a quarter of the range, so this gives five widths in columns 1 to 5. The
-                ' extra 0.1 keeps rounding from dropping the last width. For example, B1 = 1, B2 =
-                ' 3 gives step 0.5 and B = 1, 1.5, 2, 2.5, 3.
-                For B As Single = sngBMin To sngBMax + 0.1 Step sngBStp
+                ' extra half step keeps rounding from dropping the last width. For example, B1 = 1,
+                ' B2 = 3 gives step 0.5 and B = 1, 1.5, 2, 2.5, 3.
+                For B As Single = sngBMin To sngBMax + sngBStp / 2 Step sngBStp
                     ' icol starts at 0 and is raised first, so column 0 keeps the row labels.
                     icol += 1
 
@@ -102,6 +102,11 @@ Friend Class frmBearing
                     Me.dgData.Rows.Count = 9
                     Me.dgData.Rows(8)(icol) = Math.Round(.Footing.FrictionAngle, 1)
 
+                Next
+                ' Columns past the last width (B1 = B2 fills only column 1) keep nothing from an
+                ' earlier run.
+                For c As Integer = icol + 1 To Me.dgData.Cols.Count - 1
+                    For r As Integer = 0 To 8 : Me.dgData.Rows(r)(c) = Nothing : Next
                 Next
 
 

@@ -121,6 +121,43 @@ Public Class ScreensTests
         End Try
     End Sub
 
+    ' Accept writes "depth , N60" lines for the main window to import: only data rows that hold a
+    ' depth, not the header rows and not a row whose depth was cleared. The question that follows
+    ' (and the DCP trial notice) is closed unanswered.
+    <Fact>
+    Public Sub Accept_WritesOnlyDataRowsWithADepth()
+        Dim folder As String = Microsoft.VisualBasic.FileIO.SpecialDirectories.CurrentUserApplicationData
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "0.5,10" & vbLf & "1.5,20" & vbLf & "2.5,30" & vbLf)
+        Try
+            Using d As New frmDCP, w As New frmWildcat, t As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler t.Tick, Sub()
+                                       For Each m As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                           If m IsNot d AndAlso m IsNot w Then m.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                d.Show()
+                ImportFromTextFile(d.dgData, SampleDCP)
+                d.dgData.SetData(3, 0, "")
+                d.btnAcceptData.PerformClick()
+                Dim lines As String() = IO.File.ReadAllLines(IO.Path.Combine(folder, "_tmpDCP.tmp"))
+                Assert.Equal(9, lines.Length)
+                Assert.Equal("0.3 , 6", lines(0))
+                Assert.Equal("1.2 , 8", lines(2))
+
+                w.Show()
+                ImportFromTextFile(w.dgData, file)
+                w.cmbCn.SelectedIndex = 0
+                w.dgData.SetData(3, 0, "")
+                w.btnAcceptData.PerformClick()
+                Assert.Equal({"0.5 , 13", "2.5 , 29"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "_tmpWildcat.tmp")))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Options_SavedAndReadBack()
         Dim keys() As String = {"AutoValid_Dr", "Duncan_Dr", "UIculture", "AutoValid_Fi", "AutoValid_Cn", "AutoValid_CSR", "AutoRound_BPT", "ShowHelpButton", "Units"}

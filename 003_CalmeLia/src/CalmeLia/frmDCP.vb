@@ -300,6 +300,8 @@ Public Class frmDCP
             Dim strmWriter As New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\_tmpDCP.tmp")
             For row As Integer = 1 To dgData.Rows.Count - 1
                 If dgData.Rows(row).Item("z") Is Nothing Then Continue For
+                ' A row whose depth was cleared is left out, as on the chart.
+                If dgData.Rows(row).Item("z").ToString.Trim = "" Then Continue For
                 ' Each line is "depth , N60". Under US customary units depth is multiplied by
                 ' 3.2808 (feet per metre). For example, 1.5 becomes 4.92.
                 strmWriter.WriteLine(Math.Round(Val(dgData.Rows(row).Item("z")) * IIf(UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(dgData.Rows(row).Item("n60")))

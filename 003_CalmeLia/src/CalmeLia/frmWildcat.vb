@@ -262,8 +262,8 @@ Public Class frmWildcat
             Dim ioFile As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\_tmpWildcat.tmp")
             For r As Integer = 2 To (dgData.Rows.Count - 1)
                 ' Depth is converted from metres to feet for US customary units, so 2.5 becomes
-                ' 8.2.
-                If Me.dgData.Rows(r).Item("z") IsNot Nothing Then ioFile.WriteLine(Math.Round(Val(Me.dgData.Rows(r).Item("z")) * IIf(mdlGeneral.UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(Me.dgData.Rows(r).Item("n60")))
+                ' 8.2. Rows without a depth are left out, as on the charts.
+                If Me.dgData.Rows(r).Item("z") IsNot Nothing AndAlso Me.dgData.Rows(r).Item("z").ToString.Trim <> "" Then ioFile.WriteLine(Math.Round(Val(Me.dgData.Rows(r).Item("z")) * IIf(mdlGeneral.UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(Me.dgData.Rows(r).Item("n60")))
             Next
             ioFile.Close()
 

@@ -212,6 +212,7 @@ Public Class ScreensTests
             f.Show()
             f.btnPrint.PerformClick()
             Assert.Equal("", f.SingleChoices)
+            Assert.False(f._blnPrintSingleDepth)
             Assert.False(f.chkSingleDepth.Checked)
             Assert.False(f.lstSingleDepth.Enabled)
         End Using

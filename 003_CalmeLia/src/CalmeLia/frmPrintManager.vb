@@ -32,11 +32,12 @@ Public Class frmPrintManager
 
         Next
         ' A trailing dash means at least one item was checked; otherwise the box is cleared, which
-        ' also disables the list through its CheckedChanged handler.
+        ' also disables the list through its CheckedChanged handler, and the part is not printed.
         If SingleChoices.EndsWith("-") Then
             SingleChoices = SingleChoices.Substring(0, SingleChoices.Length - 1)
         Else
             chkSingleDepth.Checked = False
+            _blnPrintSingleDepth = False
         End If
 
         DepthChoices = ""

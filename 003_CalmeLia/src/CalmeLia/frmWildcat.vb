@@ -355,12 +355,12 @@ Public Class frmWildcat
 
                 If MsgBox("All SPT data will be replaced with imported Wildcat data. Proceed?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-                    ' Setting Count to 1 first drops every existing row before the grid is resized
-                    ' to the import size.
-                    Me.dgData.Rows.Count = 1
-                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 1
+                    ' Setting Count to 2 first drops every existing row below the two header rows
+                    ' before the grid is resized to the import size. Records start at row 2.
+                    Me.dgData.Rows.Count = 2
+                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 2
 
-                    Dim r As Integer
+                    Dim r As Integer = 1
                     For Each SPT_Test As DalroVo.SmartSync.stData_SPT In .Data.Boreholes(0).SPT
                         r += 1
                         dgData.SetData(r, 0, Math.Round(SPT_Test.Depth, 2))
@@ -368,7 +368,7 @@ Public Class frmWildcat
 
                         Me.CalculateRow(r)
                     Next
-                    If dgData.Rows.Count > 1 Then dgData.Select(1, 0)
+                    If dgData.Rows.Count > 2 Then dgData.Select(2, 0)
 
                     DrawSPT_Chart()
                     DrawQd_Chart()

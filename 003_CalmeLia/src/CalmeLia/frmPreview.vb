@@ -156,12 +156,14 @@ Public Class frmPreview
                     End If
 
                 Next
+                ' More chart pairs go on the next page: IsCorrCharts stays set, HasMorePages True.
+                If _n_corrCHpage * 4 < _CorrFiles + 1 Then Exit Sub
             End If
 
             IsCorrCharts = False
 
-            ' This decides HasMorePages for the page, whatever was set above. Clearing
-            ' IsCorrCharts ends the chart branch after this page.
+            ' After the last chart page this decides HasMorePages, whatever was set above.
+            ' Clearing IsCorrCharts ends the chart branch after this page.
             If _HasDepthCorrChart Then
                 IsDepthCorrection = True
                 e.HasMorePages = True

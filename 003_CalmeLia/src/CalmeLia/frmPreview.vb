@@ -149,10 +149,14 @@ Public Class frmPreview
                     Loc2 = New Point((e.MarginBounds.Left + (e.MarginBounds.Width / 4) * (_CNC - 1)), e.MarginBounds.Top + (e.MarginBounds.Height / 2))
 
                     If IO.File.Exists(PathParams) Then
-                        e.Graphics.DrawImage(Image.FromFile(PathParams), Loc1)
+                        Using img As Image = Image.FromFile(PathParams)
+                            e.Graphics.DrawImage(img, Loc1)
+                        End Using
                         ' The stats image is loaded whenever its params image exists. It is not
                         ' checked separately.
-                        e.Graphics.DrawImage(Image.FromFile(PathStats), Loc2)
+                        Using img As Image = Image.FromFile(PathStats)
+                            e.Graphics.DrawImage(img, Loc2)
+                        End Using
                     End If
 
                 Next
@@ -452,7 +456,9 @@ DrawDepthCorrection:
                     If j = varColsX.Length - 2 And Not IsHeader Then
                         Dim path As String = Application.StartupPath & "/EQ/" & stm & ".png"
                         If IO.File.Exists(path) Then
-                            g.DrawImage(Image.FromFile(path), varColsX(j), sngY, Image.FromFile(path).Width * sngRowHeight / Image.FromFile(path).Height, sngRowHeight)
+                            Using img As Image = Image.FromFile(path)
+                                g.DrawImage(img, varColsX(j), sngY, img.Width * sngRowHeight / img.Height, sngRowHeight)
+                            End Using
                         Else
                             g.DrawString(stm, IIf(IsHeader, TitleFont, Me.Font), IIf(IsHeader, Brushes.Navy, Brushes.Black), varColsX(j), sngY, StringFormat.GenericTypographic)
                         End If
@@ -1142,8 +1148,8 @@ DrawDepthCorrection:
                 Me.Cursor = Cursors.WaitCursor
 
                 ' PreviewPrintController renders pages to images in memory rather than to a
-                ' printer. The original controller is put back before the PDF is made, so later
-                ' printing goes to the printer.
+                ' printer. The original controller is put back before the PDF is made, also when a
+                ' page fails, so later printing goes to the printer.
                 Dim originalController As Drawing.Printing.PrintController = prnDoc1.PrintController
                 Dim controller As New Drawing.Printing.PreviewPrintController
 
@@ -1153,8 +1159,11 @@ DrawDepthCorrection:
                 LastLine = 0
                 m_PageNum = 0
                 prnDoc1.PrintController = controller
-                prnDoc1.Print()
-                prnDoc1.PrintController = originalController
+                Try
+                    prnDoc1.Print()
+                Finally
+                    prnDoc1.PrintController = originalController
+                End Try
 
 
                 myProject.MakePDF(controller.GetPreviewPageInfo, prnDoc1.DefaultPageSettings, "CalmeLia Analysis Report", "", "")

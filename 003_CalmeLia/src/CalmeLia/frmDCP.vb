@@ -270,8 +270,9 @@ Public Class frmDCP
 
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
-        ' Only the header row is kept.
+        ' Only the header row is kept, and the chart is drawn again without the rows.
         dgData.Rows.Count = 1
+        DrawSPT_Chart()
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
@@ -314,7 +315,7 @@ Public Class frmDCP
                 Me.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -332,6 +333,7 @@ Public Class frmDCP
             .DCPLogDepth = Val(cmbLogDepth.Text)
             .dgDCP = dgData
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

@@ -252,8 +252,11 @@ Public Class frmWildcat
 
     Private Sub btnClear2_Click(sender As Object, e As EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        ' A count of 2 keeps only the two fixed header rows.
+        ' A count of 2 keeps only the two fixed header rows; the charts are drawn again without
+        ' the rows.
         Me.dgData.Rows.Count = 2
+        DrawSPT_Chart()
+        DrawQd_Chart()
     End Sub
     Private Sub btnAcceptData_Click(sender As Object, e As EventArgs) Handles btnAcceptData.Click
         Try
@@ -275,7 +278,7 @@ Public Class frmWildcat
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -314,6 +317,7 @@ Public Class frmWildcat
             ' The preview receives this grid itself and reads its current rows.
             .dgWildcat = dgData
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

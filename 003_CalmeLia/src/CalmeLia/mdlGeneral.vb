@@ -104,15 +104,17 @@ Module mdlGeneral
 
 
             Try
-                Dim reader As StreamReader = New StreamReader(.FileName)
-                Dim strLine As String
+                Using reader As StreamReader = New StreamReader(.FileName)
+                Dim strLine As String = ""
                 Dim strSep As String
 
                 ' Header lines are skipped: reading stops at the first non-blank line that starts
-                ' with a digit, and that line is kept as the first data line.
+                ' with a digit, and that line is kept as the first data line. A file without one
+                ' leaves the line empty, and the separator check below refuses it.
                 Do Until reader.EndOfStream
                     strLine = reader.ReadLine.Trim()
                     If strLine <> "" AndAlso IsNumeric(strLine.Substring(0, 1)) Then Exit Do
+                    strLine = ""
                 Loop
 
                 ' The separator is taken from the first data line only, in this order of priority,
@@ -149,6 +151,7 @@ Module mdlGeneral
                 Catch ex As Exception
 
                 End Try
+                End Using
 
             Catch ex As Exception
                 MsgBox(ex.Message)

@@ -19,9 +19,11 @@ Public Class frmOptions
 
         Call LoadPreferences()
 
-        ' End stops the program at once, so Me.Close is not reached.
+        ' Restart starts the program again with the saved units; End then stops this one at
+        ' once, so Me.Close is not reached.
         If _blnUnitsChanged Then
             If MsgBox("You have changed units system. In order to apply this change, you need to restart the program!" & vbCrLf & "Do you want to restart CalmeLia now?", vbQuestion + vbYesNo) = vbYes Then
+                Application.Restart()
                 End
             End If
         End If

@@ -360,9 +360,10 @@ Public Class frmWildcat
                 If MsgBox("All SPT data will be replaced with imported Wildcat data. Proceed?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
                     ' Setting Count to 2 first drops every existing row below the two header rows
-                    ' before the grid is resized to the import size. Records start at row 2.
+                    ' before the grid is resized to the import size: the records from row 2, then
+                    ' the add-new row, as an import from a text file leaves them.
                     Me.dgData.Rows.Count = 2
-                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 2
+                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 3
 
                     Dim r As Integer = 1
                     For Each SPT_Test As DalroVo.SmartSync.stData_SPT In .Data.Boreholes(0).SPT

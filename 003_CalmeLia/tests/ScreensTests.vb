@@ -46,6 +46,32 @@ Public Class ScreensTests
         End Using
     End Sub
 
+    ' B1 = 1 and B2 = 1.2 m step by 0.05 m: five widths, the last one B2, and no message.
+    <Fact>
+    Public Sub Bearing_NarrowWidthRangeFillsFiveColumns()
+        Settlement.SPTdata.Clear()
+        For z As Integer = 1 To 10
+            Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10 + z, 12 + z, z))
+        Next
+        Dim soil As New clsSoilMedia
+        soil.AddLayer(20, 19, "Sand", 0.5, 1)
+        Dim closed As New List(Of String)
+        Using f As New frmBearing, t As New Windows.Forms.Timer With {.Interval = 500}
+            AddHandler t.Tick, Sub()
+                                   For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                       If w IsNot f Then closed.Add(w.GetType.Name) : w.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            f.txtB1.Text = "1" : f.txtB2.Text = "1.2"
+            f.LoadData(soil, 1.5, 1, 3)
+            Assert.Empty(closed)
+            Assert.Equal("B=1 m" & vbCrLf & "L=1 m", f.dgData.GetData(0, 1))
+            Assert.Equal("B=1.2 m" & vbCrLf & "L=1.2 m", f.dgData.GetData(0, 5))
+            Assert.Equal(5, f.chQall.ChartGroups(0).ChartData.SeriesList(0).X.Length)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DCP_BlowsGiveN60AndCorrectedN160()
         Using f As New frmDCP
@@ -89,6 +115,43 @@ Public Class ScreensTests
                 Assert.Equal(42.0, CDbl(f.dgData.GetData(3, "n160")))
                 Assert.Equal(2, f.chSPT.ChartGroups(0).ChartData.SeriesList(1).X.Length)
                 Assert.Equal(2, f.chQd.ChartGroups(0).ChartData.SeriesList(0).X.Length)
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' Accept writes "depth , N60" lines for the main window to import: only data rows that hold a
+    ' depth, not the header rows and not a row whose depth was cleared. The question that follows
+    ' (and the DCP trial notice) is closed unanswered.
+    <Fact>
+    Public Sub Accept_WritesOnlyDataRowsWithADepth()
+        Dim folder As String = Microsoft.VisualBasic.FileIO.SpecialDirectories.CurrentUserApplicationData
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "0.5,10" & vbLf & "1.5,20" & vbLf & "2.5,30" & vbLf)
+        Try
+            Using d As New frmDCP, w As New frmWildcat, t As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler t.Tick, Sub()
+                                       For Each m As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                                           If m IsNot d AndAlso m IsNot w Then m.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                d.Show()
+                ImportFromTextFile(d.dgData, SampleDCP)
+                d.dgData.SetData(3, 0, "")
+                d.btnAcceptData.PerformClick()
+                Dim lines As String() = IO.File.ReadAllLines(IO.Path.Combine(folder, "_tmpDCP.tmp"))
+                Assert.Equal(9, lines.Length)
+                Assert.Equal("0.3 , 6", lines(0))
+                Assert.Equal("1.2 , 8", lines(2))
+
+                w.Show()
+                ImportFromTextFile(w.dgData, file)
+                w.cmbCn.SelectedIndex = 0
+                w.dgData.SetData(3, 0, "")
+                w.btnAcceptData.PerformClick()
+                Assert.Equal({"0.5 , 13", "2.5 , 29"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "_tmpWildcat.tmp")))
             End Using
         Finally
             IO.File.Delete(file)
@@ -149,6 +212,7 @@ Public Class ScreensTests
             f.Show()
             f.btnPrint.PerformClick()
             Assert.Equal("", f.SingleChoices)
+            Assert.False(f._blnPrintSingleDepth)
             Assert.False(f.chkSingleDepth.Checked)
             Assert.False(f.lstSingleDepth.Enabled)
         End Using
@@ -213,6 +277,51 @@ Public Class ScreensTests
             End Using
         Finally
             IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' The report for six single-depth parameters and a depth correlation chart: the cover, one
+    ' correlation table page per parameter, the chart pairs four to a page (pairs 5 and 6, drawn
+    ' red here, on the second chart page), then the depth correlation chart.
+    <Fact>
+    Public Sub Preview_PrintsEveryCorrelationChartPair()
+        Dim folder As String = IO.Path.Combine(Microsoft.VisualBasic.FileIO.SpecialDirectories.CurrentUserApplicationData, "print")
+        IO.Directory.CreateDirectory(folder)
+        Try
+            Using b As New Bitmap(40, 40), g As Graphics = Graphics.FromImage(b)
+                g.Clear(Color.Gray) : b.Save(IO.Path.Combine(folder, "_stratigraphy.bmp"))
+                For i As Integer = 0 To 5
+                    g.Clear(If(i < 4, Color.Blue, Color.Red))
+                    b.Save(IO.Path.Combine(folder, "_param_" & i & ".png"), Imaging.ImageFormat.Png)
+                    b.Save(IO.Path.Combine(folder, "_stat_" & i & ".png"), Imaging.ImageFormat.Png)
+                    IO.File.WriteAllLines(IO.Path.Combine(folder, "_corr_" & i & ".txt"), {">>>Parameter " & i, "<<<50,140,150,100", "~~~Method|Value|Unit|Note", "A|1|kPa|-", "B|2|kPa|-"})
+                Next
+            End Using
+            Using f As New frmPreview, pic As New Bitmap(10, 10)
+                For i As Integer = 0 To 2
+                    Dim t As New C1.Win.C1FlexGrid.C1FlexGrid With {.Tag = "Following N60=10"}
+                    t.Rows.Count = 2 : t.Cols.Count = 2
+                    f.Assumptions.Add(t)
+                Next
+                f.SPTimage = pic : f.CNimage = pic : f.DepthCorrelationImage = pic
+                f._CorrFiles = 5 : f._HasCorrCharts = True : f._HasDepthCorrChart = True
+                Dim pages As Integer, redPages As New List(Of Integer)
+                Dim more As Boolean = True
+                While more And pages < 20
+                    pages += 1
+                    Using bmp As New Bitmap(1100, 850), g As Graphics = Graphics.FromImage(bmp)
+                        g.Clear(Color.White)
+                        Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 1000, 750), New Rectangle(0, 0, 1100, 850), New PageSettings())
+                        GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
+                        more = e.HasMorePages
+                        If bmp.GetPixel(60, 60).ToArgb = Color.Red.ToArgb Then redPages.Add(pages)
+                    End Using
+                End While
+                Assert.Equal(10, pages)
+                Assert.Equal({9}, redPages.ToArray)
+            End Using
+        Finally
+            IO.Directory.Delete(folder, True)
         End Try
     End Sub
 

@@ -270,8 +270,9 @@ Public Class frmDCP
 
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
-        ' Only the header row is kept.
+        ' Only the header row is kept, and the chart is drawn again without the rows.
         dgData.Rows.Count = 1
+        DrawSPT_Chart()
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
@@ -300,6 +301,8 @@ Public Class frmDCP
             Dim strmWriter As New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\_tmpDCP.tmp")
             For row As Integer = 1 To dgData.Rows.Count - 1
                 If dgData.Rows(row).Item("z") Is Nothing Then Continue For
+                ' A row whose depth was cleared is left out, as on the chart.
+                If dgData.Rows(row).Item("z").ToString.Trim = "" Then Continue For
                 ' Each line is "depth , N60". Under US customary units depth is multiplied by
                 ' 3.2808 (feet per metre). For example, 1.5 becomes 4.92.
                 strmWriter.WriteLine(Math.Round(Val(dgData.Rows(row).Item("z")) * IIf(UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(dgData.Rows(row).Item("n60")))
@@ -312,7 +315,7 @@ Public Class frmDCP
                 Me.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -330,6 +333,7 @@ Public Class frmDCP
             .DCPLogDepth = Val(cmbLogDepth.Text)
             .dgDCP = dgData
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

@@ -252,8 +252,11 @@ Public Class frmWildcat
 
     Private Sub btnClear2_Click(sender As Object, e As EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        ' A count of 2 keeps only the two fixed header rows.
+        ' A count of 2 keeps only the two fixed header rows; the charts are drawn again without
+        ' the rows.
         Me.dgData.Rows.Count = 2
+        DrawSPT_Chart()
+        DrawQd_Chart()
     End Sub
     Private Sub btnAcceptData_Click(sender As Object, e As EventArgs) Handles btnAcceptData.Click
         Try
@@ -262,8 +265,8 @@ Public Class frmWildcat
             Dim ioFile As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\_tmpWildcat.tmp")
             For r As Integer = 2 To (dgData.Rows.Count - 1)
                 ' Depth is converted from metres to feet for US customary units, so 2.5 becomes
-                ' 8.2.
-                If Me.dgData.Rows(r).Item("z") IsNot Nothing Then ioFile.WriteLine(Math.Round(Val(Me.dgData.Rows(r).Item("z")) * IIf(mdlGeneral.UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(Me.dgData.Rows(r).Item("n60")))
+                ' 8.2. Rows without a depth are left out, as on the charts.
+                If Me.dgData.Rows(r).Item("z") IsNot Nothing AndAlso Me.dgData.Rows(r).Item("z").ToString.Trim <> "" Then ioFile.WriteLine(Math.Round(Val(Me.dgData.Rows(r).Item("z")) * IIf(mdlGeneral.UnitsSystem = enUnitsSystem.US_Customary, 3.280839895013123, 1), 2) & " , " & Val(Me.dgData.Rows(r).Item("n60")))
             Next
             ioFile.Close()
 
@@ -275,7 +278,7 @@ Public Class frmWildcat
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -314,6 +317,7 @@ Public Class frmWildcat
             ' The preview receives this grid itself and reads its current rows.
             .dgWildcat = dgData
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -355,12 +359,13 @@ Public Class frmWildcat
 
                 If MsgBox("All SPT data will be replaced with imported Wildcat data. Proceed?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-                    ' Setting Count to 1 first drops every existing row before the grid is resized
-                    ' to the import size.
-                    Me.dgData.Rows.Count = 1
-                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 1
+                    ' Setting Count to 2 first drops every existing row below the two header rows
+                    ' before the grid is resized to the import size: the records from row 2, then
+                    ' the add-new row, as an import from a text file leaves them.
+                    Me.dgData.Rows.Count = 2
+                    Me.dgData.Rows.Count = .Data.Boreholes(0).SPT.Count + 3
 
-                    Dim r As Integer
+                    Dim r As Integer = 1
                     For Each SPT_Test As DalroVo.SmartSync.stData_SPT In .Data.Boreholes(0).SPT
                         r += 1
                         dgData.SetData(r, 0, Math.Round(SPT_Test.Depth, 2))
@@ -368,7 +373,7 @@ Public Class frmWildcat
 
                         Me.CalculateRow(r)
                     Next
-                    If dgData.Rows.Count > 1 Then dgData.Select(1, 0)
+                    If dgData.Rows.Count > 2 Then dgData.Select(2, 0)
 
                     DrawSPT_Chart()
                     DrawQd_Chart()

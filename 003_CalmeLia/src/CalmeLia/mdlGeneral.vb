@@ -105,52 +105,52 @@ Module mdlGeneral
 
             Try
                 Using reader As StreamReader = New StreamReader(.FileName)
-                Dim strLine As String = ""
-                Dim strSep As String
+                    Dim strLine As String = ""
+                    Dim strSep As String
 
-                ' Header lines are skipped: reading stops at the first non-blank line that starts
-                ' with a digit, and that line is kept as the first data line. A file without one
-                ' leaves the line empty, and the separator check below refuses it.
-                Do Until reader.EndOfStream
-                    strLine = reader.ReadLine.Trim()
-                    If strLine <> "" AndAlso IsNumeric(strLine.Substring(0, 1)) Then Exit Do
-                    strLine = ""
-                Loop
+                    ' Header lines are skipped: reading stops at the first non-blank line that starts
+                    ' with a digit, and that line is kept as the first data line. A file without one
+                    ' leaves the line empty, and the separator check below refuses it.
+                    Do Until reader.EndOfStream
+                        strLine = reader.ReadLine.Trim()
+                        If strLine <> "" AndAlso IsNumeric(strLine.Substring(0, 1)) Then Exit Do
+                        strLine = ""
+                    Loop
 
-                ' The separator is taken from the first data line only, in this order of priority,
-                ' so a line holding both commas and spaces is split on commas.
-                If strLine.Contains(",") Then
-                    strSep = ","
-                ElseIf strLine.Contains(";") Then
-                    strSep = ";"
-                ElseIf strLine.Contains(vbTab) Then
-                    strSep = vbTab
-                ElseIf strLine.Contains("|") Then
-                    strSep = "|"
-                ElseIf strLine.Contains(" ") Then
-                    strSep = " "
-                Else
-                    MsgBox("Imported file does not contain any of the following separators:" & vbCrLf _
-                        & " , ; | space" & vbCrLf & vbCrLf & "Please edit the file and try again!", vbCritical)
-                    reader.Close()
-                    Exit Sub
-                End If
-                ' Dropping to the fixed row count clears earlier data rows and keeps the header
-                ' rows.
-                g.Rows.Count = g.Rows.Fixed
-                FillGrid_FromLine(g, strLine, strSep)
-
-                ' Import stops at the first blank line after the data starts, so anything below a
-                ' blank line is ignored.
-                Do Until reader.EndOfStream : strLine = reader.ReadLine.Trim()
-                    If strLine = "" Then Exit Do
+                    ' The separator is taken from the first data line only, in this order of priority,
+                    ' so a line holding both commas and spaces is split on commas.
+                    If strLine.Contains(",") Then
+                        strSep = ","
+                    ElseIf strLine.Contains(";") Then
+                        strSep = ";"
+                    ElseIf strLine.Contains(vbTab) Then
+                        strSep = vbTab
+                    ElseIf strLine.Contains("|") Then
+                        strSep = "|"
+                    ElseIf strLine.Contains(" ") Then
+                        strSep = " "
+                    Else
+                        MsgBox("Imported file does not contain any of the following separators:" & vbCrLf _
+                            & " , ; | space" & vbCrLf & vbCrLf & "Please edit the file and try again!", vbCritical)
+                        reader.Close()
+                        Exit Sub
+                    End If
+                    ' Dropping to the fixed row count clears earlier data rows and keeps the header
+                    ' rows.
+                    g.Rows.Count = g.Rows.Fixed
                     FillGrid_FromLine(g, strLine, strSep)
-                Loop
-                reader.Close()
-                Try : If g.Rows.Count > 2 Then g.Select(1, 0)
-                Catch ex As Exception
 
-                End Try
+                    ' Import stops at the first blank line after the data starts, so anything below a
+                    ' blank line is ignored.
+                    Do Until reader.EndOfStream : strLine = reader.ReadLine.Trim()
+                        If strLine = "" Then Exit Do
+                        FillGrid_FromLine(g, strLine, strSep)
+                    Loop
+                    reader.Close()
+                    Try : If g.Rows.Count > 2 Then g.Select(1, 0)
+                    Catch ex As Exception
+
+                    End Try
                 End Using
 
             Catch ex As Exception

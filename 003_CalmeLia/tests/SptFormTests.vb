@@ -76,6 +76,66 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' Select All with the soil-type filter on marks the hidden rows shown too; the statistics
+    ' and the chart take the rows the grid shows (clay at 1.5 m hides some Vs correlations).
+    <Fact>
+    Public Sub Statistics_SkipRowsHiddenByTheSoilFilter()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSelectDepth.SelectedIndex = 1
+            frm.chkApplySoilType.Checked = True
+            frm.btnCalculate.PerformClick()
+            Dim shown As Integer = Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).Count(Function(i) frm.dgCorrelations.Rows(i).Visible And CStr(frm.dgCorrelations.GetData(i, "val")) <> "-")
+            Assert.True(shown < frm.dgCorrelations.Rows.Count - 1)
+            frm.btnSelectNone.PerformClick()
+            frm.btnSelectAll.PerformClick()
+            Assert.Empty(otherWindows)
+            Assert.Equal(shown, CInt(frm.dgStatistics.GetData(1, 1)))
+            Assert.Equal(shown, frm.chParam.ChartGroups(0).ChartData.SeriesList.Count)
+        End Using
+    End Sub
+
+    ' A value that is neither a number nor a range ("~ 85.39 E-6" among the miscellaneous
+    ' parameters, all shown by Select All) takes no part in the count and the mean.
+    <Fact>
+    Public Sub Statistics_LeaveOutValuesThatAreNoNumberNorRange()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSoilParameter.SelectedIndex = 15
+            frm.btnSelectAll.PerformClick()
+            Dim vals As New List(Of Double), other As Integer
+            For i As Integer = 1 To frm.dgCorrelations.Rows.Count - 1
+                Dim v As String = CStr(frm.dgCorrelations.GetData(i, "val"))
+                If IsNumeric(v) Then
+                    vals.Add(CDbl(v))
+                ElseIf v.StartsWith("~") And Not v.Contains("E") Then
+                    vals.Add(Text.RegularExpressions.Regex.Matches(v, "[\d.]+").Cast(Of Text.RegularExpressions.Match)().Average(Function(m) Val(m.Value)))
+                Else
+                    other += 1
+                End If
+            Next
+            Assert.True(other > 0)
+            Assert.Equal(vals.Count, CInt(frm.dgStatistics.GetData(1, 1)))
+            Assert.Equal(vals.Average, CDbl(frm.dgStatistics.GetData(4, 1)), 1)
+        End Using
+    End Sub
+
+    ' A range ("~ a to b") is drawn at its grid row like the single values, in the XY plot and, as
+    ' an angle, in the polar plot.
+    <Fact>
+    Public Sub ParameterChart_DrawsRangesAtTheirRow()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSoilParameter.SelectedIndex = 3
+            For Each polar As Boolean In {False, True}
+                frm.chkPolar.Checked = polar
+                Dim ranges = Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).Where(Function(i) CStr(frm.dgCorrelations.GetData(i, "val")).StartsWith("~")).ToList()
+                Assert.NotEmpty(ranges)
+                For Each i As Integer In ranges
+                    Dim series = frm.chParam.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries)().Single(Function(r) r.Label = CStr(frm.dgCorrelations.GetData(i, "src")))
+                    Assert.Equal(If(polar, i / frm.dgCorrelations.Rows.Count * 360, i), CDbl(series.X(0)), 3)
+                Next
+            Next
+        End Using
+    End Sub
+
     ' With "Apply corrections to N" off, the correlations take N as the N60, as SptGrid shows it:
     ' at 1.5 m (N = 6, C = 0.75) N1(60) is CN × 6.
     <Fact>
@@ -165,6 +225,7 @@ Public Class SptFormTests
             Next
         End Using
     End Sub
+
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If watchdog IsNot Nothing Then watchdog.Dispose()

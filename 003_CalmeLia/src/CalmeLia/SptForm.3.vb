@@ -43,8 +43,8 @@ Namespace CalmeLia
             Dim r As ChartDataSeries
             Dim dMinVal As Single
             Dim dMaxVal As Single
-            ' The array is sized by getVisibleRows, which counts the same shown, non-"-" rows that
-            ' the loop below fills.
+            ' The array is sized by getVisibleRows, which counts the same visible, shown, non-"-"
+            ' rows that the loop below reads; it is then cut to the values read.
             Dim dStatValues(getVisibleRows() - 1) As Double
 
             bPolar = chkPolar.Checked
@@ -57,10 +57,10 @@ Namespace CalmeLia
                 ' both.
                 dMaxVal = -Single.MaxValue : dMinVal = Single.MaxValue
                 For i = 1 To dgCorrelations.Rows.Count - 1
-                    If dgCorrelations.Rows(i)("shw") = True _
+                    If dgCorrelations.Rows(i).Visible = True And dgCorrelations.Rows(i)("shw") = True _
                     And dgCorrelations.Rows(i)("val").ToString <> "-" Then
-                        k = k + 1
                         If IsNumeric(dgCorrelations.Rows(i)("val")) Then
+                            k = k + 1
                             If Val(dgCorrelations.Rows(i)("val")) > dMaxVal Then dMaxVal = Val(dgCorrelations.Rows(i)("val"))
                             If Val(dgCorrelations.Rows(i)("val")) < dMinVal Then dMinVal = Val(dgCorrelations.Rows(i)("val"))
                             dStatValues(k - 1) = Val(dgCorrelations.Rows(i)("val"))
@@ -78,13 +78,16 @@ Namespace CalmeLia
                                 If Val(dMaxV) < dMinVal Then dMinVal = dMaxV
                                 ' A range enters the statistics as its midpoint, so 10 and 20
                                 ' count as 15.
+                                k = k + 1
                                 dStatValues(k - 1) = (dMaxV + dMinV) / 2
                             End If
                         End If
                     End If
                 Next
+                ' A value that is neither a number nor a usable range takes no slot.
+                ReDim Preserve dStatValues(k - 1)
                 For i = 1 To dgCorrelations.Rows.Count - 1
-                    If dgCorrelations.Rows(i)("shw") = True _
+                    If dgCorrelations.Rows(i).Visible = True And dgCorrelations.Rows(i)("shw") = True _
                         And dgCorrelations.Rows(i)("val").ToString <> "-" Then
                         .ChartGroups(0).ChartData.SeriesList.AddNewSeries()
                         j = j + 1
@@ -114,7 +117,7 @@ Namespace CalmeLia
                             If dgCorrelations.Rows(i)("val").ToString.Trim.StartsWith("~") And dgCorrelations.Rows(i)("val").ToString.Contains("E") = False Then
                                 Dim dMaxv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
                                 Dim dMinv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
-                                r.X.Add(j)
+                                r.X.Add(IIf(bPolar, i / dgCorrelations.Rows.Count * 360, i))
                                 r.Y.Add(dMaxv)
                                 r.Y1.Add(dMinv)
                             Else

@@ -227,6 +227,39 @@ Public Class SptFormTests
     End Sub
 
 
+    ' The soil picture fits the layers between the 50 px top offset and its bottom edge: with 2 m
+    ' of clay over 2 m of sand, the sand starts halfway down that span.
+    <Fact>
+    Public Sub SoilPicture_FitsTheLayersBelowTheTopOffset()
+        Using frm As SptForm = StartMainWindow()
+            frm.GroundWaterCheck.Checked = False
+            frm.dgSoil.Rows.Count = 1
+            frm.dgSoil.Rows.Count = 4
+            frm.dgSoil.SetData(1, 0, 2.0F) : frm.dgSoil.SetData(1, 1, 18.0F) : frm.dgSoil.SetData(1, 2, "Clay")
+            frm.dgSoil.SetData(2, 0, 2.0F) : frm.dgSoil.SetData(2, 1, 19.0F) : frm.dgSoil.SetData(2, 2, "Sand")
+            Using bmp As New Drawing.Bitmap(frm.picSoil.Width, frm.picSoil.Height)
+                frm.picSoil.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, bmp.Width, bmp.Height))
+                Dim x As Integer = bmp.Width - 10, mid As Integer = 50 + (bmp.Height - 50) \ 2
+                Dim sand = Function(y As Integer) bmp.GetPixel(x, y).G > bmp.GetPixel(x, y).B
+                Assert.False(sand(mid - 5))
+                Assert.True(sand(mid + 5))
+                Assert.True(sand(bmp.Height - 3))
+            End Using
+        End Using
+    End Sub
+
+    ' Saving the soil picture into a folder that is not there reports the failure to the caller
+    ' (which then opens no folder) and shows the save link again.
+    <Fact>
+    Public Sub SoilPictureSave_ReportsAFailedSave()
+        Using frm As SptForm = StartMainWindow()
+            Dim save = GetType(SptForm).GetMethod("SaveStratigraphyToFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim target As String = IO.Path.Combine(IO.Path.GetTempPath(), "no such folder " & Guid.NewGuid.ToString, "layers.bmp")
+            Assert.Throws(Of Reflection.TargetInvocationException)(Sub() save.Invoke(frm, {target}))
+            Assert.True(frm.lnkSaveLayering.Visible)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If watchdog IsNot Nothing Then watchdog.Dispose()
     End Sub

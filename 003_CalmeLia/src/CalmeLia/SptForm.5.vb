@@ -172,8 +172,9 @@ Partial Public Class SptForm
         Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/"
         Try
             ' In btnPrint_Click the print folder was removed first, so the first call here creates
-            ' it. Later calls find it holding files, the non-recursive Delete throws and is
-            ' ignored, and the earlier files stay.
+            ' it, unless the stratigraphy picture was saved there before. Later calls find it
+            ' holding files, the non-recursive Delete throws and is ignored, and the earlier files
+            ' stay.
             If System.IO.Directory.Exists(Path) Then
                 System.IO.Directory.Delete(Path)
             Else
@@ -260,6 +261,9 @@ Partial Public Class SptForm
                 WriteTableToFile(SptGrid, "_spt.txt", getResourceString("SPT_Table"))
             End If
 
+            ' The folder was removed above; WriteTableToFile makes it again only when the input
+            ' tables are printed, and the picture goes there in any case.
+            System.IO.Directory.CreateDirectory(Path)
             SaveStratigraphyToFile(Path & "_stratigraphy.bmp")
 
             If ._blnPrintSingleDepth Then

@@ -37,10 +37,10 @@ Partial Public Class SptForm
 
             y = picSoil.Width
             top = 50
-            ' Pixels per unit of depth over the whole picture height. For example, a height of 500
-            ' px with a total thickness of 20 gives 25 px per m. If every thickness is empty, h
-            ' stays 0 and the scale is not finite.
-            ylast = picSoil.Height / h
+            ' Pixels per unit of depth over the picture height below the top offset. For example,
+            ' a height of 550 px with a total thickness of 20 gives 25 px per m. If every thickness
+            ' is empty, h stays 0 and the scale is not finite.
+            ylast = (picSoil.Height - top) / h
 
             Dim x As Single = Val(picSoil.Width) / 4
             With g
@@ -352,17 +352,19 @@ Partial Public Class SptForm
     'save to file
     '=========================================================================================
     Private Sub SaveStratigraphyToFile(ByVal strFileName As String)
-        On Error Resume Next
         ' The link is hidden and the UI repainted before capture, so the link does not appear in
         ' the saved image.
         Me.lnkSaveLayering.Visible = False
         Application.DoEvents()
 
         Dim bmp As Bitmap = GetDecoratedFormImage()
-        ' On Error Resume Next lets a failed save continue, so the link is still restored.
-        bmp.Save(strFileName, ImageFormat.Bmp)
-
-        Me.lnkSaveLayering.Visible = True
+        ' A failed save reaches the caller; the link is restored either way.
+        Try
+            bmp.Save(strFileName, ImageFormat.Bmp)
+        Finally
+            Me.lnkSaveLayering.Visible = True
+            bmp.Dispose()
+        End Try
 
     End Sub
 
@@ -379,6 +381,7 @@ Partial Public Class SptForm
         ' Draws picSoil, as it is painted, into the bmp object. (A copy of the screen through
         ' gdi32's BitBlt needs Windows and fails elsewhere.)
         Me.picSoil.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+        g.Dispose()
 
         Return bmp
     End Function

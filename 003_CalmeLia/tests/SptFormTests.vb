@@ -227,6 +227,17 @@ Public Class SptFormTests
     End Sub
 
 
+    ' The text a project is saved with keeps a soil row whose type was cleared as a row of its
+    ' own, so the next layer keeps its place.
+    <Fact>
+    Public Sub SavedGridText_KeepsRowsApartWhenACellIsBlank()
+        Using frm As SptForm = StartMainWindow()
+            frm.dgSoil.SetData(1, 2, "")
+            Dim text As String = CStr(GetType(SptForm).GetMethod("getStringFromGrid", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.dgSoil}))
+            Assert.Equal({"1.5,18", "3.5,19,Sand,0.3,1", "6,20,Sand,0.6,1"}, text.Split("|"c))
+        End Using
+    End Sub
+
     ' The soil picture fits the layers between the 50 px top offset and its bottom edge: with 2 m
     ' of clay over 2 m of sand, the sand starts halfway down that span.
     <Fact>

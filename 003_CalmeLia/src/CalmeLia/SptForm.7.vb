@@ -22,8 +22,8 @@ Partial Public Class SptForm
             blnExists = False
             For intCol As Integer = 0 To dg.Cols.Count - 1
                 If dg.GetData(intRow, intCol) IsNot Nothing Then
-                    ' A cell holding only blanks stops reading this row, and no "|" is added after
-                    ' it.
+                    ' A cell holding only blanks stops reading this row; the cells read before it
+                    ' are closed with "|" below.
                     If dg.GetData(intRow, intCol).ToString.Trim = "" Then
                         blnExists = True
                         Exit For
@@ -39,7 +39,7 @@ Partial Public Class SptForm
                     End If
                 End If
             Next
-            If Not blnExists Then
+            If Not blnExists Or strOneLine.EndsWith(",") Then
                 ' Drop the trailing comma before closing the row with "|".
                 If strOneLine.EndsWith(",") Then strOneLine = strOneLine.Substring(0, strOneLine.Length - 1)
                 strOneLine = strOneLine & "|"

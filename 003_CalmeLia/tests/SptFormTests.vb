@@ -259,6 +259,24 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' With US units the pile note gives the selected depth in feet, as the grid shows it.
+    <Fact>
+    Public Sub PileNote_GivesTheDepthInTheUnitsShown()
+        Using frm As SptForm = StartMainWindow()
+            Try
+                SaveSetting("CalmeLia", "Options", "Units", "2")
+                frm.btnCalculate.PerformClick()
+                frm.cmbSelectDepth.SelectedIndex = 6
+                frm.cmbSoilParameter.SelectedIndex = 12
+                Assert.Equal(enUnitsSystem.US_Customary, UnitsSystem)
+                Assert.Contains("(ft)=9 ", frm.lblInfo.Text)
+            Finally
+                SaveSetting("CalmeLia", "Options", "Units", "1")
+                UnitsSystem = enUnitsSystem.Metric
+            End Try
+        End Using
+    End Sub
+
     ' Saving the soil picture into a folder that is not there reports the failure to the caller
     ' (which then opens no folder) and shows the save link again.
     <Fact>

@@ -51,7 +51,7 @@ Partial Public Class SptForm
             txtER.Focus()
             Return False
         End If
-        If Val(txtFS.Text) <= 0 Then
+        If Val(txtFS.Text) <= 1 Then
             MsgBox("Factor Safety should be greater than one!", MsgBoxStyle.Exclamation)
             txtFS.Text = 3
             txtFS.Focus()
@@ -232,7 +232,7 @@ Partial Public Class SptForm
                 Case Is = 12
                     s = _sptData.TextResults.Pile
                     lblInfo.Text = getResourceString("Pile1") & ": " & getResourceString("PileL") & _
-                        IIf(UnitsSystem = enUnitsSystem.Metric, "(m)=", "(ft)=") & Z & _
+                        IIf(UnitsSystem = enUnitsSystem.Metric, "(m)=", "(ft)=") & Selected_Depth & _
                         "   ,   " & lblPileD.Text & "=" & txtPileDia.Text & _
                         " for SPT blow counts as per user input data"
                 Case Is = 13
@@ -435,10 +435,11 @@ Partial Public Class SptForm
             lblPartialCorrNo.Text = "(" & int_TotalCorrelations & " correlations found)"
             ' Rows are ordered by column 1 after all rows are filled.
             dgCorrelations.Sort(SortFlags.Ascending, 1)
-            Me.Cursor = Cursors.Default
 
         Catch ex As Exception
             MsgBox(Err.Description, MsgBoxStyle.Exclamation, "FillGrid")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 End Class

@@ -277,6 +277,24 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' A file on the command line that does not load (here one that is not there) leaves the
+    ' window set up as without it: the input tab in front, the example loaded.
+    <Fact>
+    Public Sub CommandLineFileThatDoesNotLoad_LeavesTheWindowSetUp()
+        Dim app As Object = GetType(SptForm).Assembly.GetType("My.MyProject").GetProperty("Application", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim args = GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        args.SetValue(app, New Collections.ObjectModel.ReadOnlyCollection(Of String)({IO.Path.Combine(IO.Path.GetTempPath(), "no such project.spt")}))
+        Try
+            Using frm As SptForm = StartMainWindow()
+                Assert.Empty(otherWindows)
+                Assert.Equal(0, frm.tabMain.SelectedIndex)
+                Assert.EndsWith("Example.spt", frm.lblFilename.Text)
+            End Using
+        Finally
+            args.SetValue(app, Nothing)
+        End Try
+    End Sub
+
     ' Saving the soil picture into a folder that is not there reports the failure to the caller
     ' (which then opens no folder) and shows the save link again.
     <Fact>

@@ -106,43 +106,58 @@ Partial Public Class SptForm
             SptGrid.Rows(0).Item(0) = SptGrid.Rows(0).Item(0).ToString.Replace("(ft)", "(m)")
 
             If cmbSoilParameter.SelectedIndex = 3 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ksf)", "(kPa)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " MPa")
+            End If
+
+            If cmbSoilParameter.SelectedIndex = 11 Then
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " MPa")
             End If
 
             If cmbSoilParameter.SelectedIndex = 12 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ksf)", "(kPa)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " kPa")
             End If
 
             If cmbSoilParameter.SelectedIndex = 8 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ksf)", "(kPa)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " MPa")
             End If
 
             If cmbSoilParameter.SelectedIndex = 13 Then
                 dgCorrelations.Rows(1).Item("com") = dgCorrelations.Rows(1).Item("com").ToString.Replace("1 inch", "25 mm")
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ksf)", "(kPa)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " kPa")
             End If
 
             If cmbSoilParameter.SelectedIndex = 6 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ksf)", "(kPa)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ksf", " kPa")
             End If
 
             If cmbSoilParameter.SelectedIndex = 7 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(ft/s)", "(m/s)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" ft/s", " m/s")
             End If
 
             If cmbSoilParameter.SelectedIndex = 14 Then
-                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace("(in)", "(cm)")
+                dgCorrelations.Rows(0).Item("val") = dgCorrelations.Rows(0).Item("val").ToString.Replace(" inch", " cm")
             End If
             If cmbSoilParameter.SelectedIndex = 15 Then
 
                 dgCorrelations.Rows(1).Item("com") = dgCorrelations.Rows(1).Item("com").ToString.Replace("ksf", "MPa")
-                dgCorrelations.Rows(3).Item("com") = dgCorrelations.Rows(3).Item("com").ToString.Replace("ksf", "kPa")
-                dgCorrelations.Rows(4).Item("com") = dgCorrelations.Rows(4).Item("com").ToString.Replace("ksf", "kPa")
-                dgCorrelations.Rows(5).Item("com") = dgCorrelations.Rows(5).Item("com").ToString.Replace("ksf", "kPa")
-                dgCorrelations.Rows(6).Item("com") = dgCorrelations.Rows(6).Item("com").ToString.Replace("lb/ft3", "kN/m3")
-                dgCorrelations.Rows(7).Item("com") = dgCorrelations.Rows(7).Item("com").ToString.Replace("lb/ft3", "kN/m3")
-                dgCorrelations.Rows(8).Item("com") = dgCorrelations.Rows(8).Item("com").ToString.Replace("lb/ft3", "kN/m3")
-                dgCorrelations.Rows(9).Item("com") = dgCorrelations.Rows(9).Item("com").ToString.Replace("kips/ft3", "MN/m3")
+                dgCorrelations.Rows(2).Item("com") = dgCorrelations.Rows(2).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(3).Item("com") = dgCorrelations.Rows(3).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(4).Item("com") = dgCorrelations.Rows(4).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(5).Item("com") = dgCorrelations.Rows(5).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(6).Item("com") = dgCorrelations.Rows(6).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(7).Item("com") = dgCorrelations.Rows(7).Item("com").ToString.Replace("/4inch", "/10cm")
+                dgCorrelations.Rows(8).Item("com") = dgCorrelations.Rows(8).Item("com").ToString.Replace("1/ksf", "1/kPa")
+                dgCorrelations.Rows(9).Item("com") = dgCorrelations.Rows(9).Item("com").ToString.Replace("1/ksf", "1/kPa")
+                dgCorrelations.Rows(10).Item("com") = dgCorrelations.Rows(10).Item("com").ToString.Replace("lb/ft3", "kN/m3")
+                dgCorrelations.Rows(11).Item("com") = dgCorrelations.Rows(11).Item("com").ToString.Replace("lb/ft3", "kN/m3")
+                dgCorrelations.Rows(12).Item("com") = dgCorrelations.Rows(12).Item("com").ToString.Replace("lb/ft3", "kN/m3")
+                dgCorrelations.Rows(13).Item("com") = dgCorrelations.Rows(13).Item("com").ToString.Replace("kips/ft3", "MN/m3")
+
+                dgCorrelations.Rows(16).Item("com") = dgCorrelations.Rows(16).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(17).Item("com") = dgCorrelations.Rows(17).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(18).Item("com") = dgCorrelations.Rows(18).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(19).Item("com") = dgCorrelations.Rows(19).Item("com").ToString.Replace("ksf", "MPa")
+                dgCorrelations.Rows(20).Item("com") = dgCorrelations.Rows(20).Item("com").ToString.Replace("ksf", "MPa")
 
             End If
 
@@ -312,11 +327,10 @@ Partial Public Class SptForm
                 ' the trimmed one, so a name with trailing spaces is skipped.
                 If fileName.EndsWith(".spt") Then
 
-                    ' A load result of -1 leaves the whole handler at once. The later chart
-                    ' redraw, chart setup, tab selection and button images are skipped, and so are
-                    ' any files that come later on the command line.
+                    ' A load result of -1 ends the loading of files; any files that come later on
+                    ' the command line are skipped, and the set-up below still runs.
                     If _sptData.Load(fileName.Trim) = -1 Then
-                        Exit Sub
+                        Exit For
                     End If
 
                     ' The argument passed depends on whether the grid has more than three rows.

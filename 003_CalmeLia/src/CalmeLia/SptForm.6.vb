@@ -259,8 +259,8 @@ Partial Public Class SptForm
                     If MsgBox(getResourceString("DelRow"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
                     .Rows.RemoveRange(.Selection.r1, .Selection.r2 - .Selection.r1 + 1)
                     ' The current row moves back to the first data row, because the old row may no
-                    ' longer exist.
-                    .Row = 1
+                    ' longer exist. With every data row gone only the header is left.
+                    If .Rows.Count > 1 Then .Row = 1
                     DrawSPT_Chart()
                 End If
             End With
@@ -487,7 +487,7 @@ Partial Public Class SptForm
             Dim bOK As Boolean = True
             ' A project needs a job title before saving. Cancelling the project info dialog aborts
             ' the save.
-            If myProject.JobTitle = "" Then bOK = myProject.EditProjectInfo(True, False, True, False, True)
+            If myProject.JobTitle = "" Then bOK = myProject.EditProjectInfo(True, False, (UnitsSystem = enUnitsSystem.Metric), False, True)
             If bOK = False Then Exit Sub
             Me.Cursor = Cursors.WaitCursor
             ' Nothing is written unless the calculation succeeds, so a saved file always has

@@ -353,7 +353,13 @@ Partial Public Class SptForm
             System.Windows.Forms.Application.DoEvents()
             For i As Integer = 0 To cmbSoilParameter.Items.Count - 1
                 cmbSoilParameter.SelectedIndex = i
-                .Tables.Add(dgCorrelations)
+                ' Each parameter gets a copy of the table, because the grid is refilled for the next.
+                Dim tbl As New C1.Win.C1FlexGrid.C1FlexGrid
+                tbl.Rows.Count = dgCorrelations.Rows.Count : tbl.Cols.Count = dgCorrelations.Cols.Count
+                For r As Integer = 0 To dgCorrelations.Rows.Count - 1
+                    For c As Integer = 0 To dgCorrelations.Cols.Count - 1 : tbl.SetData(r, c, dgCorrelations.GetData(r, c)) : Next
+                Next
+                .Tables.Add(tbl)
                 .Images.Add(mdlGeneral.myProject.GenerateImageFromChart(chParam, 1.0F, False))
                 .Titles.Add("Table : " & cmbSoilParameter.Text)
             Next

@@ -76,6 +76,66 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' Select All with the soil-type filter on marks the hidden rows shown too; the statistics
+    ' and the chart take the rows the grid shows (clay at 1.5 m hides some Vs correlations).
+    <Fact>
+    Public Sub Statistics_SkipRowsHiddenByTheSoilFilter()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSelectDepth.SelectedIndex = 1
+            frm.chkApplySoilType.Checked = True
+            frm.btnCalculate.PerformClick()
+            Dim shown As Integer = Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).Count(Function(i) frm.dgCorrelations.Rows(i).Visible And CStr(frm.dgCorrelations.GetData(i, "val")) <> "-")
+            Assert.True(shown < frm.dgCorrelations.Rows.Count - 1)
+            frm.btnSelectNone.PerformClick()
+            frm.btnSelectAll.PerformClick()
+            Assert.Empty(otherWindows)
+            Assert.Equal(shown, CInt(frm.dgStatistics.GetData(1, 1)))
+            Assert.Equal(shown, frm.chParam.ChartGroups(0).ChartData.SeriesList.Count)
+        End Using
+    End Sub
+
+    ' A value that is neither a number nor a range ("~ 85.39 E-6" among the miscellaneous
+    ' parameters, all shown by Select All) takes no part in the count and the mean.
+    <Fact>
+    Public Sub Statistics_LeaveOutValuesThatAreNoNumberNorRange()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSoilParameter.SelectedIndex = 15
+            frm.btnSelectAll.PerformClick()
+            Dim vals As New List(Of Double), other As Integer
+            For i As Integer = 1 To frm.dgCorrelations.Rows.Count - 1
+                Dim v As String = CStr(frm.dgCorrelations.GetData(i, "val"))
+                If IsNumeric(v) Then
+                    vals.Add(CDbl(v))
+                ElseIf v.StartsWith("~") And Not v.Contains("E") Then
+                    vals.Add(Text.RegularExpressions.Regex.Matches(v, "[\d.]+").Cast(Of Text.RegularExpressions.Match)().Average(Function(m) Val(m.Value)))
+                Else
+                    other += 1
+                End If
+            Next
+            Assert.True(other > 0)
+            Assert.Equal(vals.Count, CInt(frm.dgStatistics.GetData(1, 1)))
+            Assert.Equal(vals.Average, CDbl(frm.dgStatistics.GetData(4, 1)), 1)
+        End Using
+    End Sub
+
+    ' A range ("~ a to b") is drawn at its grid row like the single values, in the XY plot and, as
+    ' an angle, in the polar plot.
+    <Fact>
+    Public Sub ParameterChart_DrawsRangesAtTheirRow()
+        Using frm As SptForm = StartMainWindow()
+            frm.cmbSoilParameter.SelectedIndex = 3
+            For Each polar As Boolean In {False, True}
+                frm.chkPolar.Checked = polar
+                Dim ranges = Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).Where(Function(i) CStr(frm.dgCorrelations.GetData(i, "val")).StartsWith("~")).ToList()
+                Assert.NotEmpty(ranges)
+                For Each i As Integer In ranges
+                    Dim series = frm.chParam.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries)().Single(Function(r) r.Label = CStr(frm.dgCorrelations.GetData(i, "src")))
+                    Assert.Equal(If(polar, i / frm.dgCorrelations.Rows.Count * 360, i), CDbl(series.X(0)), 3)
+                Next
+            Next
+        End Using
+    End Sub
+
     ' With "Apply corrections to N" off, the correlations take N as the N60, as SptGrid shows it:
     ' at 1.5 m (N = 6, C = 0.75) N1(60) is CN × 6.
     <Fact>
@@ -163,6 +223,87 @@ Public Class SptFormTests
                 Assert.Equal(2, g.Rows.Count)
                 Assert.All(Enumerable.Range(0, g.Cols.Count), Sub(c) Assert.Null(g.GetData(1, c)))
             Next
+        End Using
+    End Sub
+
+
+    ' The text a project is saved with keeps a soil row whose type was cleared as a row of its
+    ' own, so the next layer keeps its place.
+    <Fact>
+    Public Sub SavedGridText_KeepsRowsApartWhenACellIsBlank()
+        Using frm As SptForm = StartMainWindow()
+            frm.dgSoil.SetData(1, 2, "")
+            Dim text As String = CStr(GetType(SptForm).GetMethod("getStringFromGrid", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.dgSoil}))
+            Assert.Equal({"1.5,18", "3.5,19,Sand,0.3,1", "6,20,Sand,0.6,1"}, text.Split("|"c))
+        End Using
+    End Sub
+
+    ' The soil picture fits the layers between the 50 px top offset and its bottom edge: with 2 m
+    ' of clay over 2 m of sand, the sand starts halfway down that span.
+    <Fact>
+    Public Sub SoilPicture_FitsTheLayersBelowTheTopOffset()
+        Using frm As SptForm = StartMainWindow()
+            frm.GroundWaterCheck.Checked = False
+            frm.dgSoil.Rows.Count = 1
+            frm.dgSoil.Rows.Count = 4
+            frm.dgSoil.SetData(1, 0, 2.0F) : frm.dgSoil.SetData(1, 1, 18.0F) : frm.dgSoil.SetData(1, 2, "Clay")
+            frm.dgSoil.SetData(2, 0, 2.0F) : frm.dgSoil.SetData(2, 1, 19.0F) : frm.dgSoil.SetData(2, 2, "Sand")
+            Using bmp As New Drawing.Bitmap(frm.picSoil.Width, frm.picSoil.Height)
+                frm.picSoil.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, bmp.Width, bmp.Height))
+                Dim x As Integer = bmp.Width - 10, mid As Integer = 50 + (bmp.Height - 50) \ 2
+                Dim sand = Function(y As Integer) bmp.GetPixel(x, y).G > bmp.GetPixel(x, y).B
+                Assert.False(sand(mid - 5))
+                Assert.True(sand(mid + 5))
+                Assert.True(sand(bmp.Height - 3))
+            End Using
+        End Using
+    End Sub
+
+    ' With US units the pile note gives the selected depth in feet, as the grid shows it.
+    <Fact>
+    Public Sub PileNote_GivesTheDepthInTheUnitsShown()
+        Using frm As SptForm = StartMainWindow()
+            Try
+                SaveSetting("CalmeLia", "Options", "Units", "2")
+                frm.btnCalculate.PerformClick()
+                frm.cmbSelectDepth.SelectedIndex = 6
+                frm.cmbSoilParameter.SelectedIndex = 12
+                Assert.Equal(enUnitsSystem.US_Customary, UnitsSystem)
+                Assert.Contains("(ft)=9 ", frm.lblInfo.Text)
+            Finally
+                SaveSetting("CalmeLia", "Options", "Units", "1")
+                UnitsSystem = enUnitsSystem.Metric
+            End Try
+        End Using
+    End Sub
+
+    ' A file on the command line that does not load (here one that is not there) leaves the
+    ' window set up as without it: the input tab in front, the example loaded.
+    <Fact>
+    Public Sub CommandLineFileThatDoesNotLoad_LeavesTheWindowSetUp()
+        Dim app As Object = GetType(SptForm).Assembly.GetType("My.MyProject").GetProperty("Application", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim args = GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        args.SetValue(app, New Collections.ObjectModel.ReadOnlyCollection(Of String)({IO.Path.Combine(IO.Path.GetTempPath(), "no such project.spt")}))
+        Try
+            Using frm As SptForm = StartMainWindow()
+                Assert.Empty(otherWindows)
+                Assert.Equal(0, frm.tabMain.SelectedIndex)
+                Assert.EndsWith("Example.spt", frm.lblFilename.Text)
+            End Using
+        Finally
+            args.SetValue(app, Nothing)
+        End Try
+    End Sub
+
+    ' Saving the soil picture into a folder that is not there reports the failure to the caller
+    ' (which then opens no folder) and shows the save link again.
+    <Fact>
+    Public Sub SoilPictureSave_ReportsAFailedSave()
+        Using frm As SptForm = StartMainWindow()
+            Dim save = GetType(SptForm).GetMethod("SaveStratigraphyToFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim target As String = IO.Path.Combine(IO.Path.GetTempPath(), "no such folder " & Guid.NewGuid.ToString, "layers.bmp")
+            Assert.Throws(Of Reflection.TargetInvocationException)(Sub() save.Invoke(frm, {target}))
+            Assert.True(frm.lnkSaveLayering.Visible)
         End Using
     End Sub
 

@@ -172,8 +172,9 @@ Partial Public Class SptForm
         Dim Path As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/print/"
         Try
             ' In btnPrint_Click the print folder was removed first, so the first call here creates
-            ' it. Later calls find it holding files, the non-recursive Delete throws and is
-            ' ignored, and the earlier files stay.
+            ' it, unless the stratigraphy picture was saved there before. Later calls find it
+            ' holding files, the non-recursive Delete throws and is ignored, and the earlier files
+            ' stay.
             If System.IO.Directory.Exists(Path) Then
                 System.IO.Directory.Delete(Path)
             Else
@@ -260,6 +261,9 @@ Partial Public Class SptForm
                 WriteTableToFile(SptGrid, "_spt.txt", getResourceString("SPT_Table"))
             End If
 
+            ' The folder was removed above; WriteTableToFile makes it again only when the input
+            ' tables are printed, and the picture goes there in any case.
+            System.IO.Directory.CreateDirectory(Path)
             SaveStratigraphyToFile(Path & "_stratigraphy.bmp")
 
             If ._blnPrintSingleDepth Then
@@ -349,7 +353,13 @@ Partial Public Class SptForm
             System.Windows.Forms.Application.DoEvents()
             For i As Integer = 0 To cmbSoilParameter.Items.Count - 1
                 cmbSoilParameter.SelectedIndex = i
-                .Tables.Add(dgCorrelations)
+                ' Each parameter gets a copy of the table, because the grid is refilled for the next.
+                Dim tbl As New C1.Win.C1FlexGrid.C1FlexGrid
+                tbl.Rows.Count = dgCorrelations.Rows.Count : tbl.Cols.Count = dgCorrelations.Cols.Count
+                For r As Integer = 0 To dgCorrelations.Rows.Count - 1
+                    For c As Integer = 0 To dgCorrelations.Cols.Count - 1 : tbl.SetData(r, c, dgCorrelations.GetData(r, c)) : Next
+                Next
+                .Tables.Add(tbl)
                 .Images.Add(mdlGeneral.myProject.GenerateImageFromChart(chParam, 1.0F, False))
                 .Titles.Add("Table : " & cmbSoilParameter.Text)
             Next

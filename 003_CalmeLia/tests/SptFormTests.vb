@@ -150,7 +150,7 @@ Public Class SptFormTests
     End Sub
 
     ' The depth list follows the SPT grid: after the rows are replaced it holds the new depths only
-    ' (not the empty add-new row), so the depth plot gets one point a depth, none at 0, and the
+    ' (not the empty add-new row), so the depth plot and the averaged N get one point a depth, none at 0, and the
     ' results are those of the selected depth again afterwards.
     <Fact>
     Public Sub DepthList_FollowsTheGridRows()
@@ -168,6 +168,7 @@ Public Class SptFormTests
             Assert.Equal({1.0, 2.5, 4.0}, Enumerable.Range(0, 3).Select(Function(i) CDbl(frm.chDepthCorrelation.ChartGroups(0).ChartData(0).Y(i))))
             Assert.Equal(2, frm.cmbSelectDepth.SelectedIndex)
             Assert.StartsWith("Z=2.5 m", frm.lblDepthUnit.Text)
+            Assert.Equal({1.0F, 2.5F, 4.0F}, Settlement.SPTdata.Select(Function(p) p.Depth))
         End Using
     End Sub
 

@@ -169,7 +169,8 @@ Partial Public Class SptForm
                         N60 = 15 + 0.5 * (N60 - 15)
                     End If
 
-                    Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, zCorr, Gwater))
+                    ' A row without a depth (the add-new row) is no reading, as on the charts.
+                    If SptGrid.Rows(r)(0) IsNot Nothing Then Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, zCorr, Gwater))
                 Next
                 With .Footing
                     .Width = Val(txtB.Text) * Input_Units

@@ -150,8 +150,8 @@ Public Class SptFormTests
     End Sub
 
     ' The depth list follows the SPT grid: after the rows are replaced it holds the new depths only
-    ' (not the empty add-new row), so the depth plot and the averaged N get one point a depth, none at 0, and the
-    ' results are those of the selected depth again afterwards.
+    ' (not the empty add-new row), so the depth plot and the averaged N get one point a depth, none
+    ' at 0, and the results are those of the selected depth again afterwards.
     <Fact>
     Public Sub DepthList_FollowsTheGridRows()
         Using frm As SptForm = StartMainWindow()

@@ -149,6 +149,35 @@ Public Class SptFormTests
         End Using
     End Sub
 
+    ' With Spanish chosen in Options (a language whose culture writes 1,5) the program keeps "." for
+    ' decimals, as Val and the grid rows of a .spt file need, so the example loads and calculates as
+    ' in English: no message, a first depth of 1.5 m, the Overburden CN with its fraction, and the
+    ' depth plot at 1.5, 3 and 4.5 m.
+    <Fact>
+    Public Sub Spanish_KeepsTheDecimalPoint()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim uiCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        SaveSetting("CalmeLia", "Options", "UIculture", "Spanish")
+        Try
+            Using frm As SptForm = StartMainWindow()
+                Assert.Empty(otherWindows)
+                Assert.Equal("es", Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName)
+                Assert.Equal(1.5, CDbl(frm.SptGrid.GetData(1, "z")), 3)
+                frm.cmbSelectDepth.SelectedIndex = 1
+                frm.cmbSoilParameter.SelectedIndex = 1
+                Dim cn = CDbl(frm.dgCorrelations.GetData(Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).First(Function(r) CStr(frm.dgCorrelations.GetData(r, "src")) = "Overburden CN"), "val"))
+                Assert.Equal(CDbl(frm.SptGrid.GetData(1, "cn")), cn, 2)
+                Assert.NotEqual(Math.Truncate(cn), cn)
+                frm.lstDepthParameter.SelectedIndex = 7
+                Assert.Equal({1.5, 3.0, 4.5}, Enumerable.Range(0, 3).Select(Function(i) CDbl(frm.chDepthCorrelation.ChartGroups(0).ChartData(0).Y(i))))
+            End Using
+        Finally
+            DeleteSetting("CalmeLia", "Options", "UIculture")
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Threading.Thread.CurrentThread.CurrentUICulture = uiCulture
+        End Try
+    End Sub
+
     ' The depth list follows the SPT grid: after the rows are replaced it holds the new depths only
     ' (not the empty add-new row), so the depth plot and the averaged N get one point a depth, none
     ' at 0, and the results are those of the selected depth again afterwards.

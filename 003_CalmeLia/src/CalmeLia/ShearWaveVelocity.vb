@@ -309,17 +309,17 @@ Module ShearWaveVelocity
             Case SptVelocityMethod.Maheswari_Boominathan_Dodagoudar
                 res = 95.64 * N60 ^ 0.301
 
-            Case SptVelocityMethod.DeJong_AllSoils  '17 All soils (Vs in m/s, Sv in metric tsf) Eq
+            Case SptVelocityMethod.DeJong_AllSoils  '17 All soils (Vs in m/s, Sv in kPa) Eq
                 ' SvEff defaults to 0, and 0 raised to these positive powers is 0, so all DeJong
                 ' results are 0 unless a stress is passed.
                 res = 30.0 * (N60 ^ 0.215) * (SvEff ^ 0.275)
-            Case SptVelocityMethod.DeJong_ClaySilt  '18 Clay and Silt (Vs in m/s, Sv in metric tsf) Eq
+            Case SptVelocityMethod.DeJong_ClaySilt  '18 Clay and Silt (Vs in m/s, Sv in kPa) Eq
                 res = 26 * (N60 ^ 0.17) * (SvEff ^ 0.32)
-            Case SptVelocityMethod.DeJong_Sand  '19 Sands (Vs in m/s, Sv in metric tsf) Eq
+            Case SptVelocityMethod.DeJong_Sand  '19 Sands (Vs in m/s, Sv in kPa) Eq
                 res = 30 * (N60 ^ 0.23) * (SvEff ^ 0.23)
-            Case SptVelocityMethod.DeJong_GravelHolocene  '20 Holocene gravel (Vs in m/s, Sv in metric tsf) Eq
+            Case SptVelocityMethod.DeJong_GravelHolocene  '20 Holocene gravel (Vs in m/s, Sv in kPa) Eq
                 res = 53 * (N60 ^ 0.19) * (SvEff ^ 0.18)
-            Case SptVelocityMethod.DeJong_GravelPliestocne  '21 Pliestocene gravel (Vs in m/s, Sv in metric tsf) Eq
+            Case SptVelocityMethod.DeJong_GravelPliestocne  '21 Pliestocene gravel (Vs in m/s, Sv in kPa) Eq
                 res = 115 * (N60 ^ 0.17) * (SvEff ^ 0.12)
         End Select
 

@@ -202,7 +202,9 @@ Module mdlGeneral
             End Try
 
             Try
-                System.Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo(strCultureInfo)
+                ' Numbers are read back with Val and grid rows are stored with "," between cells, so
+                ' the language's culture keeps the invariant number format ("." for decimals).
+                System.Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo(strCultureInfo) With {.NumberFormat = NumberFormatInfo.InvariantInfo}
             Catch ex As Exception
                 MsgBox(ex.Message, vbExclamation, "CultureInfo2")
             End Try

@@ -280,9 +280,9 @@ Public Class ScreensTests
         End Try
     End Sub
 
-    ' The report for six single-depth parameters and a depth correlation chart: the cover, one
-    ' correlation table page per parameter, the chart pairs four to a page (pairs 5 and 6, drawn
-    ' red here, on the second chart page), then the depth correlation chart.
+    ' The report for six single-depth parameters, with and without a depth correlation chart: the
+    ' cover, one correlation table page per parameter, the chart pairs four to a page (pairs 5 and
+    ' 6, drawn red here, on the second chart page), then the depth correlation chart if chosen.
     <Fact>
     Public Sub Preview_PrintsEveryCorrelationChartPair()
         Dim folder As String = IO.Path.Combine(Microsoft.VisualBasic.FileIO.SpecialDirectories.CurrentUserApplicationData, "print")
@@ -297,29 +297,31 @@ Public Class ScreensTests
                     IO.File.WriteAllLines(IO.Path.Combine(folder, "_corr_" & i & ".txt"), {">>>Parameter " & i, "<<<50,140,150,100", "~~~Method|Value|Unit|Note", "A|1|kPa|-", "B|2|kPa|-"})
                 Next
             End Using
-            Using f As New frmPreview, pic As New Bitmap(10, 10)
-                For i As Integer = 0 To 2
-                    Dim t As New C1.Win.C1FlexGrid.C1FlexGrid With {.Tag = "Following N60=10"}
-                    t.Rows.Count = 2 : t.Cols.Count = 2
-                    f.Assumptions.Add(t)
-                Next
-                f.SPTimage = pic : f.CNimage = pic : f.DepthCorrelationImage = pic
-                f._CorrFiles = 5 : f._HasCorrCharts = True : f._HasDepthCorrChart = True
-                Dim pages As Integer, redPages As New List(Of Integer)
-                Dim more As Boolean = True
-                While more And pages < 20
-                    pages += 1
-                    Using bmp As New Bitmap(1100, 850), g As Graphics = Graphics.FromImage(bmp)
-                        g.Clear(Color.White)
-                        Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 1000, 750), New Rectangle(0, 0, 1100, 850), New PageSettings())
-                        GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
-                        more = e.HasMorePages
-                        If bmp.GetPixel(60, 60).ToArgb = Color.Red.ToArgb Then redPages.Add(pages)
-                    End Using
-                End While
-                Assert.Equal(10, pages)
-                Assert.Equal({9}, redPages.ToArray)
-            End Using
+            For Each depthChart As Boolean In {True, False}
+                Using f As New frmPreview, pic As New Bitmap(10, 10)
+                    For i As Integer = 0 To 2
+                        Dim t As New C1.Win.C1FlexGrid.C1FlexGrid With {.Tag = "Following N60=10"}
+                        t.Rows.Count = 2 : t.Cols.Count = 2
+                        f.Assumptions.Add(t)
+                    Next
+                    f.SPTimage = pic : f.CNimage = pic : f.DepthCorrelationImage = pic
+                    f._CorrFiles = 5 : f._HasCorrCharts = True : f._HasDepthCorrChart = depthChart
+                    Dim pages As Integer = 0, redPages As New List(Of Integer)
+                    Dim more As Boolean = True
+                    While more And pages < 20
+                        pages += 1
+                        Using bmp As New Bitmap(1100, 850), g As Graphics = Graphics.FromImage(bmp)
+                            g.Clear(Color.White)
+                            Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 1000, 750), New Rectangle(0, 0, 1100, 850), New PageSettings())
+                            GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.prnDoc1, {e})
+                            more = e.HasMorePages
+                            If bmp.GetPixel(60, 60).ToArgb = Color.Red.ToArgb Then redPages.Add(pages)
+                        End Using
+                    End While
+                    Assert.Equal(If(depthChart, 10, 9), pages)
+                    Assert.Equal({9}, redPages.ToArray)
+                End Using
+            Next
         Finally
             IO.Directory.Delete(folder, True)
         End Try

@@ -116,7 +116,7 @@ Public Class frmPreview
 
 
         If IsCorrCharts Then
-            If _HasDepthCorrChart Then
+            If _HasCorrCharts Then
 
                 m_PageNum += 1
 

@@ -12,14 +12,21 @@ Public Class ScreensTests
 
     Private Shared ReadOnly SampleDCP As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample Data", "DCP_Data.txt")
 
-    <Fact>
-    Public Sub Bearing_FillsQaTableForFiveWidths()
+    ' The SPT points the main window hands on (N60 = 10 + z, N1(60) = 12 + z at z = 1 to 10 m) and
+    ' 20 m of sand.
+    Private Shared Function SandWithBlowsEveryMetre() As clsSoilMedia
         Settlement.SPTdata.Clear()
         For z As Integer = 1 To 10
             Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10 + z, 12 + z, z))
         Next
         Dim soil As New clsSoilMedia
         soil.AddLayer(20, 19, "Sand", 0.5, 1)
+        Return soil
+    End Function
+
+    <Fact>
+    Public Sub Bearing_FillsQaTableForFiveWidths()
+        Dim soil As clsSoilMedia = SandWithBlowsEveryMetre()
         Using f As New frmBearing
             ' B1 = 1, B2 = 3 and L/B = 1 come with the screen; D = 1.5 m, Df = 1 m, FS = 3
             f.LoadData(soil, 1.5, 1, 3)
@@ -49,12 +56,7 @@ Public Class ScreensTests
     ' B1 = 1 and B2 = 1.2 m step by 0.05 m: five widths, the last one B2, and no message.
     <Fact>
     Public Sub Bearing_NarrowWidthRangeFillsFiveColumns()
-        Settlement.SPTdata.Clear()
-        For z As Integer = 1 To 10
-            Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(10 + z, 12 + z, z))
-        Next
-        Dim soil As New clsSoilMedia
-        soil.AddLayer(20, 19, "Sand", 0.5, 1)
+        Dim soil As clsSoilMedia = SandWithBlowsEveryMetre()
         Dim closed As New List(Of String)
         Using f As New frmBearing, t As New Windows.Forms.Timer With {.Interval = 500}
             AddHandler t.Tick, Sub()

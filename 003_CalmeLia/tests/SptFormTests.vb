@@ -26,6 +26,11 @@ Public Class SptFormTests
         Return frm
     End Function
 
+    ' The value the results grid shows for the method named src.
+    Private Shared Function ResultOf(frm As SptForm, src As String) As Double
+        Return CDbl(frm.dgCorrelations.GetData(Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).First(Function(r) CStr(frm.dgCorrelations.GetData(r, "src")) = src), "val"))
+    End Function
+
     ' The licence stand-in refuses, so the window runs in trial mode, loads the shipped example
     ' and calculates the correlations of its first depth.
     <Fact>
@@ -144,8 +149,7 @@ Public Class SptFormTests
             frm.chkCorrections.Checked = False
             frm.cmbSelectDepth.SelectedIndex = 1
             frm.cmbSoilParameter.SelectedIndex = 1
-            Dim val = Function(src As String) CDbl(frm.dgCorrelations.GetData(Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).First(Function(r) CStr(frm.dgCorrelations.GetData(r, "src")) = src), "val"))
-            Assert.Equal(val("Overburden CN") * 6, val("N1(60) = CN.N60"), 1)
+            Assert.Equal(ResultOf(frm, "Overburden CN") * 6, ResultOf(frm, "N1(60) = CN.N60"), 1)
         End Using
     End Sub
 
@@ -165,7 +169,7 @@ Public Class SptFormTests
                 Assert.Equal(1.5, CDbl(frm.SptGrid.GetData(1, "z")), 3)
                 frm.cmbSelectDepth.SelectedIndex = 1
                 frm.cmbSoilParameter.SelectedIndex = 1
-                Dim cn = CDbl(frm.dgCorrelations.GetData(Enumerable.Range(1, frm.dgCorrelations.Rows.Count - 1).First(Function(r) CStr(frm.dgCorrelations.GetData(r, "src")) = "Overburden CN"), "val"))
+                Dim cn = ResultOf(frm, "Overburden CN")
                 Assert.Equal(CDbl(frm.SptGrid.GetData(1, "cn")), cn, 2)
                 Assert.NotEqual(Math.Truncate(cn), cn)
                 frm.lstDepthParameter.SelectedIndex = 7

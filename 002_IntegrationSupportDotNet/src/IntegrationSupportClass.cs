@@ -64,23 +64,23 @@ namespace IntegrationSupportDotNet
             // If any export is missing, the constructor throws after the library is already
             // loaded. The caller never receives the instance, so only the finalizer frees the
             // handle.
-            _InitWelrodexEx = (InitWelrodexExDelegate)LoadExternalFunction<InitWelrodexExDelegate>("InitWelrodexEx");
-            _NotifyAppClose = (NotifyAppCloseDelegate)LoadExternalFunction<NotifyAppCloseDelegate>("NotifyAppClose");
-            _GetRequestIdentifierValue = (GetRequestIdentifierValueDelegate)LoadExternalFunction<GetRequestIdentifierValueDelegate>("GetRequestIdentifierValue");
-            _GetProcessIdFromThread = (GetProcessIdFromThreadDelegate)LoadExternalFunction<GetProcessIdFromThreadDelegate>("GetProcessIdFromThread");
+            _InitWelrodexEx = LoadExternalFunction<InitWelrodexExDelegate>("InitWelrodexEx");
+            _NotifyAppClose = LoadExternalFunction<NotifyAppCloseDelegate>("NotifyAppClose");
+            _GetRequestIdentifierValue = LoadExternalFunction<GetRequestIdentifierValueDelegate>("GetRequestIdentifierValue");
+            _GetProcessIdFromThread = LoadExternalFunction<GetProcessIdFromThreadDelegate>("GetProcessIdFromThread");
             // These four are looked up by decorated stdcall names. "@12" is three 4-byte arguments
             // on 32-bit: two string pointers and one array pointer.
-            _AesBase64EncryptString = (AesBase64EncryptStringDelegate)LoadExternalFunction<AesBase64EncryptStringDelegate>("_AesBase64EncryptString_VB_stdcall@12");
-            _AesBase64DecryptString = (AesBase64DecryptStringDelegate)LoadExternalFunction<AesBase64DecryptStringDelegate>("_AesBase64DecryptString_VB_stdcall@12");
-            _AesEncryptString = (AesEncryptStringDelegate)LoadExternalFunction<AesEncryptStringDelegate>("_AesEncryptString_VB_stdcall@12");
-            _AesDecryptString = (AesDecryptStringDelegate)LoadExternalFunction<AesDecryptStringDelegate>("_AesDecryptString_VB_stdcall@12");
-            _getDashboardWindowHandle = (getDashboardWindowHandleDelegate)LoadExternalFunction<getDashboardWindowHandleDelegate>("getDashboardWindowHandle");
-            _getDashboardVerificationMessage = (getDashboardVerificationMessageDelegate)LoadExternalFunction<getDashboardVerificationMessageDelegate>("getDashboardVerificationMessage");
-            _ResetInactivity = (ResetInactivityDelegate)LoadExternalFunction<ResetInactivityDelegate>("ResetInactivity");
-            _EnableInactivityTimeout = (EnableInactivityTimeoutDelegate)LoadExternalFunction<EnableInactivityTimeoutDelegate>("EnableInactivityTimeout");
-            _WhoAmI = (WhoAmIDelegate)LoadExternalFunction<WhoAmIDelegate>("WhoAmI");
-            _setInactivity = (setInactivityDelegate)LoadExternalFunction<setInactivityDelegate>("setInactivity");
-            _ForceWindowToForGround = (ForceWindowToForGroundDelegate)LoadExternalFunction<ForceWindowToForGroundDelegate>("ForceWindowToForGround");
+            _AesBase64EncryptString = LoadExternalFunction<AesBase64EncryptStringDelegate>("_AesBase64EncryptString_VB_stdcall@12");
+            _AesBase64DecryptString = LoadExternalFunction<AesBase64DecryptStringDelegate>("_AesBase64DecryptString_VB_stdcall@12");
+            _AesEncryptString = LoadExternalFunction<AesEncryptStringDelegate>("_AesEncryptString_VB_stdcall@12");
+            _AesDecryptString = LoadExternalFunction<AesDecryptStringDelegate>("_AesDecryptString_VB_stdcall@12");
+            _getDashboardWindowHandle = LoadExternalFunction<getDashboardWindowHandleDelegate>("getDashboardWindowHandle");
+            _getDashboardVerificationMessage = LoadExternalFunction<getDashboardVerificationMessageDelegate>("getDashboardVerificationMessage");
+            _ResetInactivity = LoadExternalFunction<ResetInactivityDelegate>("ResetInactivity");
+            _EnableInactivityTimeout = LoadExternalFunction<EnableInactivityTimeoutDelegate>("EnableInactivityTimeout");
+            _WhoAmI = LoadExternalFunction<WhoAmIDelegate>("WhoAmI");
+            _setInactivity = LoadExternalFunction<setInactivityDelegate>("setInactivity");
+            _ForceWindowToForGround = LoadExternalFunction<ForceWindowToForGroundDelegate>("ForceWindowToForGround");
         }
 
         public int InitWelrodexEx(string AppName, string AppCode, string AppVersiong, string AppPass, int AppUrl, int AppHwnd, int iThreadId, int AppControl, int AppMode)
@@ -180,7 +180,7 @@ namespace IntegrationSupportDotNet
             Dispose(false);
         }
 
-        private Delegate LoadExternalFunction<T>(string functionName)
+        private T LoadExternalFunction<T>(string functionName)
         {
             // The export name must match exactly because GetProcAddress adds no A/W suffix.
             IntPtr functionAdr = UnsafeMethods.GetProcAddress(_libraryHandle, functionName);
@@ -190,7 +190,7 @@ namespace IntegrationSupportDotNet
             }
             // T must be a non-generic delegate type matching the export. A signature mismatch is
             // not detected here and only surfaces when the delegate is invoked.
-            return Marshal.GetDelegateForFunctionPointer(functionAdr, typeof(T));
+            return Marshal.GetDelegateForFunctionPointer<T>(functionAdr);
         }
 
         private void Dispose(bool disposing)

@@ -1,4 +1,0 @@
-Partial Class frmSmartSync
-    Inherits System.Windows.Forms.Form
-
-End Class

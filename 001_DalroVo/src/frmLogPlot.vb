@@ -17,7 +17,7 @@ Public Class frmLogPlot
     Public tmpLY As New List(Of SmartSync.stData_SoilLayer)
 #Region " -- Basic Form operations -- "
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         Dim fDialog As OpenFileDialog
         Dim ex As Exception
         Try

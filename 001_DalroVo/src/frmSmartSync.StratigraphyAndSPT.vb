@@ -343,7 +343,7 @@ Partial Friend Class frmSmartSync
         CalculateAllSPT()
     End Sub
 
-    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Close()
     End Sub
 
@@ -437,7 +437,7 @@ Partial Friend Class frmSmartSync
         End Try
     End Sub
 
-    Private Sub frmNovoGINT_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles Me.HelpButtonClicked
+    Private Sub frmSmartSync_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles Me.HelpButtonClicked
         On Error Resume Next
         Help.ShowHelp(Me, Application.StartupPath & "\Help\NovoTools_EN.chm", HelpNavigator.TopicId, IIf(tabSmartSync.SelectedIndex = 0, "80", "100"))
     End Sub

@@ -72,7 +72,7 @@ Partial Friend Class frmSmartSync
         myColor = New Color
         ' Seeded at the opposite extremes, so the first layer always replaces both bounds.
         gmin = Single.MaxValue : gmax = Single.MinValue
-        Dim pastCount2 As Single = -1
+        Dim pastN60 As Single = -1
 
         For Each layer As SmartSync.stData_SoilLayer In SoilLayers
             If layer.ToDepth > gmax Then gmax = layer.ToDepth
@@ -136,16 +136,16 @@ Partial Friend Class frmSmartSync
         If SPT IsNot Nothing Then
             For Each t As SmartSync.stData_SPT In SPT
                 ' A value of -1 means there is no previous point yet. The first test only seeds
-                ' pastD and pastCount2, and each later test draws its marker and a segment back to
+                ' pastD and pastN60, and each later test draws its marker and a segment back to
                 ' the one before.
-                If Not pastCount2 = -1 Then
+                If Not pastN60 = -1 Then
                     ' The 13 offset is the 15 px margin minus half the 4 px circle, which centres
                     ' the marker on the point.
                     g.DrawArc(New Pen(Color.Black, 2), 13 + (X * t.N60), 13 + (t.Depth * Y), 4, 4, 0, 360)
-                    g.DrawLine(New Pen(Color.Black, 2), 15 + (X * t.N60), 15 + (t.Depth * Y), 15 + (X * pastCount2), 15 + (pastD * Y))
+                    g.DrawLine(New Pen(Color.Black, 2), 15 + (X * t.N60), 15 + (t.Depth * Y), 15 + (X * pastN60), 15 + (pastD * Y))
                 End If
                 pastD = t.Depth
-                pastCount2 = t.N60
+                pastN60 = t.N60
             Next
         End If
 
@@ -234,12 +234,12 @@ Partial Friend Class frmSmartSync
             If rbSeparate.Checked = True Then 'the values are in two tables
                 'we are working the regular way, we have two tables: N and N60
                 If lstPenetrations.CheckedItems.Count = 0 Then
-                    Dim allPenetrations As New List(Of String)
+                    Dim allBlows As New List(Of String)
                     ' All selected blow columns at this depth are summed, and empty cells are
                     ' skipped. For example, 12 and 15 give 27.
-                    allPenetrations = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
-                    If allPenetrations IsNot Nothing Then
-                        For Each i In allPenetrations
+                    allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
+                    If allBlows IsNot Nothing Then
+                        For Each i In allBlows
                             If Not i = "" Then
                                 iBlows += Val(i)
                             End If

@@ -106,7 +106,7 @@ Public Class frmGeoSystem
 
                 'list of groups (boreholes)
                 Dim lstGroup As New List(Of Integer)
-                Dim i As String
+                Dim strNValue As String
                 Dim objG As Object
                 objG = .BeginSequentialList
 
@@ -152,17 +152,17 @@ Public Class frmGeoSystem
                     'read SPT data
                     Try
 
-                        Dim i1 As Integer
+                        Dim id As Integer
                         ' IDs run from 1 to IDMax. IDs with an empty NVALUE are skipped.
-                        For i1 = 1 To objG.IDMax
-                            i = objG.SymbolValue("NVALUE", i1)
-                            If i <> "" Then
-                                Dim strDEPTH As String = objG.SymbolValue("DEPTH", i1)
+                        For id = 1 To objG.IDMax
+                            strNValue = objG.SymbolValue("NVALUE", id)
+                            If strNValue <> "" Then
+                                Dim strDEPTH As String = objG.SymbolValue("DEPTH", id)
                                 dgSPT.Rows.Add()
                                 With dgSPT
                                     Dim r1 As C1.Win.C1FlexGrid.Row = .Rows(.Rows.Count - 1)
                                     r1(0) = getAverageDEPTH(strDEPTH)
-                                    r1(1) = i
+                                    r1(1) = strNValue
                                 End With
                             End If
                         Next

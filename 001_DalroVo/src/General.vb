@@ -134,9 +134,7 @@ Module General
         Dim cmd As New OleDb.OleDbCommand("SELECT [" & strGWTField & "] FROM [" & strBoreholeTable & "] WHERE [" & strTitleField & "]=?", gINTcnn)
         cmd.Parameters.AddWithValue("@title", strBoreholeTitle)
 
-        Dim result As Object = cmd.ExecuteScalar
-
-        Return result
+        Return cmd.ExecuteScalar
 
     End Function
     Friend Function getBoreholesList(ByVal strTable As String, ByVal strField As String) As List(Of String)

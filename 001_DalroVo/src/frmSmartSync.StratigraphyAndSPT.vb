@@ -247,8 +247,7 @@ Partial Friend Class frmSmartSync
                     End If
                 Else 'The user is using the penetration column. check it
                     Dim allPenetrations As New List(Of String), allBlows As New List(Of String)
-                    Dim multiplier As Integer = 1
-                    Dim refusalPen As Single = multiplier * Val(txtRefusalPenetration.Text)
+                    Dim refusalPen As Single = Val(txtRefusalPenetration.Text)
                     allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
                     allPenetrations = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstPenetrations), lstBoreholes.Text, cmbBorehole_Title.Text)
                     'add all penetrations and check with the control. o sum in all counts after 

@@ -123,13 +123,13 @@ Partial Friend Class frmSmartSync
                     ' The -5 lifts the 9 px text so it sits roughly centred on the middle of the
                     ' layer.
                     g.DrawString(strSymbol, myFontBold, Brushes.White, 15, ((layer.FromDepth + layer.ToDepth) / 2 * Y) + 15 - 5)
-                    g.DrawString(Math.Round(CDbl(layer.FromDepth), 2), myFont, Brushes.Black, -1, 10 + (layer.FromDepth * Y))
+                    g.DrawString(Math.Round(layer.FromDepth, 2), myFont, Brushes.Black, -1, 10 + (layer.FromDepth * Y))
                 End If
             Next
         End If
         ' The bottom label shows the last layer's ToDepth, rounded to 2 decimals, with the depth
         ' unit under it.
-        g.DrawString(Math.Round(CDbl(SoilLayers(SoilLayers.Count - 1).ToDepth), 2) & vbCrLf & lblDU1.Text, myFont, Brushes.Black, -1, picGround.Height - 20)
+        g.DrawString(Math.Round(SoilLayers(SoilLayers.Count - 1).ToDepth, 2) & vbCrLf & lblDU1.Text, myFont, Brushes.Black, -1, picGround.Height - 20)
 
         Dim pastD As Single
 
@@ -186,8 +186,8 @@ Partial Friend Class frmSmartSync
         ' Three 3-digit groups of the reversed hash, each taken mod 180, give channels from 0 to
         ' 179. For example, "987654321" gives 87, 114 and 141.
         r = Val(reverseString.Substring(0, 3)) Mod 180
-        g = Val(reverseString.ToString.Substring(3, 3)) Mod 180
-        b = Val(reverseString.ToString.Substring(6, 3)) Mod 180
+        g = Val(reverseString.Substring(3, 3)) Mod 180
+        b = Val(reverseString.Substring(6, 3)) Mod 180
 
         ' Alpha 180 keeps the fill partly transparent.
         Return Color.FromArgb(180, r, g, b)
@@ -304,7 +304,7 @@ Partial Friend Class frmSmartSync
             Dim SPT_Result As New SmartSync.stData_SPT
             ' Depth is scaled by _Zscale and rounded to 2 decimals, the same scale used for the
             ' soil layers.
-            SPT_Result.Depth = Math.Round(CDbl(t * _Zscale), 2)
+            SPT_Result.Depth = Math.Round(t * _Zscale, 2)
             SPT_Result.N60 = iBlows
             SPT.Add(SPT_Result)
         Next
@@ -319,7 +319,7 @@ Partial Friend Class frmSmartSync
 
         For Each s As SmartSync.stData_SPT In SPT
             rowNum += 1
-            dgTests.SetData(rowNum, 0, Math.Round(CDbl(s.Depth), 2))
+            dgTests.SetData(rowNum, 0, Math.Round(s.Depth, 2))
             dgTests.SetData(rowNum, 1, s.N60)
         Next
         picGround.Refresh()

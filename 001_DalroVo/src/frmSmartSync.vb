@@ -168,7 +168,7 @@ Partial Friend Class frmSmartSync
         End Try
     End Function
 
-    Private Sub cmbProj_DepthUnit_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDepthUnit_Field.SelectedIndexChanged
+    Private Sub cmbDepthUnit_Field_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDepthUnit_Field.SelectedIndexChanged
         Try
 
             DepthUnit = ReadFromTable(cmbDepthUnit_Table.Text, cmbDepthUnit_Field.Text)

@@ -25,9 +25,9 @@ Module General
 
             Dim dtTables As DataTable = gINTcnn.GetSchema("Tables", restrictions)
 
-            For Col As Integer = 0 To dtTables.Rows.Count - 1
+            For row As Integer = 0 To dtTables.Rows.Count - 1
                 ' Names are returned in upper case, so callers must compare in upper case.
-                tblName = dtTables.Rows(Col)("TABLE_NAME").ToString().ToUpper()
+                tblName = dtTables.Rows(row)("TABLE_NAME").ToString().ToUpper()
                 lst.Add(tblName.ToUpper)
             Next
 

@@ -270,16 +270,16 @@ Partial Friend Class frmSmartSync
                 End If
             Else
                 'we need to check if the blow counts are in the same field
-                Dim myField As String = txtSameField_Separator.Text
+                Dim strSeparator As String = txtSameField_Separator.Text
                 Dim allBlows As New List(Of String)
                 allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
                 For Each i In allBlows
-                    If Not i = "" And Not myField = "" Then
-                        If i.Contains(myField) Then
+                    If Not i = "" And Not strSeparator = "" Then
+                        If i.Contains(strSeparator) Then
                             ' The text before the separator is the blows and the text after it is
                             ' the penetration. Val reads a missing or non-numeric part as 0.
-                            Dim iLastPenetration As Integer = Val(i.Split(myField)(0))
-                            dRef_pen = Val(i.Split(myField)(1))
+                            Dim iLastPenetration As Integer = Val(i.Split(strSeparator)(0))
+                            dRef_pen = Val(i.Split(strSeparator)(1))
                             ' A short penetration with the check enabled fixes N at the refusal
                             ' blows and stops adding further columns. The depth is still recorded.
                             If chkRefusalPenetration.Checked = True And dRef_pen < Val(txtRefusalPenetration.Text) Then iBlows = Val(txtRefusalBlows.Text) : Exit For 'we need to set the refusal blowcount and exit the loop

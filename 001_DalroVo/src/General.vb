@@ -25,9 +25,9 @@ Module General
 
             Dim dtTables As DataTable = gINTcnn.GetSchema("Tables", restrictions)
 
-            For Col As Integer = 0 To dtTables.Rows.Count - 1
+            For row As Integer = 0 To dtTables.Rows.Count - 1
                 ' Names are returned in upper case, so callers must compare in upper case.
-                tblName = dtTables.Rows(Col)("TABLE_NAME").ToString().ToUpper()
+                tblName = dtTables.Rows(row)("TABLE_NAME").ToString().ToUpper()
                 lst.Add(tblName.ToUpper)
             Next
 
@@ -134,9 +134,7 @@ Module General
         Dim cmd As New OleDb.OleDbCommand("SELECT [" & strGWTField & "] FROM [" & strBoreholeTable & "] WHERE [" & strTitleField & "]=?", gINTcnn)
         cmd.Parameters.AddWithValue("@title", strBoreholeTitle)
 
-        Dim result As Object = cmd.ExecuteScalar
-
-        Return result
+        Return cmd.ExecuteScalar
 
     End Function
     Friend Function getBoreholesList(ByVal strTable As String, ByVal strField As String) As List(Of String)

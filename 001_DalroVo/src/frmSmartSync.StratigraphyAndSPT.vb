@@ -72,7 +72,7 @@ Partial Friend Class frmSmartSync
         myColor = New Color
         ' Seeded at the opposite extremes, so the first layer always replaces both bounds.
         gmin = Single.MaxValue : gmax = Single.MinValue
-        Dim pastCount2 As Single = -1
+        Dim pastN60 As Single = -1
 
         For Each layer As SmartSync.stData_SoilLayer In SoilLayers
             If layer.ToDepth > gmax Then gmax = layer.ToDepth
@@ -123,29 +123,29 @@ Partial Friend Class frmSmartSync
                     ' The -5 lifts the 9 px text so it sits roughly centred on the middle of the
                     ' layer.
                     g.DrawString(strSymbol, myFontBold, Brushes.White, 15, ((layer.FromDepth + layer.ToDepth) / 2 * Y) + 15 - 5)
-                    g.DrawString(Math.Round(CDbl(layer.FromDepth), 2), myFont, Brushes.Black, -1, 10 + (layer.FromDepth * Y))
+                    g.DrawString(Math.Round(layer.FromDepth, 2), myFont, Brushes.Black, -1, 10 + (layer.FromDepth * Y))
                 End If
             Next
         End If
         ' The bottom label shows the last layer's ToDepth, rounded to 2 decimals, with the depth
         ' unit under it.
-        g.DrawString(Math.Round(CDbl(SoilLayers(SoilLayers.Count - 1).ToDepth), 2) & vbCrLf & lblDU1.Text, myFont, Brushes.Black, -1, picGround.Height - 20)
+        g.DrawString(Math.Round(SoilLayers(SoilLayers.Count - 1).ToDepth, 2) & vbCrLf & lblDU1.Text, myFont, Brushes.Black, -1, picGround.Height - 20)
 
         Dim pastD As Single
 
         If SPT IsNot Nothing Then
             For Each t As SmartSync.stData_SPT In SPT
                 ' A value of -1 means there is no previous point yet. The first test only seeds
-                ' pastD and pastCount2, and each later test draws its marker and a segment back to
+                ' pastD and pastN60, and each later test draws its marker and a segment back to
                 ' the one before.
-                If Not pastCount2 = -1 Then
+                If Not pastN60 = -1 Then
                     ' The 13 offset is the 15 px margin minus half the 4 px circle, which centres
                     ' the marker on the point.
                     g.DrawArc(New Pen(Color.Black, 2), 13 + (X * t.N60), 13 + (t.Depth * Y), 4, 4, 0, 360)
-                    g.DrawLine(New Pen(Color.Black, 2), 15 + (X * t.N60), 15 + (t.Depth * Y), 15 + (X * pastCount2), 15 + (pastD * Y))
+                    g.DrawLine(New Pen(Color.Black, 2), 15 + (X * t.N60), 15 + (t.Depth * Y), 15 + (X * pastN60), 15 + (pastD * Y))
                 End If
                 pastD = t.Depth
-                pastCount2 = t.N60
+                pastN60 = t.N60
             Next
         End If
 
@@ -186,8 +186,8 @@ Partial Friend Class frmSmartSync
         ' Three 3-digit groups of the reversed hash, each taken mod 180, give channels from 0 to
         ' 179. For example, "987654321" gives 87, 114 and 141.
         r = Val(reverseString.Substring(0, 3)) Mod 180
-        g = Val(reverseString.ToString.Substring(3, 3)) Mod 180
-        b = Val(reverseString.ToString.Substring(6, 3)) Mod 180
+        g = Val(reverseString.Substring(3, 3)) Mod 180
+        b = Val(reverseString.Substring(6, 3)) Mod 180
 
         ' Alpha 180 keeps the fill partly transparent.
         Return Color.FromArgb(180, r, g, b)
@@ -234,12 +234,12 @@ Partial Friend Class frmSmartSync
             If rbSeparate.Checked = True Then 'the values are in two tables
                 'we are working the regular way, we have two tables: N and N60
                 If lstPenetrations.CheckedItems.Count = 0 Then
-                    Dim allPenetrations As New List(Of String)
+                    Dim allBlows As New List(Of String)
                     ' All selected blow columns at this depth are summed, and empty cells are
                     ' skipped. For example, 12 and 15 give 27.
-                    allPenetrations = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
-                    If allPenetrations IsNot Nothing Then
-                        For Each i In allPenetrations
+                    allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
+                    If allBlows IsNot Nothing Then
+                        For Each i In allBlows
                             If Not i = "" Then
                                 iBlows += Val(i)
                             End If
@@ -247,8 +247,7 @@ Partial Friend Class frmSmartSync
                     End If
                 Else 'The user is using the penetration column. check it
                     Dim allPenetrations As New List(Of String), allBlows As New List(Of String)
-                    Dim multiplier As Integer = 1
-                    Dim refusalPen As Single = multiplier * Val(txtRefusalPenetration.Text)
+                    Dim refusalPen As Single = Val(txtRefusalPenetration.Text)
                     allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
                     allPenetrations = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstPenetrations), lstBoreholes.Text, cmbBorehole_Title.Text)
                     'add all penetrations and check with the control. o sum in all counts after 
@@ -271,16 +270,16 @@ Partial Friend Class frmSmartSync
                 End If
             Else
                 'we need to check if the blow counts are in the same field
-                Dim myField As String = txtSameField_Separator.Text
+                Dim strSeparator As String = txtSameField_Separator.Text
                 Dim allBlows As New List(Of String)
                 allBlows = General.getAllSPTblows_AtDepth(cmbTest_Table.Text, cmbTest_Depth.Text, t, getSelectedItemsAsString(lstBlows), lstBoreholes.Text, cmbBorehole_Title.Text)
                 For Each i In allBlows
-                    If Not i = "" And Not myField = "" Then
-                        If i.Contains(myField) Then
+                    If Not i = "" And Not strSeparator = "" Then
+                        If i.Contains(strSeparator) Then
                             ' The text before the separator is the blows and the text after it is
                             ' the penetration. Val reads a missing or non-numeric part as 0.
-                            Dim iLastPenetration As Integer = Val(i.Split(myField)(0))
-                            dRef_pen = Val(i.Split(myField)(1))
+                            Dim iLastPenetration As Integer = Val(i.Split(strSeparator)(0))
+                            dRef_pen = Val(i.Split(strSeparator)(1))
                             ' A short penetration with the check enabled fixes N at the refusal
                             ' blows and stops adding further columns. The depth is still recorded.
                             If chkRefusalPenetration.Checked = True And dRef_pen < Val(txtRefusalPenetration.Text) Then iBlows = Val(txtRefusalBlows.Text) : Exit For 'we need to set the refusal blowcount and exit the loop
@@ -305,7 +304,7 @@ Partial Friend Class frmSmartSync
             Dim SPT_Result As New SmartSync.stData_SPT
             ' Depth is scaled by _Zscale and rounded to 2 decimals, the same scale used for the
             ' soil layers.
-            SPT_Result.Depth = Math.Round(CDbl(t * _Zscale), 2)
+            SPT_Result.Depth = Math.Round(t * _Zscale, 2)
             SPT_Result.N60 = iBlows
             SPT.Add(SPT_Result)
         Next
@@ -320,7 +319,7 @@ Partial Friend Class frmSmartSync
 
         For Each s As SmartSync.stData_SPT In SPT
             rowNum += 1
-            dgTests.SetData(rowNum, 0, Math.Round(CDbl(s.Depth), 2))
+            dgTests.SetData(rowNum, 0, Math.Round(s.Depth, 2))
             dgTests.SetData(rowNum, 1, s.N60)
         Next
         picGround.Refresh()
@@ -343,7 +342,7 @@ Partial Friend Class frmSmartSync
         CalculateAllSPT()
     End Sub
 
-    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Close()
     End Sub
 
@@ -437,7 +436,7 @@ Partial Friend Class frmSmartSync
         End Try
     End Sub
 
-    Private Sub frmNovoGINT_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles Me.HelpButtonClicked
+    Private Sub frmSmartSync_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles Me.HelpButtonClicked
         On Error Resume Next
         Help.ShowHelp(Me, Application.StartupPath & "\Help\NovoTools_EN.chm", HelpNavigator.TopicId, IIf(tabSmartSync.SelectedIndex = 0, "80", "100"))
     End Sub

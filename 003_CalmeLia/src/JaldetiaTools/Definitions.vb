@@ -4,7 +4,7 @@
 
 Namespace JaldetiaTools
 
-    ''' <summary>Definitions the program uses unqualified (SptForm.7.vb imports this class).</summary>
+    ''' <summary>Definitions the program uses unqualified (SptForm.FilesAndDepthCorrelation.vb imports this class).</summary>
     Public Class GeneralDefinitions_Jaldetia
 
         ''' <summary>Tab of the options dialog to open at (frmOptions: 0 ranges, 1 units).</summary>

@@ -60,7 +60,7 @@ Public Class frmPrintManager
 
     End Sub
 
-    Private Sub chkAllDepth_CheckedChanged(sender As Object, e As EventArgs) Handles chkDepthCorrelation.CheckedChanged
+    Private Sub chkDepthCorrelation_CheckedChanged(sender As Object, e As EventArgs) Handles chkDepthCorrelation.CheckedChanged
         lstDepthCorrelations.Enabled = chkDepthCorrelation.Checked
     End Sub
 

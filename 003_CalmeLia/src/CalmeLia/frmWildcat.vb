@@ -222,7 +222,7 @@ Public Class frmWildcat
         DrawQd_Chart()
     End Sub
 
-    Private Sub btnImportSPT_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
+    Private Sub btnOpen_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
         ImportFromTextFile(Me.dgData, "")
 
         For r As Integer = 2 To Me.dgData.Rows.Count - 2
@@ -233,7 +233,7 @@ Public Class frmWildcat
         DrawQd_Chart()
     End Sub
 
-    Private Sub btnDelRowSPT_Click(sender As Object, e As EventArgs) Handles btnDelRow.Click
+    Private Sub btnDelRow_Click(sender As Object, e As EventArgs) Handles btnDelRow.Click
 
         Try
             With dgData
@@ -250,7 +250,7 @@ Public Class frmWildcat
         End Try
     End Sub
 
-    Private Sub btnClear2_Click(sender As Object, e As EventArgs) Handles btnNew.Click
+    Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         ' A count of 2 keeps only the two fixed header rows; the charts are drawn again without
         ' the rows.
@@ -306,7 +306,7 @@ Public Class frmWildcat
         End Try
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
+    Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         With New frmPreview
             .IsWildcat = True
             .Wildcat_QdChartMax = Me.chQd.ChartArea.AxisX.Max

@@ -176,12 +176,12 @@ Partial Public Class SptForm
     ''' replaced as soon as the user confirms in SmartSync, before either replace prompt below. They
     ''' stay replaced even if both prompts are declined.
     ''' </summary>
-    Private Sub SmartSync_Click(smartFileType11 As enDatabaseType, Optional strFilename_3rdParty As String = "")
+    Private Sub SmartSync_Click(smartFileType As enDatabaseType, Optional strFilename_3rdParty As String = "")
         Dim i As Integer
         Try
             tabMain.SelectedIndex = 0
-            Dim shtDBM As New DalroVo.SmartSync
-            With shtDBM
+            Dim smartSyncImport As New DalroVo.SmartSync
+            With smartSyncImport
                 .Initialize_SmartSync("YOUR-SMARTSYNC-APP-ID")
                 ' Depth units follow the current unit system, so imported depths arrive in the
                 ' same units the grids use.

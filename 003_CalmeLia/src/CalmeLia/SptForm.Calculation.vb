@@ -84,9 +84,9 @@ Partial Public Class SptForm
             blnIsLoading = False
             Dim Z As Single
             Dim N As Single
-            Dim Gwater As Single
+            Dim sptDepth As Single
             Dim N60 As Single
-            Dim zCorr As Single
+            Dim N1_60 As Single
             Dim Input_Units As Single
             Dim UnitConvLen As Single
             Dim UnitConvForce As Single
@@ -138,7 +138,7 @@ Partial Public Class SptForm
                     .BoreholeDiameter = BoreholeCombo.SelectedIndex + 1
                     .CalculateAllFactors()
                 End With
-                If chkWaterCorrection.Checked And Gwater >= Val(txtGWT.Text) And N60 > 15 Then
+                If chkWaterCorrection.Checked And sptDepth >= Val(txtGWT.Text) And N60 > 15 Then
                     N60 = 15 + 0.5 * (N60 - 15)
                 End If
                 ' .N60 was set to the raw N above. CalculateAllFactors must run first so that C
@@ -160,24 +160,24 @@ Partial Public Class SptForm
                 ' The list is cleared so repeated runs do not add the points again.
                 Settlement.SPTdata.Clear()
                 For r As Int32 = 1 To SptGrid.Rows.Count - 1
-                    Gwater = Val(SptGrid.Rows(r)(0)) * Input_Units
+                    sptDepth = Val(SptGrid.Rows(r)(0)) * Input_Units
                     N60 = Val(SptGrid.Rows(r)(2))
-                    zCorr = Val(SptGrid.Rows(r)(5))
+                    N1_60 = Val(SptGrid.Rows(r)(5))
                     ' Below the water table, blow counts above 15 keep only half the excess. For
                     ' example, N=25 becomes 15+0.5*10=20. Both depths are compared in metres.
-                    If chkWaterCorrection.Checked And Gwater >= Val(txtGWT.Text) * Input_Units And N60 > 15 Then
+                    If chkWaterCorrection.Checked And sptDepth >= Val(txtGWT.Text) * Input_Units And N60 > 15 Then
                         N60 = 15 + 0.5 * (N60 - 15)
                     End If
 
                     ' A row without a depth (the add-new row) is no reading, as on the charts.
-                    If SptGrid.Rows(r)(0) IsNot Nothing Then Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, zCorr, Gwater))
+                    If SptGrid.Rows(r)(0) IsNot Nothing Then Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, N1_60, sptDepth))
                 Next
                 With .Footing
                     .Width = Val(txtB.Text) * Input_Units
                     .Length = Val(txtL.Text) * Input_Units
-                    ' After the loop, Gwater holds the depth of the last SPT grid row, or 0 if
+                    ' After the loop, sptDepth holds the depth of the last SPT grid row, or 0 if
                     ' there are no rows.
-                    .Depth = Gwater
+                    .Depth = sptDepth
                     .FoundationDepth = Val(txtDf.Text) * Input_Units
                     .Load = Val(txtP.Text) * UnitConvPressure
                     .PileLength = Selected_Depth * Input_Units

@@ -68,18 +68,18 @@ Namespace CalmeLia
                             If dgCorrelations.Rows(i)("val").ToString.Trim.StartsWith("~") And dgCorrelations.Rows(i)("val").ToString.Contains("E") = False Then
                                 ' Range text is read by dropping its first two characters and
                                 ' splitting at "t"; the second part loses its first character too.
-                                ' For "~ 10 to 20" this gives dMaxV = 10 and dMinV = 20.
-                                Dim dMaxV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
-                                Dim dMinV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
+                                ' For "~ 10 to 20" this gives dFromV = 10 and dToV = 20.
+                                Dim dFromV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
+                                Dim dToV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
                                 ' The second bound of a range is compared with the upper extreme
                                 ' and the first with the lower, so the whole span widens dMinVal
                                 ' and dMaxVal.
-                                If Val(dMinV) > dMaxVal Then dMaxVal = dMinV
-                                If Val(dMaxV) < dMinVal Then dMinVal = dMaxV
+                                If Val(dToV) > dMaxVal Then dMaxVal = dToV
+                                If Val(dFromV) < dMinVal Then dMinVal = dFromV
                                 ' A range enters the statistics as its midpoint, so 10 and 20
                                 ' count as 15.
                                 k = k + 1
-                                dStatValues(k - 1) = (dMaxV + dMinV) / 2
+                                dStatValues(k - 1) = (dFromV + dToV) / 2
                             End If
                         End If
                     End If
@@ -115,11 +115,11 @@ Namespace CalmeLia
                             r.Y1.Add(Val(dgCorrelations.Rows(i)("val")) + 0.008 * (dMaxVal - dMinVal))
                         Else
                             If dgCorrelations.Rows(i)("val").ToString.Trim.StartsWith("~") And dgCorrelations.Rows(i)("val").ToString.Contains("E") = False Then
-                                Dim dMaxv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
-                                Dim dMinv As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
+                                Dim dFromV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(0))
+                                Dim dToV As Single = Val(dgCorrelations.Rows(i)("val").ToString.Substring(2).Split("t"c)(1).Substring(1))
                                 r.X.Add(IIf(bPolar, i / dgCorrelations.Rows.Count * 360, i))
-                                r.Y.Add(dMaxv)
-                                r.Y1.Add(dMinv)
+                                r.Y.Add(dFromV)
+                                r.Y1.Add(dToV)
                             Else
                                 ' A value that is neither a number nor a usable range gets no
                                 ' series. j steps back so that the next AddNewSeries lines up with

@@ -149,7 +149,7 @@ Friend Class frmBearing
     End Sub
 
     Private Sub DrawChart()
-        Dim nYears As Integer
+        Dim nMethod As Integer
         Dim i As Integer
         Dim sngB2 As Single
         ' Raw box values are used, not metres, so chart X values stay in display units. The step
@@ -164,19 +164,19 @@ Friend Class frmBearing
             ' Points equal to -99999 are treated as holes and left out of the plot.
             .ChartGroups(0).ChartData.Hole = -99999
             .UseAntiAliasedGraphics = True
-            For nYears = 1 To 5
-                With .ChartGroups(0).ChartData.SeriesList(nYears - 1)
+            For nMethod = 1 To 5
+                With .ChartGroups(0).ChartData.SeriesList(nMethod - 1)
                     .X.Clear()
                     .Y.Clear()
 
-                    sLabel = Me.dgData.Rows(nYears).Item(0).ToString.Trim
+                    sLabel = Me.dgData.Rows(nMethod).Item(0).ToString.Trim
                     ' Legend text stops before any opening parenthesis.
                     If sLabel.Contains("(") Then
                         .Label = sLabel.Substring(0, sLabel.IndexOf("("))
                     Else
                         .Label = sLabel
                     End If
-                    Select Case nYears
+                    Select Case nMethod
                         Case 1
                             .LineStyle.Color = Color.Black
                         Case 2
@@ -193,25 +193,25 @@ Friend Class frmBearing
                     .SymbolStyle.Color = .LineStyle.Color
                     .LineStyle.Thickness = 3
                     ' Each series gets its own dash pattern, so lines differ even without colour.
-                    .LineStyle.Pattern = nYears - 1
+                    .LineStyle.Pattern = nMethod - 1
                 End With
 
-                With .ChartGroups(0).ChartData(nYears - 1)
+                With .ChartGroups(0).ChartData(nMethod - 1)
                     For i = 1 To 5
 
                         xtemp = sngB1 + (i - 1) * sngBStp
                         .X.Add(xtemp)
-                        .Y.Add(Val(Me.dgData.Rows(nYears).Item(i)))
+                        .Y.Add(Val(Me.dgData.Rows(nMethod).Item(i)))
 
                         ' The hole value has already been added to Y, so blanking the cell only
                         ' affects the grid.
-                        If Val(Me.dgData.Rows(nYears).Item(i)) = -99999 Then
-                            Me.dgData.Rows(nYears).Item(i) = ""
+                        If Val(Me.dgData.Rows(nMethod).Item(i)) = -99999 Then
+                            Me.dgData.Rows(nMethod).Item(i) = ""
 
                         End If
                     Next i
                 End With
-            Next nYears
+            Next nMethod
             .Legend.Compass = C1.Win.C1Chart.CompassEnum.North
         End With
 

@@ -748,10 +748,10 @@ DrawDepthCorrection:
     ''' </summary>
     Private Sub PlotWildcatLog(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
-        Dim FontCalbi As String = "Georgia"
-        Dim fnt1 As New Font(FontCalbi, 24, FontStyle.Bold Or FontStyle.Underline, GraphicsUnit.Pixel)
-        Dim fnt2 As New Font(FontCalbi, 12, FontStyle.Regular, GraphicsUnit.Pixel)
-        Dim fnt3 As New Font(FontCalbi, 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim FontName As String = "Georgia"
+        Dim fnt1 As New Font(FontName, 24, FontStyle.Bold Or FontStyle.Underline, GraphicsUnit.Pixel)
+        Dim fnt2 As New Font(FontName, 12, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim fnt3 As New Font(FontName, 10, FontStyle.Regular, GraphicsUnit.Pixel)
 
         Dim penDash As New Pen(Color.Gray, 1)
         penDash.DashStyle = Drawing2D.DashStyle.Dash
@@ -964,10 +964,10 @@ DrawDepthCorrection:
     ''' </summary>
     Private Sub PlotDCPLog(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
-        Dim FontCalbi As String = "Georgia"
-        Dim fnt1 As New Font(FontCalbi, 24, FontStyle.Bold Or FontStyle.Underline, GraphicsUnit.Pixel)
-        Dim fnt2 As New Font(FontCalbi, 12, FontStyle.Regular, GraphicsUnit.Pixel)
-        Dim fnt3 As New Font(FontCalbi, 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim FontName As String = "Georgia"
+        Dim fnt1 As New Font(FontName, 24, FontStyle.Bold Or FontStyle.Underline, GraphicsUnit.Pixel)
+        Dim fnt2 As New Font(FontName, 12, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim fnt3 As New Font(FontName, 10, FontStyle.Regular, GraphicsUnit.Pixel)
 
         Dim penDash As New Pen(Color.Gray, 1)
         penDash.DashStyle = Drawing2D.DashStyle.Dash

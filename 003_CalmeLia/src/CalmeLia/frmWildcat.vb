@@ -99,8 +99,8 @@ Public Class frmWildcat
             Dim fN1_60 As Single = fCn * fN_60
 
             ' Consistency is rated from N60, not from the overburden-corrected N1(60).
-            Dim CohesionFine As String = Consistency.getConsistency(True, fN_60, False)
-            Dim CohesionCoarse As String = Consistency.getConsistency(False, fN_60, False)
+            Dim ConsistencyFine As String = Consistency.getConsistency(True, fN_60, False)
+            Dim ConsistencyCoarse As String = Consistency.getConsistency(False, fN_60, False)
 
             With dgData
                 .Rows(e_Row).Item("alpha") = Math.Round(fAlpha, 2)
@@ -110,8 +110,8 @@ Public Class frmWildcat
                 .Rows(e_Row).Item("n60") = Math.Round(fN_60)
                 .Rows(e_Row).Item("cn") = Math.Round(fCn, 2)
                 .Rows(e_Row).Item("n160") = Math.Round(fN1_60)
-                .Rows(e_Row).Item("cons_fine") = CohesionFine
-                .Rows(e_Row).Item("cons_coarse") = CohesionCoarse
+                .Rows(e_Row).Item("cons_fine") = ConsistencyFine
+                .Rows(e_Row).Item("cons_coarse") = ConsistencyCoarse
             End With
 
         Catch ex As Exception

@@ -436,7 +436,7 @@ Partial Public Class SptForm
             .Style.Font = New Font("verdana", 7, FontStyle.Regular, GraphicsUnit.Point)
             .Style.ForeColor = Color.Gray
             .Style.Rotation = RotationEnum.Rotate270
-            .Compass = CType(4, LabelCompassEnum)
+            .Compass = LabelCompassEnum.East
             .AttachMethodData.X = 10
             .AttachMethodData.Y = 20
             .Visible = True

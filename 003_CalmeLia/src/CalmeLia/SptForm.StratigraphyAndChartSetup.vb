@@ -456,7 +456,7 @@ Partial Public Class SptForm
     End Sub
 
     Private Sub mnuChangeUnits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeUnits.Click
-        ShowOptions(1)
+        ShowOptions(JaldetiaTools.GeneralDefinitions_Jaldetia.MessageAt.Units)
     End Sub
 
 

@@ -455,7 +455,7 @@ Partial Public Class SptForm
     End Sub
 
     Private Sub cmbSoilParameter_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSoilParameter.SelectedIndexChanged
-        Select Case CShort(cmbSoilParameter.SelectedIndex)
+        Select Case cmbSoilParameter.SelectedIndex
             ' Statistics are turned off for parameter indexes 1, 2 and 15.
             Case 1, 2, 15
                 btnStatistics.Enabled = False

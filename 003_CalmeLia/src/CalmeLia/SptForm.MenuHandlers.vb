@@ -340,7 +340,6 @@ Partial Public Class SptForm
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-        Return
     End Sub
 
     Private Sub PrintDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintDataToolStripMenuItem.Click

@@ -157,7 +157,6 @@ Friend Class frmBearing
         Dim sngB1 As Single = Val(txtB1.Text)
         sngB2 = Val(txtB2.Text)
         Dim sngBStp As Single = (sngB2 - sngB1) / 4
-        Dim xtemp As Single
         Dim sLabel As String
 
         With Me.chQall
@@ -199,8 +198,7 @@ Friend Class frmBearing
                 With .ChartGroups(0).ChartData(nMethod - 1)
                     For i = 1 To 5
 
-                        xtemp = sngB1 + (i - 1) * sngBStp
-                        .X.Add(xtemp)
+                        .X.Add(sngB1 + (i - 1) * sngBStp)
                         .Y.Add(Val(Me.dgData.Rows(nMethod).Item(i)))
 
                         ' The hole value has already been added to Y, so blanking the cell only

@@ -395,9 +395,8 @@ Public Class frmWildcat
         Dim ChartLocation As New Point
         Dim ChartSize As New Size
         ' The SPT chart's position and size are saved so that the Finally block can restore them.
-        Dim baseQt_Chart As C1.Win.C1Chart.C1Chart = Me.chSPT
         Try
-            With baseQt_Chart
+            With Me.chSPT
                 ChartLocation = .Location
                 ChartSize = .Size
             End With
@@ -411,7 +410,7 @@ Public Class frmWildcat
         Finally
             ' The chart is put back on this form at its saved size and position, whatever
             ' ShowChart did with it.
-            With baseQt_Chart
+            With Me.chSPT
                 .Parent = Me
                 .Visible = True
                 .Size = ChartSize

@@ -88,16 +88,12 @@ Partial Public Class SptForm
             Dim N60 As Single
             Dim N1_60 As Single
             Dim Input_Units As Single
-            Dim UnitConvLen As Single
-            Dim UnitConvForce As Single
             Dim UnitConvPressure As Single
             Dim UnitConvWeightDensity As Single
-            ' These factors convert US input to metric. Lengths use 0.3048 m per ft, forces
-            ' 4.4482216 N per lbf, and pressures 47.8803 Pa per psf.
+            ' These factors convert US input to metric. Lengths use 0.3048 m per ft and pressures
+            ' 47.8803 Pa per psf.
             Input_Units = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.3048)
-            UnitConvForce = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 4.4482216)
             UnitConvPressure = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 47.8803)
-            UnitConvLen = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.3048)
             ' This factor equals 1/6.24, so 62.4 becomes 10.
             UnitConvWeightDensity = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.16025641025641027)
 

@@ -338,9 +338,7 @@ Partial Public Class SptForm
             ' _sptData must already be set, because N1_60 is read from it here.
             .Tag = getResourceString("CalculatedFor") & " N60=" & Selected_N60 & " @ " & Selected_Depth & IIf(UnitsSystem = enUnitsSystem.Metric, " m", " ft") & "; Corrected SPT N1(60)~" & Math.Round(Me._sptData.N1_60) & " after " & Me.OverburdenCombo.Text
         End With
-        Dim mySPTimage As New Drawing.PointF
         Dim mySPTsize As New Drawing.Size
-        mySPTimage = chParam.Location
         mySPTsize = chParam.Size
         ' The chart is enlarged for the report images. Its size and legend are restored once the
         ' preview closes.

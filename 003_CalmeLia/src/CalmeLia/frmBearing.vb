@@ -20,7 +20,7 @@ Friend Class frmBearing
     End Sub
 
     Private Sub DoCalculate()
-        Dim Fto2m As Single, KN2Ton As Single, kPa2KSF As Single, mm2inch As Single
+        Dim Fto2m As Single
 
         Dim mySPT As SptDocument
         Dim icol As Integer
@@ -29,10 +29,6 @@ Friend Class frmBearing
             ' Inputs are in feet under US units and are converted to metres here. Displayed widths
             ' are divided by the same factor, so 0.9144 m shows as 3.0 ft.
             Fto2m = IIf(UnitsSystem = enUnitsSystem.Metric, 1.0, 0.3048)
-
-            KN2Ton = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 4.4482216)
-            kPa2KSF = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 47.8803)
-            mm2inch = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.16025641025641027)
 
             ' Val gives 0 for blank or non-numeric text, so such input fails here. The Df box is
             ' not checked and may be zero.

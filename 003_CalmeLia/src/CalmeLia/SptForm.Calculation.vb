@@ -366,19 +366,19 @@ Partial Public Class SptForm
                             dgCorrelations.SetData(r, 6, " ")
                             dgCorrelations.SetData(r, 7, " ")
                         Case Else
-                            If intCorrType Mod 2 = 0 Then
+                            If intCorrType Mod enSoilType.Clay = 0 Then
                                 dgCorrelations.SetCellImage(r, 4, My.Resources.Clay)
                                 dgCorrelations.SetData(r, 4, Chr(9))
                             End If
-                            If intCorrType Mod 3 = 0 Then
+                            If intCorrType Mod enSoilType.Silt = 0 Then
                                 dgCorrelations.SetCellImage(r, 5, My.Resources.Silt)
                                 dgCorrelations.SetData(r, 5, Chr(9))
                             End If
-                            If intCorrType Mod 5 = 0 Then
+                            If intCorrType Mod enSoilType.Sand = 0 Then
                                 dgCorrelations.SetCellImage(r, 6, My.Resources.Sand)
                                 dgCorrelations.SetData(r, 6, Chr(9))
                             End If
-                            If intCorrType Mod 7 = 0 Then
+                            If intCorrType Mod enSoilType.Gravel = 0 Then
                                 dgCorrelations.SetCellImage(r, 7, My.Resources.Gravel)
                                 dgCorrelations.SetData(r, 7, Chr(9))
                             End If

@@ -40,7 +40,7 @@ Public Class frmPreview
     ''' Set when the correlation tables run out, and cleared after the chart image page.
     ''' </summary>
     Private IsCorrCharts As Boolean
-    Private IsDepthCorrection As Boolean
+    Private IsDepthCorrelation As Boolean
     Private sngRowHeight As Single = 20
 
 
@@ -169,7 +169,7 @@ Public Class frmPreview
             ' After the last chart page this decides HasMorePages, whatever was set above.
             ' Clearing IsCorrCharts ends the chart branch after this page.
             If _HasDepthCorrChart Then
-                IsDepthCorrection = True
+                IsDepthCorrelation = True
                 e.HasMorePages = True
             Else
                 e.HasMorePages = False
@@ -179,8 +179,8 @@ Public Class frmPreview
 
 ' This point is reached both through the flag set by the chart branch and by GoTo when there are
 ' no correlation tables.
-DrawDepthCorrection:
-        If IsDepthCorrection Then
+DrawDepthCorrelation:
+        If IsDepthCorrelation Then
 
             m_PageNum += 1
 
@@ -197,9 +197,9 @@ DrawDepthCorrection:
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "PrintPage")
             End Try
 
-            ' The depth correction chart is always the last page.
+            ' The depth correlation chart is always the last page.
             e.HasMorePages = False
-            IsDepthCorrection = False
+            IsDepthCorrelation = False
             Exit Sub
 
         End If
@@ -253,13 +253,13 @@ DrawDepthCorrection:
 
         ' Draw CORRELATION CHARTS -------------------------------------
         If Not _HasCorrCharts Then
-            ' Without correlation tables, the report after the cover is only the depth correction
+            ' Without correlation tables, the report after the cover is only the depth correlation
             ' page, or nothing.
             IsCorrCharts = False
             If _HasDepthCorrChart Then
-                IsDepthCorrection = True
+                IsDepthCorrelation = True
                 e.HasMorePages = True
-                GoTo DrawDepthCorrection
+                GoTo DrawDepthCorrelation
             Else
                 e.HasMorePages = False
             End If

@@ -275,12 +275,12 @@ Partial Public Class SptForm
 
         ' Saved so the depth selection can be restored after the loop below steps through every
         ' depth.
-        Dim intActiveSounding As Int32 = cmbSelectDepth.SelectedIndex
+        Dim intActiveDepth As Int32 = cmbSelectDepth.SelectedIndex
 
         ' From here on, any failing step is skipped and drawing carries on, so the chart can come
         ' out partial.
         On Error Resume Next
-        Dim indexSounding As Int32
+        Dim indexMethod As Int32
         Dim z As Single, v As Single
 
         ' Fill in depth correlation parameter selections from usersettings
@@ -312,23 +312,23 @@ Partial Public Class SptForm
         'Add series to the chart
         For iRow As Int32 = 1 To dgMethods.Rows.Count - 1
             If dgMethods.Rows(iRow)(0) = True Then
-                indexSounding += 1
+                indexMethod += 1
 
                 ch.ChartData.SeriesList.AddNewSeries()
 
-                With ch.ChartData.SeriesList(indexSounding - 1)
+                With ch.ChartData.SeriesList(indexMethod - 1)
                     ' The Tag holds the dgMethods row. The same number is later used as the
                     ' dgCorrelations row, so both grids must list the methods in the same order.
                     .Tag = iRow
                     .Label = dgMethods.Rows(iRow)(1).ToString & " (" & dgMethods.Rows(iRow)(2).ToString & ")"
                     ' Removes the empty brackets when column 2 is blank.
                     .Label = .Label.Replace("()", "")
-                    .LineStyle.Color = getNextColor(indexSounding)
+                    .LineStyle.Color = getNextColor(indexMethod)
                     .LineStyle.Thickness = 2
                     ' The line pattern repeats every 4 series.
-                    .LineStyle.Pattern = (indexSounding - 1) Mod 4
+                    .LineStyle.Pattern = (indexMethod - 1) Mod 4
                     With .SymbolStyle
-                        .Color = getNextColor(indexSounding)
+                        .Color = getNextColor(indexMethod)
                         .OutlineWidth = 1
                         .OutlineColor = Color.Transparent
                         .Size = 5
@@ -348,15 +348,15 @@ Partial Public Class SptForm
 
             DoCalculate(True, True)
             For indexSerie As Int32 = 0 To ch.ChartData.SeriesList.Count - 1
-                indexSounding = Val(ch.ChartData.SeriesList(indexSerie).Tag)
-                If dgCorrelations.Rows(indexSounding).Visible Then
+                indexMethod = Val(ch.ChartData.SeriesList(indexSerie).Tag)
+                If dgCorrelations.Rows(indexMethod).Visible Then
                     ' A range value such as "~10 - 20" is plotted at its midpoint, 15. This relies
                     ' on single spaces around the dash.
-                    If dgCorrelations.Rows(indexSounding)("val").ToString.StartsWith("~") Then
-                        Dim tmpString As String = dgCorrelations.Rows(indexSounding)("val").ToString.Substring(1).Trim
+                    If dgCorrelations.Rows(indexMethod)("val").ToString.StartsWith("~") Then
+                        Dim tmpString As String = dgCorrelations.Rows(indexMethod)("val").ToString.Substring(1).Trim
                         v = (Val(tmpString.Split(" "c)(0)) + Val(tmpString.Split(" "c)(2))) / 2
                     Else
-                        v = dgCorrelations.Rows(indexSounding)("val")
+                        v = dgCorrelations.Rows(indexMethod)("val")
                     End If
                 Else
                     ' Hidden methods still add a point, so every series gets one X and one Y per
@@ -375,7 +375,7 @@ Partial Public Class SptForm
         dgCorrelations.Visible = True
         ' The saved depth is selected again. The results, like Selected_Depth and Selected_N60,
         ' are then calculated for that depth again.
-        cmbSelectDepth.SelectedIndex = intActiveSounding
+        cmbSelectDepth.SelectedIndex = intActiveDepth
         DoCalculate(True, False)
     End Sub
 

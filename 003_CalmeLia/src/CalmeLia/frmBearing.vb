@@ -20,7 +20,7 @@ Friend Class frmBearing
     End Sub
 
     Private Sub DoCalculate()
-        Dim Fto2m As Single, KN2Ton As Single, kPa2KSF As Single, mm2inch As Single
+        Dim Fto2m As Single
 
         Dim mySPT As SptDocument
         Dim icol As Integer
@@ -29,10 +29,6 @@ Friend Class frmBearing
             ' Inputs are in feet under US units and are converted to metres here. Displayed widths
             ' are divided by the same factor, so 0.9144 m shows as 3.0 ft.
             Fto2m = IIf(UnitsSystem = enUnitsSystem.Metric, 1.0, 0.3048)
-
-            KN2Ton = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 4.4482216)
-            kPa2KSF = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 47.8803)
-            mm2inch = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.16025641025641027)
 
             ' Val gives 0 for blank or non-numeric text, so such input fails here. The Df box is
             ' not checked and may be zero.
@@ -149,7 +145,7 @@ Friend Class frmBearing
     End Sub
 
     Private Sub DrawChart()
-        Dim nYears As Integer
+        Dim nMethod As Integer
         Dim i As Integer
         Dim sngB2 As Single
         ' Raw box values are used, not metres, so chart X values stay in display units. The step
@@ -157,26 +153,25 @@ Friend Class frmBearing
         Dim sngB1 As Single = Val(txtB1.Text)
         sngB2 = Val(txtB2.Text)
         Dim sngBStp As Single = (sngB2 - sngB1) / 4
-        Dim xtemp As Single
         Dim sLabel As String
 
         With Me.chQall
             ' Points equal to -99999 are treated as holes and left out of the plot.
             .ChartGroups(0).ChartData.Hole = -99999
             .UseAntiAliasedGraphics = True
-            For nYears = 1 To 5
-                With .ChartGroups(0).ChartData.SeriesList(nYears - 1)
+            For nMethod = 1 To 5
+                With .ChartGroups(0).ChartData.SeriesList(nMethod - 1)
                     .X.Clear()
                     .Y.Clear()
 
-                    sLabel = Me.dgData.Rows(nYears).Item(0).ToString.Trim
+                    sLabel = Me.dgData.Rows(nMethod).Item(0).ToString.Trim
                     ' Legend text stops before any opening parenthesis.
                     If sLabel.Contains("(") Then
                         .Label = sLabel.Substring(0, sLabel.IndexOf("("))
                     Else
                         .Label = sLabel
                     End If
-                    Select Case nYears
+                    Select Case nMethod
                         Case 1
                             .LineStyle.Color = Color.Black
                         Case 2
@@ -193,25 +188,24 @@ Friend Class frmBearing
                     .SymbolStyle.Color = .LineStyle.Color
                     .LineStyle.Thickness = 3
                     ' Each series gets its own dash pattern, so lines differ even without colour.
-                    .LineStyle.Pattern = nYears - 1
+                    .LineStyle.Pattern = nMethod - 1
                 End With
 
-                With .ChartGroups(0).ChartData(nYears - 1)
+                With .ChartGroups(0).ChartData(nMethod - 1)
                     For i = 1 To 5
 
-                        xtemp = sngB1 + (i - 1) * sngBStp
-                        .X.Add(xtemp)
-                        .Y.Add(Val(Me.dgData.Rows(nYears).Item(i)))
+                        .X.Add(sngB1 + (i - 1) * sngBStp)
+                        .Y.Add(Val(Me.dgData.Rows(nMethod).Item(i)))
 
                         ' The hole value has already been added to Y, so blanking the cell only
                         ' affects the grid.
-                        If Val(Me.dgData.Rows(nYears).Item(i)) = -99999 Then
-                            Me.dgData.Rows(nYears).Item(i) = ""
+                        If Val(Me.dgData.Rows(nMethod).Item(i)) = -99999 Then
+                            Me.dgData.Rows(nMethod).Item(i) = ""
 
                         End If
                     Next i
                 End With
-            Next nYears
+            Next nMethod
             .Legend.Compass = C1.Win.C1Chart.CompassEnum.North
         End With
 

@@ -99,8 +99,8 @@ Public Class frmWildcat
             Dim fN1_60 As Single = fCn * fN_60
 
             ' Consistency is rated from N60, not from the overburden-corrected N1(60).
-            Dim CohesionFine As String = Consistency.getConsistency(True, fN_60, False)
-            Dim CohesionCoarse As String = Consistency.getConsistency(False, fN_60, False)
+            Dim ConsistencyFine As String = Consistency.getConsistency(True, fN_60, False)
+            Dim ConsistencyCoarse As String = Consistency.getConsistency(False, fN_60, False)
 
             With dgData
                 .Rows(e_Row).Item("alpha") = Math.Round(fAlpha, 2)
@@ -110,8 +110,8 @@ Public Class frmWildcat
                 .Rows(e_Row).Item("n60") = Math.Round(fN_60)
                 .Rows(e_Row).Item("cn") = Math.Round(fCn, 2)
                 .Rows(e_Row).Item("n160") = Math.Round(fN1_60)
-                .Rows(e_Row).Item("cons_fine") = CohesionFine
-                .Rows(e_Row).Item("cons_coarse") = CohesionCoarse
+                .Rows(e_Row).Item("cons_fine") = ConsistencyFine
+                .Rows(e_Row).Item("cons_coarse") = ConsistencyCoarse
             End With
 
         Catch ex As Exception
@@ -222,7 +222,7 @@ Public Class frmWildcat
         DrawQd_Chart()
     End Sub
 
-    Private Sub btnImportSPT_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
+    Private Sub btnOpen_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
         ImportFromTextFile(Me.dgData, "")
 
         For r As Integer = 2 To Me.dgData.Rows.Count - 2
@@ -233,7 +233,7 @@ Public Class frmWildcat
         DrawQd_Chart()
     End Sub
 
-    Private Sub btnDelRowSPT_Click(sender As Object, e As EventArgs) Handles btnDelRow.Click
+    Private Sub btnDelRow_Click(sender As Object, e As EventArgs) Handles btnDelRow.Click
 
         Try
             With dgData
@@ -250,7 +250,7 @@ Public Class frmWildcat
         End Try
     End Sub
 
-    Private Sub btnClear2_Click(sender As Object, e As EventArgs) Handles btnNew.Click
+    Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
         If MsgBox("Clear all data from table?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         ' A count of 2 keeps only the two fixed header rows; the charts are drawn again without
         ' the rows.
@@ -306,7 +306,7 @@ Public Class frmWildcat
         End Try
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
+    Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         With New frmPreview
             .IsWildcat = True
             .Wildcat_QdChartMax = Me.chQd.ChartArea.AxisX.Max
@@ -395,9 +395,8 @@ Public Class frmWildcat
         Dim ChartLocation As New Point
         Dim ChartSize As New Size
         ' The SPT chart's position and size are saved so that the Finally block can restore them.
-        Dim baseQt_Chart As C1.Win.C1Chart.C1Chart = Me.chSPT
         Try
-            With baseQt_Chart
+            With Me.chSPT
                 ChartLocation = .Location
                 ChartSize = .Size
             End With
@@ -411,7 +410,7 @@ Public Class frmWildcat
         Finally
             ' The chart is put back on this form at its saved size and position, whatever
             ' ShowChart did with it.
-            With baseQt_Chart
+            With Me.chSPT
                 .Parent = Me
                 .Visible = True
                 .Size = ChartSize

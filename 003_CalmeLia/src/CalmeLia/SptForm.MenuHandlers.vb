@@ -176,12 +176,12 @@ Partial Public Class SptForm
     ''' replaced as soon as the user confirms in SmartSync, before either replace prompt below. They
     ''' stay replaced even if both prompts are declined.
     ''' </summary>
-    Private Sub SmartSync_Click(smartFileType11 As enDatabaseType, Optional strFilename_3rdParty As String = "")
+    Private Sub SmartSync_Click(smartFileType As enDatabaseType, Optional strFilename_3rdParty As String = "")
         Dim i As Integer
         Try
             tabMain.SelectedIndex = 0
-            Dim shtDBM As New DalroVo.SmartSync
-            With shtDBM
+            Dim smartSyncImport As New DalroVo.SmartSync
+            With smartSyncImport
                 .Initialize_SmartSync("YOUR-SMARTSYNC-APP-ID")
                 ' Depth units follow the current unit system, so imported depths arrive in the
                 ' same units the grids use.
@@ -340,7 +340,6 @@ Partial Public Class SptForm
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-        Return
     End Sub
 
     Private Sub PrintDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintDataToolStripMenuItem.Click
@@ -436,7 +435,7 @@ Partial Public Class SptForm
             .Style.Font = New Font("verdana", 7, FontStyle.Regular, GraphicsUnit.Point)
             .Style.ForeColor = Color.Gray
             .Style.Rotation = RotationEnum.Rotate270
-            .Compass = CType(4, LabelCompassEnum)
+            .Compass = LabelCompassEnum.East
             .AttachMethodData.X = 10
             .AttachMethodData.Y = 20
             .Visible = True

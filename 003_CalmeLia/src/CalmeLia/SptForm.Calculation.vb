@@ -84,20 +84,16 @@ Partial Public Class SptForm
             blnIsLoading = False
             Dim Z As Single
             Dim N As Single
-            Dim Gwater As Single
+            Dim sptDepth As Single
             Dim N60 As Single
-            Dim zCorr As Single
+            Dim N1_60 As Single
             Dim Input_Units As Single
-            Dim UnitConvLen As Single
-            Dim UnitConvForce As Single
             Dim UnitConvPressure As Single
             Dim UnitConvWeightDensity As Single
-            ' These factors convert US input to metric. Lengths use 0.3048 m per ft, forces
-            ' 4.4482216 N per lbf, and pressures 47.8803 Pa per psf.
+            ' These factors convert US input to metric. Lengths use 0.3048 m per ft and pressures
+            ' 47.8803 Pa per psf.
             Input_Units = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.3048)
-            UnitConvForce = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 4.4482216)
             UnitConvPressure = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 47.8803)
-            UnitConvLen = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.3048)
             ' This factor equals 1/6.24, so 62.4 becomes 10.
             UnitConvWeightDensity = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.16025641025641027)
 
@@ -138,7 +134,7 @@ Partial Public Class SptForm
                     .BoreholeDiameter = BoreholeCombo.SelectedIndex + 1
                     .CalculateAllFactors()
                 End With
-                If chkWaterCorrection.Checked And Gwater >= Val(txtGWT.Text) And N60 > 15 Then
+                If chkWaterCorrection.Checked And sptDepth >= Val(txtGWT.Text) And N60 > 15 Then
                     N60 = 15 + 0.5 * (N60 - 15)
                 End If
                 ' .N60 was set to the raw N above. CalculateAllFactors must run first so that C
@@ -160,24 +156,24 @@ Partial Public Class SptForm
                 ' The list is cleared so repeated runs do not add the points again.
                 Settlement.SPTdata.Clear()
                 For r As Int32 = 1 To SptGrid.Rows.Count - 1
-                    Gwater = Val(SptGrid.Rows(r)(0)) * Input_Units
+                    sptDepth = Val(SptGrid.Rows(r)(0)) * Input_Units
                     N60 = Val(SptGrid.Rows(r)(2))
-                    zCorr = Val(SptGrid.Rows(r)(5))
+                    N1_60 = Val(SptGrid.Rows(r)(5))
                     ' Below the water table, blow counts above 15 keep only half the excess. For
                     ' example, N=25 becomes 15+0.5*10=20. Both depths are compared in metres.
-                    If chkWaterCorrection.Checked And Gwater >= Val(txtGWT.Text) * Input_Units And N60 > 15 Then
+                    If chkWaterCorrection.Checked And sptDepth >= Val(txtGWT.Text) * Input_Units And N60 > 15 Then
                         N60 = 15 + 0.5 * (N60 - 15)
                     End If
 
                     ' A row without a depth (the add-new row) is no reading, as on the charts.
-                    If SptGrid.Rows(r)(0) IsNot Nothing Then Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, zCorr, Gwater))
+                    If SptGrid.Rows(r)(0) IsNot Nothing Then Settlement.SPTdata.Add(New mdlGeneral.SPT_PointF(N60, N1_60, sptDepth))
                 Next
                 With .Footing
                     .Width = Val(txtB.Text) * Input_Units
                     .Length = Val(txtL.Text) * Input_Units
-                    ' After the loop, Gwater holds the depth of the last SPT grid row, or 0 if
+                    ' After the loop, sptDepth holds the depth of the last SPT grid row, or 0 if
                     ' there are no rows.
-                    .Depth = Gwater
+                    .Depth = sptDepth
                     .FoundationDepth = Val(txtDf.Text) * Input_Units
                     .Load = Val(txtP.Text) * UnitConvPressure
                     .PileLength = Selected_Depth * Input_Units
@@ -370,19 +366,19 @@ Partial Public Class SptForm
                             dgCorrelations.SetData(r, 6, " ")
                             dgCorrelations.SetData(r, 7, " ")
                         Case Else
-                            If intCorrType Mod 2 = 0 Then
+                            If intCorrType Mod enSoilType.Clay = 0 Then
                                 dgCorrelations.SetCellImage(r, 4, My.Resources.Clay)
                                 dgCorrelations.SetData(r, 4, Chr(9))
                             End If
-                            If intCorrType Mod 3 = 0 Then
+                            If intCorrType Mod enSoilType.Silt = 0 Then
                                 dgCorrelations.SetCellImage(r, 5, My.Resources.Silt)
                                 dgCorrelations.SetData(r, 5, Chr(9))
                             End If
-                            If intCorrType Mod 5 = 0 Then
+                            If intCorrType Mod enSoilType.Sand = 0 Then
                                 dgCorrelations.SetCellImage(r, 6, My.Resources.Sand)
                                 dgCorrelations.SetData(r, 6, Chr(9))
                             End If
-                            If intCorrType Mod 7 = 0 Then
+                            If intCorrType Mod enSoilType.Gravel = 0 Then
                                 dgCorrelations.SetCellImage(r, 7, My.Resources.Gravel)
                                 dgCorrelations.SetData(r, 7, Chr(9))
                             End If

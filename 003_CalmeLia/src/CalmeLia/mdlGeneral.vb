@@ -73,9 +73,9 @@ Module mdlGeneral
 
         blnShowHelpButton = CBool(GetSetting(SoftwareName, "Options", "ShowHelpButton", CStr(True)))
 
-        UnitsSystem = CInt(GetSetting(SoftwareName, "Options", "Units", CStr(1)))
+        UnitsSystem = CInt(GetSetting(SoftwareName, "Options", "Units", CStr(enUnitsSystem.Metric)))
 
-        Duncan_DrMethod = CInt(GetSetting(SoftwareName, "Options", "Duncan_Dr", CStr(4)))
+        Duncan_DrMethod = CInt(GetSetting(SoftwareName, "Options", "Duncan_Dr", CStr(RelativeDensity.RelativeDensityMethod.IdrissBoulanger2003)))
     End Sub
 
     Public blnForceExit As Boolean = True

@@ -143,7 +143,7 @@ Friend Class SptDocument
             Dim name As String = m.ToString, t As Integer = 1
             Dim caption As String = Regex.Replace(Regex.Replace(name.Replace("_", " "), "(?<=[a-z])(?=[A-Z0-9])", " "), " +", " ")
             For Each w In Regex.Matches(caption.ToLower, "\b(clay|silt|sand|gravel)(s|y|ey|ly)?\b").Cast(Of Match).Select(Function(x) x.Groups(1).Value).Distinct
-                t *= {2, 3, 5, 7}(Array.IndexOf({"clay", "silt", "sand", "gravel"}, w))
+                t *= {enSoilType.Clay, enSoilType.Silt, enSoilType.Sand, enSoilType.Gravel}(Array.IndexOf({"clay", "silt", "sand", "gravel"}, w))
             Next
             Dim flag As String = ""
             For Each f As String In Flags

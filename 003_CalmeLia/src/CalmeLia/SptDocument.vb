@@ -140,16 +140,16 @@ Friend Class SptDocument
     Private Shared Function Rows(methods As Type, soilType As enSoilType, value As Func(Of Object, Object)) As String
         Dim r As New List(Of String)
         For Each m In [Enum].GetValues(methods)
-            Dim name As String = m.ToString, t As Integer = 1
+            Dim name As String = m.ToString, soilTypes As Integer = 1
             Dim caption As String = Regex.Replace(Regex.Replace(name.Replace("_", " "), "(?<=[a-z])(?=[A-Z0-9])", " "), " +", " ")
             For Each w In Regex.Matches(caption.ToLower, "\b(clay|silt|sand|gravel)(s|y|ey|ly)?\b").Cast(Of Match).Select(Function(x) x.Groups(1).Value).Distinct
-                t *= {enSoilType.Clay, enSoilType.Silt, enSoilType.Sand, enSoilType.Gravel}(Array.IndexOf({"clay", "silt", "sand", "gravel"}, w))
+                soilTypes *= {enSoilType.Clay, enSoilType.Silt, enSoilType.Sand, enSoilType.Gravel}(Array.IndexOf({"clay", "silt", "sand", "gravel"}, w))
             Next
             Dim flag As String = ""
             For Each f As String In Flags
                 If f.Split(":"c)(1).Split(","c).Any(Function(k) name.Contains(k)) Then flag = f.Split(":"c)(0)
             Next
-            r.Add(Row(New clsInferredResult(caption, CStr(value(m)), "", "", IIf(name.Contains("N160"), "N1(60)", "N60"), flag, IIf(t = 1, soilType, t))))
+            r.Add(Row(New clsInferredResult(caption, CStr(value(m)), "", "", IIf(name.Contains("N160"), "N1(60)", "N60"), flag, IIf(soilTypes = 1, soilType, soilTypes))))
         Next
         Return String.Join("|", r)
     End Function

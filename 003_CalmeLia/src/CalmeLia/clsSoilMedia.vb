@@ -23,24 +23,24 @@ Friend Class clsSoilMedia
     ''' </summary>
     Public Function getSigmaV(z As Single, Optional IsEffective As Boolean = False) As Single
         Dim sig As Single
-        Dim ztemp As Single
+        Dim zbottom As Single
         Dim ztop As Single
         ' With no layers yet (SPT rows typed first) there is no soil weight, nor stress, above z.
         If Layers.Count = 0 Then Return 0
         For Each L As clsSoilLayer In Layers
-            ztemp = ztop + L.Thickness
+            zbottom = ztop + L.Thickness
             ' Stops once the layer containing z has been added, because ztop then lies below z.
             If z < ztop Then Exit For
-            If z >= ztemp Then
+            If z >= zbottom Then
                 sig += L.UnitWeight * L.Thickness
             Else
                 sig += L.UnitWeight * (z - ztop)
             End If
-            ztop = ztemp
+            ztop = zbottom
         Next
         ' Below the last layer, its unit weight is extended downward. This needs at least one
         ' layer whenever z > 0.
-        If z > ztemp Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
+        If z > zbottom Then sig += Layers(Layers.Count - 1).UnitWeight * (z - ztop)
 
         ' Pore pressure is subtracted only for the part of z below the water table.
         If GroundwaterTable.Exists And GroundwaterTable.Level < z Then
@@ -56,14 +56,14 @@ Friend Class clsSoilMedia
     ''' Get the unit weigth of the layer at the depth z, the unit could be either total or buoyant unit weight depending on the location of the GWT
     ''' </summary>
     Public Function getUnitWeight_At(z As Single, Optional IsEffective As Boolean = False) As Single
-        Dim ztemp As Single
+        Dim zbottom As Single
         Dim ztop As Single
         For Each L As clsSoilLayer In Layers
-            ztemp = ztop + L.Thickness
+            zbottom = ztop + L.Thickness
             ' Intervals are half-open, so a depth on a boundary takes the lower layer. A depth at
             ' or below the last bottom returns 0. Buoyant weight is returned whenever the water
             ' table lies above z.
-            If z >= ztop And z < ztemp Then
+            If z >= ztop And z < zbottom Then
                 If GroundwaterTable.Exists Then
                     If GroundwaterTable.Level < z Then
                         getUnitWeight_At = L.UnitWeight - 9.807
@@ -75,7 +75,7 @@ Friend Class clsSoilMedia
                 End If
                 Exit For
             End If
-            ztop = ztemp
+            ztop = zbottom
         Next
     End Function
 
@@ -84,20 +84,20 @@ Friend Class clsSoilMedia
     ''' </summary>
     Public Function getUnitWeight_AverageAbove(z As Single, Optional IsEffective As Boolean = False) As Single
         Dim ztop As Single
-        Dim ztemp As Single
+        Dim zbottom As Single
         Dim s As Single
         For Each L As clsSoilLayer In Layers
-            ztemp = ztop + L.Thickness
+            zbottom = ztop + L.Thickness
 
             If ztop >= z Then
                 Exit For
-            ElseIf z >= ztemp Then
+            ElseIf z >= zbottom Then
                 s += L.Thickness * L.UnitWeight
             Else
                 s += (z - ztop) * L.UnitWeight
                 Exit For
             End If
-            ztop = ztemp
+            ztop = zbottom
         Next
 
         ' Thickness-weighted mean, e.g. (2·18 + 2·20)/4 = 19 for z = 4 on the layers above. A z of

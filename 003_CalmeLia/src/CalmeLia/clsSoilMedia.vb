@@ -11,9 +11,9 @@ Friend Class clsSoilMedia
     ''' <summary>
     ''' Zero-thickness layers are dropped so they never create an empty depth interval.
     ''' </summary>
-    Public Sub AddLayer(t As Single, u As Single, descr As String, D50 As Single, OCR As Single)
-        If t = 0 Then Exit Sub
-        Layers.Add(New clsSoilLayer(t, u, descr, D50, OCR))
+    Public Sub AddLayer(thickness As Single, unitWeight As Single, descr As String, D50 As Single, OCR As Single)
+        If thickness = 0 Then Exit Sub
+        Layers.Add(New clsSoilLayer(thickness, unitWeight, descr, D50, OCR))
     End Sub
 
     ''' <summary>
@@ -115,11 +115,11 @@ Friend Class clsSoilLayer
     Public D50 As Single
     Public OCR As Single
 
-    Public Sub New(t As Single, u As Single, Descr As String, _D50 As Single, _OCR As Single)
+    Public Sub New(_thickness As Single, _unitWeight As Single, Descr As String, _D50 As Single, _OCR As Single)
 
         If Descr Is Nothing Then Descr = "sand"
-        Thickness = t
-        UnitWeight = u
+        Thickness = _thickness
+        UnitWeight = _unitWeight
         D50 = _D50
         OCR = _OCR
         Description = Descr

@@ -52,7 +52,7 @@ Module Settlement
                 '(cm)
 
             Case SettlementMethod.PeckHansonThornburn1974
-                Dim qa As Single
+                Dim Ncorr As Single
                 ' This method only handles widths of 0.91 m (about 3 ft) or more.
                 If f.Width < 0.91 Then Return "-"
                 Dim N As Single = getAverageSPT(f.Depth, f.Depth + f.Width, False)
@@ -72,14 +72,14 @@ Module Settlement
                 ' The corrected N: from 0.25 tsf up CN = 0.77·log10(20/pp), below it CN falls
                 ' linearly from 2 at pp = 0 (2 - 2.16·0.25 meets the log at about 1.46).
                 If pp = 0 Then
-                    qa = 2 * N
+                    Ncorr = 2 * N
                 ElseIf pp < 0.25 Then
-                    qa = (2 - 2.16 * pp) * N
+                    Ncorr = (2 - 2.16 * pp) * N
                 Else
-                    qa = 0.77 * Math.Log10(20 / pp) * N
+                    Ncorr = 0.77 * Math.Log10(20 / pp) * N
                 End If
 
-                S1 = (qn / 95.67 / (0.11 * Cw * qa)) * 2.54  '(cm)
+                S1 = (qn / 95.67 / (0.11 * Cw * Ncorr)) * 2.54  '(cm)
 
             Case SettlementMethod.TerzaghiPeck1967
                 Dim N As Single = getAverageSPT(f.Depth, f.Depth + f.Width, False)

@@ -164,11 +164,11 @@ Module mdlGeneral
         ' dropped.
         On Error Resume Next
         ' Only the first character of chrSep is used for splitting.
-        Dim temp As String() = strLine.Split(CChar(chrSep))
+        Dim fields As String() = strLine.Split(CChar(chrSep))
 
         g.Rows.Add()
-        For i As Integer = 0 To temp.Length - 1
-            g.Rows(g.Rows.Count - 2).Item(i) = temp(i)
+        For i As Integer = 0 To fields.Length - 1
+            g.Rows(g.Rows.Count - 2).Item(i) = fields(i)
         Next
     End Sub
 
@@ -240,10 +240,10 @@ Module mdlGeneral
     End Function
 
 
-    Public Sub Show_JaldetiaHelp(ByVal obj As Control, ByVal strID As String)
+    Public Sub Show_JaldetiaHelp(ByVal parent As Control, ByVal strID As String)
         On Error Resume Next
         ' Each language has its own help file, e.g. "FR" opens Help\CalmeLia_FR.chm.
-        Help.ShowHelp(obj, Application.StartupPath & "\Help\CalmeLia_" & UI_Language & ".chm", HelpNavigator.TopicId, strID)
+        Help.ShowHelp(parent, Application.StartupPath & "\Help\CalmeLia_" & UI_Language & ".chm", HelpNavigator.TopicId, strID)
     End Sub
 
 

@@ -190,7 +190,7 @@ Module mdlGeneral
             Try
                 ' The language code is the part before the dash, e.g. "fr-CA" gives "FR", and it
                 ' selects resource strings and the help file.
-                UI_Language = strCultureInfo.Split("-"c)(0).ToString.ToUpper
+                UI_Language = strCultureInfo.Split("-"c)(0).ToUpper
             Catch ex As Exception
                 MsgBox(ex.Message, vbExclamation, "UI_language")
             End Try

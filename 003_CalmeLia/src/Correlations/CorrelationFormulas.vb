@@ -20,7 +20,7 @@ Module CorrelationFormulas
     ''' or NaN.
     ''' </summary>
     Function ComputeLogCorrelation(ByVal ST As StabilityClass, ByVal N60 As Single) As Single
-        Dim DCPI As Single : DCPI = ComputePrimaryCorrelation(N60)
+        Dim DCPI As Single = ComputePrimaryCorrelation(N60)
         Dim logResult As Single
         Select Case ST
             Case StabilityClass.Class1

@@ -18,11 +18,11 @@ Module FormulaCalculator
     ''' A zero fDiffLen falls back to fLen. Only ARD00B5 and ARD00B2 read fDiffLen. Any kind not
     ''' listed below returns Nothing.
     ''' </summary>
-    Function ComputeFormulaText(ByVal o_nFiller As FormulaKind, ByVal fLen As Single, ByVal fDiffLen As Single, ByVal bArea As Boolean) As String
+    Function ComputeFormulaText(ByVal kind As FormulaKind, ByVal fLen As Single, ByVal fDiffLen As Single, ByVal bArea As Boolean) As String
         If fDiffLen = 0 Then fDiffLen = fLen
         ' Each imperial result equals the metric one times 1000 × 0.020885547 before rounding, so
         ' change both branches of a kind together.
-        Select Case o_nFiller
+        Select Case kind
             Case FormulaKind.ARD00A4
                 If AppConfig.AppOptions.Unit = AppConfig.AppOptions.UnitSystem.Metric Then
                     Return Math.Round((19.3 * (fLen ^ 0.63)) / 10, 2)

@@ -28,13 +28,13 @@ Module BearingCapacity
                 ' The upper bound D - 0.5*B may be negative; getAverageSPT clamps it to zero.
                 N = getAverageSPT(D - 0.5 * B, D + 2 * B, False)
                 ' The depth factor is capped at 1.33, e.g. D = 1, B = 1 gives 1 + 0.33 = 1.33.
-                Dim den As Single = Math.Min(1 + 0.33 * D / B, 1.33)
+                Dim Cd As Single = Math.Min(1 + 0.33 * D / B, 1.33)
                 If B <= 1.2 Then
                     '(Kpa)
-                    qall = 19.24 * N * den
+                    qall = 19.24 * N * Cd
 
                 Else
-                    qall = 12.45 * N * den * ((B + 0.3) / B) ^ 2
+                    qall = 12.45 * N * Cd * ((B + 0.3) / B) ^ 2
                 End If
 
             Case BearingCapacityMethod.Parry

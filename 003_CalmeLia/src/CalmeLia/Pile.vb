@@ -8,7 +8,7 @@ Module Pile
     ''' </summary>
     Function getPileBearing(ref As enSPT_Pile, N60 As Single, N1_60 As Single, f As stFooting, Optional SigEff As Single = 0) As String
         ' Averages N along the shaft, from the surface down to the pile tip, for the shaft friction.
-        Dim af = Settlement.getAverageSPT(0, f.PileLength, False)
+        Dim Nshaft = Settlement.getAverageSPT(0, f.PileLength, False)
 
         'f_conv: Unit conversion for pile bearing
         Dim f_conv As Single = IIf(UnitsSystem = enUnitsSystem.Metric, 1, 0.020885416340332037)
@@ -19,10 +19,10 @@ Module Pile
                 getPileBearing = Math.Round(1.04 * N60 * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_Meyerhof_small
-                getPileBearing = Math.Round(af * f_conv, 1)
+                getPileBearing = Math.Round(Nshaft * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_Meyerhof_large
-                getPileBearing = Math.Round(2 * af * f_conv, 1)
+                getPileBearing = Math.Round(2 * Nshaft * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.qup_Meyerhof_large
                 ' Worked example: with N1_60 = 20 and L/D = 5, the first term is 4000 and the cap
@@ -47,7 +47,7 @@ Module Pile
                 getPileBearing = "~ " & Math.Round(qup_low * f_conv, 1) & " to " & Math.Round(qup_high * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_QuirosReese1977
-                getPileBearing = Math.Round(Math.Min(2.49 * af, 191.52) * f_conv, 1)
+                getPileBearing = Math.Round(Math.Min(2.49 * Nshaft, 191.52) * f_conv, 1)
                 Exit Function
             Case enSPT_Pile.fus_ReeseWright1977
                 ' Worked example: N60 = 53 gives 53 / 34 * 95.76 ≈ 149.3. N60 = 60 gives (7 / 450

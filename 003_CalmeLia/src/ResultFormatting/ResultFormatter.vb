@@ -26,10 +26,10 @@ Module ResultFormatter
     ''' </summary>
     Function FormatResult(ByVal Eq As ResultKind, ByVal V As Single, ByVal An As Single, ByVal Str As IQMU8g58NHtnaUhbbg.SoilParameters, Optional ByVal Sf As Single = 0.0) As String
 
-        Dim Dr As Single
+        Dim Nshaft As Single
 
         ' Averages along the shaft, from the surface down to the depth, for the shaft friction.
-        Dr = hVrkpHEYUEjrdE8kecu.ValueRange.GetAverage(0, Str.Depth)
+        Nshaft = hVrkpHEYUEjrdE8kecu.ValueRange.GetAverage(0, Str.Depth)
         Dim Ak As Single : Ak = IIf(AppConfig.AppOptions.Unit = AppConfig.AppOptions.UnitSystem.Metric, 1, 0.020885416340332037)
         Dim VC As String
 
@@ -37,9 +37,9 @@ Module ResultFormatter
             Case ResultKind.Factor104
                 Return Math.Round(1.04 * V * Ak, 1)
             Case ResultKind.Average
-                Return Math.Round(Dr * Ak, 1)
+                Return Math.Round(Nshaft * Ak, 1)
             Case ResultKind.DoubleAverage
-                Return Math.Round(2 * Dr * Ak, 1)
+                Return Math.Round(2 * Nshaft * Ak, 1)
             Case ResultKind.TipLimited400
                 ' Both tip limits stop growing at a depth-to-diameter ratio of 10 (40·10 = 400,
                 ' 12·10 = 120).
@@ -59,7 +59,7 @@ Module ResultFormatter
                 Dim Qv As Single : Qv = 5.833333333333333 * V * 100
                 Return uhtTjVEkr62LwUfMPLb.LocalizedStrings.GetString(83452) & Math.Round(Qh * Ak, 1) & uhtTjVEkr62LwUfMPLb.LocalizedStrings.GetString(83460) & Math.Round(Qv * Ak, 1)
             Case ResultKind.AverageLimited
-                Return Math.Round(Math.Min(2.49 * Dr, 191.52) * Ak, 1)
+                Return Math.Round(Math.Min(2.49 * Nshaft, 191.52) * Ak, 1)
             Case ResultKind.Piecewise53
                 If V <= 53 Then
                     VC = V / 34 * 191.52 / 2

@@ -73,9 +73,9 @@ Module mdlGeneral
 
         blnShowHelpButton = CBool(GetSetting(SoftwareName, "Options", "ShowHelpButton", CStr(True)))
 
-        UnitsSystem = CInt(GetSetting(SoftwareName, "Options", "Units", CStr(1)))
+        UnitsSystem = CInt(GetSetting(SoftwareName, "Options", "Units", CStr(enUnitsSystem.Metric)))
 
-        Duncan_DrMethod = CInt(GetSetting(SoftwareName, "Options", "Duncan_Dr", CStr(4)))
+        Duncan_DrMethod = CInt(GetSetting(SoftwareName, "Options", "Duncan_Dr", CStr(RelativeDensity.RelativeDensityMethod.IdrissBoulanger2003)))
     End Sub
 
     Public blnForceExit As Boolean = True
@@ -164,11 +164,11 @@ Module mdlGeneral
         ' dropped.
         On Error Resume Next
         ' Only the first character of chrSep is used for splitting.
-        Dim temp As String() = strLine.Split(CChar(chrSep))
+        Dim fields As String() = strLine.Split(CChar(chrSep))
 
         g.Rows.Add()
-        For i As Integer = 0 To temp.Length - 1
-            g.Rows(g.Rows.Count - 2).Item(i) = temp(i)
+        For i As Integer = 0 To fields.Length - 1
+            g.Rows(g.Rows.Count - 2).Item(i) = fields(i)
         Next
     End Sub
 
@@ -190,7 +190,7 @@ Module mdlGeneral
             Try
                 ' The language code is the part before the dash, e.g. "fr-CA" gives "FR", and it
                 ' selects resource strings and the help file.
-                UI_Language = strCultureInfo.Split("-"c)(0).ToString.ToUpper
+                UI_Language = strCultureInfo.Split("-"c)(0).ToUpper
             Catch ex As Exception
                 MsgBox(ex.Message, vbExclamation, "UI_language")
             End Try
@@ -240,10 +240,10 @@ Module mdlGeneral
     End Function
 
 
-    Public Sub Show_JaldetiaHelp(ByVal obj As Control, ByVal strID As String)
+    Public Sub Show_JaldetiaHelp(ByVal parent As Control, ByVal strID As String)
         On Error Resume Next
         ' Each language has its own help file, e.g. "FR" opens Help\CalmeLia_FR.chm.
-        Help.ShowHelp(obj, Application.StartupPath & "\Help\CalmeLia_" & UI_Language & ".chm", HelpNavigator.TopicId, strID)
+        Help.ShowHelp(parent, Application.StartupPath & "\Help\CalmeLia_" & UI_Language & ".chm", HelpNavigator.TopicId, strID)
     End Sub
 
 
